@@ -1,0 +1,229 @@
+Imports FatooraZatca.My.Resources
+Imports System.IO
+Imports System.Xml
+Imports Component_Managment.System_Function
+Imports FatooraZatca.Questions
+Imports System.Text
+Imports System.Convert
+Imports System.Security.Cryptography
+
+Imports Newtonsoft.Json
+Imports SDKNETFrameWorkLib
+Imports SDKNETFrameWorkLib.BLL
+Imports SDKNETFrameWorkLib.Utilities
+
+Imports QRCoder
+Imports System.Drawing.Imaging
+Imports DevExpress.XtraEditors
+
+Partial Public Class invoiceXML
+    Inherits System.Windows.Forms.Form
+
+    Public HASH As New HashingValidator
+    Public QR As New QRValidator
+
+    Public QRValidatorCh As New QRValidator
+
+    Public EInvoicII As New EInvoiceValidator
+
+    Public Signing As New EInvoiceSigningLogic
+    Public P_InvoiceTypeCode As Integer = 0
+    Public Sub New()
+
+        ' This call is required by the designer.
+        InitializeComponent()
+
+        ' Add any initialization after the InitializeComponent() call.
+        Try
+
+            Dim roundednumbrt As String = "item 1"
+
+            Dim originalValue As Decimal = 22
+            Dim originalValue2 As Decimal = 44
+            Dim originalValue3 As Decimal = 966
+            Dim originalValue4 As Decimal = 2
+            Dim originalValue5 As Decimal = 15
+            ' The string is converted to Decimal by the current culture's number format.
+            Dim originalValue6 As Decimal = "144.90"
+            Dim originalValue7 As Decimal = "1108.90"
+
+
+            ' Adds one sample row with every number formatted to two decimals, so 22 becomes
+            ' "22.00".
+            Databarcood.Rows.Add(roundednumbrt, originalValue.ToString("0.00"), originalValue2.ToString("0.00"), originalValue3.ToString("0.00"), originalValue4.ToString("0.00"), originalValue5.ToString("0.00"), originalValue6.ToString("0.00"), originalValue7.ToString("0.00"))
+
+            TextActualDeliveryDate.Text = Now.ToString("yyyy-MM-dd")
+            TextBLatestDeliveryDate.Text = Now.ToString("yyyy-MM-dd")
+
+
+
+            Dim p_InvoiceTypeCodex As String = ""
+            ' P_InvoiceTypeCode still holds its initial 0 when the constructor runs, so the Else
+            ' branch is the one taken here.
+            If P_InvoiceTypeCode = 1 Then
+
+                ' Swaps the code inside the setting text so the title shows the 0100000 or 0200000
+                ' form that matches P_InvoiceTypeCode.
+                p_InvoiceTypeCodex = GetSettingItem("InvoiceConfig/InvoiceConfig.ini", "3").Trim.Replace("0200000", "0100000")
+            Else
+
+
+                p_InvoiceTypeCodex = GetSettingItem("InvoiceConfig/InvoiceConfig.ini", "3").Trim.Replace("0100000", "0200000")
+            End If
+            Me.Text = "invoiceXML OAS3 UBL2 " & p_InvoiceTypeCodex
+        Catch ex As Exception
+            MsgBox(ex.Message)
+        End Try
+    End Sub
+
+    Public Function EncodeBase64(ByVal input As String) As String
+        Try
+            ' UTF-8 bytes to Base64, so "abc" becomes "YWJj". On failure an alert is shown and ""
+            ' is returned.
+            Dim byteStr As String = Convert.ToBase64String(Encoding.UTF8.GetBytes(input))
+            Return byteStr
+        Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "Alert")
+        End Try
+        Return ""
+    End Function
+    Public Function computeHash(ByVal source As String)
+        If ComPIH.Text.Trim = "" Then
+            Return ""
+        End If
+        ' SHA-256 of the trimmed ComPIH text as ASCII, written as 64 lowercase hex characters.
+        ' Empty input returns "".
+        Dim bytes = System.Text.Encoding.ASCII.GetBytes(ComPIH.Text.Trim)
+        Dim sha256 = New System.Security.Cryptography.SHA256CryptoServiceProvider()
+        Dim hashBytes As Byte() = sha256.ComputeHash(bytes)
+        Dim hashValue As String = ""
+        For Each b As Byte In hashBytes
+            hashValue += b.ToString("x2")
+        Next
+        Return hashValue
+    End Function
+    Public Function GetSettingItem(ByVal File As String, ByVal Identifier As String) As String
+        Try
+            Dim sr As New StreamReader(File)
+            Dim txt As String = ""
+            Do While sr.Peek <> -1
+                Dim lineText As String = sr.ReadLine
+                If lineText.ToLower.StartsWith(Identifier.ToLower & "=") Then
+                    ' Skips the identifier, the equals sign and one more character, so lines are
+                    ' read as "key= value": "3= abc" gives "abc". Matching ignores case, a later
+                    ' matching line overrides an earlier one, and a missing key returns "".
+                    txt = lineText.Substring(Identifier.Length + 2)
+                End If
+            Loop
+            Return txt
+        Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "Alert")
+        End Try
+        Return ""
+    End Function
+
+
+    Public Sub Button6_Click(sender As Object, e As EventArgs) Handles Button6.Click
+        If certificateContent.Text.Trim = "" Or
+            privateKey.Text.Trim = "" Then
+            MsgBox("X509 AND privateKey !!! Please complete value Compliance CSID (Certificate)  ", MsgBoxStyle.Critical, "Alert")
+
+        Else
+            TextBox1.Text = Signing.SignDocument(Patchuser.Text.Trim, certificateContent.Text.Trim, privateKey.Text.Trim).ResultedValue
+
+            ' A result of 10 characters or fewer is treated as a failed signing, not as XML.
+            If TextBox1.Text.Length > 10 Then
+
+
+                Dim xmlString As String = TextBox1.Text.Trim
+                Dim folderPath As String = Application.StartupPath & "\Xml_File\Smulation"
+                Dim fileName As String = Date.Now.ToString("yyyy-MM-dd-hhmmss-Signed") & ".xml"
+
+
+                Dim tcon As Boolean = Directory.Exists(folderPath)
+                If tcon = False Then
+                    ' CreateDirectory also creates any missing parent folders.
+                    Directory.CreateDirectory(folderPath)
+                End If
+
+
+
+                Try
+                    File.WriteAllText(folderPath & "\" & fileName, xmlString)
+
+
+                    ' Points Patchuser at the saved signed file, so the hash and QR steps below
+                    ' read the signed XML. The file must be written first.
+                    Patchuser.Text = folderPath & "\" & fileName
+                    Button1_Click(Nothing, Nothing)
+                    Button2_Click(Nothing, Nothing)
+
+                Catch ex As Exception
+                    XtraMessageBox.Show(ex.Message & Environment.NewLine & Environment.NewLine & "======================" & Environment.NewLine, "Form is invoiceXML", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+
+
+
+                End Try
+            Else
+                ' SignDocument runs a second time here only to read its error message.
+                MsgBox("XML Page Error Fatora empty  !  " & Signing.SignDocument(Patchuser.Text.Trim, certificateContent.Text.Trim, privateKey.Text.Trim).ErrorMessage, MsgBoxStyle.Critical, "XML")
+
+            End If
+
+        End If
+    End Sub
+
+    Private Sub Button5_Click(sender As Object, e As EventArgs) Handles Button5.Click
+        Try
+            Dim Ziped As String = "NWZlY2ViNjZmZmM4NmYzOGQ5NTI3ODZjNmQ2OTZjNzljMmRiYzIzOWRkNGU5MWI0NjcyOWQ3M2EyN2ZiNTdlOQ=="
+
+            TextBox1.Text = EInvoicII.ValidateEInvoice(Patchuser.Text.Trim, certificateContent.Text.Trim, Ziped).ErrorMessage
+        Catch ex As Exception
+            MsgBox(ex.Message)
+
+        End Try
+    End Sub
+    Public Sub Button4_Click(sender As Object, e As EventArgs) Handles Button4.Click
+        TextBox1.Text = QRValidatorCh.ValidateEInvoiceQRCode(Patchuser.Text.Trim).ErrorMessage
+    End Sub
+
+    Private Sub Button3_Click(sender As Object, e As EventArgs) Handles Button3.Click
+        TextBox1.Text = HASH.ValidateEInvoiceHashing(Patchuser.Text.Trim).ErrorMessage
+    End Sub
+
+    Public Function generateQRImage(text As String) As Bitmap
+        Dim qrGenerator As QRCodeGenerator = New QRCodeGenerator()
+        ' Level L has the least error correction and the most room for data. GetGraphic(15) draws
+        ' 15 pixels per module.
+        Dim qrData As QRCodeData = qrGenerator.CreateQrCode(text, QRCodeGenerator.ECCLevel.L)
+        Dim qrCodeObj As QRCode = New QRCode(qrData)
+        Dim qrBitmap As Bitmap = qrCodeObj.GetGraphic(15)
+
+        Return qrBitmap
+    End Function
+
+    Private Sub Button2_Click(sender As Object, e As EventArgs) Handles Button2.Click
+        ' GenerateEInvoiceQRCode runs once for the check and again for the value. On failure, the
+        ' error text itself fills TextQR and becomes the image.
+        If QR.GenerateEInvoiceQRCode(Patchuser.Text.Trim).IsValid = True Then
+            TextQR.Text = QR.GenerateEInvoiceQRCode(Patchuser.Text.Trim).ResultedValue
+        Else
+            TextQR.Text = QR.GenerateEInvoiceQRCode(Patchuser.Text.Trim).ErrorMessage
+        End If
+
+        imgQR.Image = generateQRImage(TextQR.Text)
+
+        imgQR.SizeMode = PictureBoxSizeMode.StretchImage
+    End Sub
+
+    Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
+        ' The hash is shown only when QR generation succeeds. Otherwise the hashing error message
+        ' is shown.
+        If QR.GenerateEInvoiceQRCode(Patchuser.Text.Trim).IsValid = True Then
+            TextH.Text = HASH.GenerateEInvoiceHashing(Patchuser.Text.Trim).ResultedValue
+        Else
+            TextH.Text = HASH.GenerateEInvoiceHashing(Patchuser.Text.Trim).ErrorMessage
+        End If
+    End Sub
+
+End Class
