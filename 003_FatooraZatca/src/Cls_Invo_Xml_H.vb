@@ -1019,7 +1019,8 @@ Public Class Cls_Invo_Xml_H
     ''' <summary>
     ''' Signs the file at path\nameInvNo.xml, so Xml_Save must have written it with the same path
     ''' and name. Afterwards the signed copy is saved, and the hash, QR text and QR image are
-    ''' derived from it. Empty certificate or key, a cancelled dialog or any exception gives False.
+    ''' derived from it. Empty certificate or key, a signing result of ten characters or fewer, a
+    ''' cancelled dialog or any exception gives False.
     ''' </summary>
     Public Function Signing_E_Invoice(nameInvNo As String, path As String, path_Sing As String, Certificate_End As String, P_privet_Key As String) As Boolean
         Try
@@ -1072,6 +1073,8 @@ Public Class Cls_Invo_Xml_H
 
                 P_imgQR = generateQRImage(P_TextQR)
 
+            Else
+                Return False
             End If
             Return True
         Catch ex As Exception

@@ -136,6 +136,55 @@ Partial Public Class Form1
     Public Function DecodeBase64(input As String) As String
         Return Encoding.UTF8.GetString(Convert.FromBase64String(input))
     End Function
+    Private Sub btGenerarQR_Click(sender As Object, e As EventArgs) Handles btGenerarQR.Click
+        QRBAR()
+    End Sub
+    ''' <summary>
+    ''' The reverse of QRBAR: the Base64 in txtTextoLibre back to hex in Texthex and to text in
+    ''' TextSTR.
+    ''' </summary>
+    Private Sub Butenc_Click(sender As Object, e As EventArgs) Handles Butenc.Click
+        Texthex.Text = BitConverter.ToString(Convert.FromBase64String(txtTextoLibre.Text.Trim)).Replace("-", "")
+        TextSTR.Text = HexToString(Texthex.Text)
+    End Sub
+    Private Sub Butsaveqr_Click(sender As Object, e As EventArgs) Handles Butsaveqr.Click
+        If imgQR.Image Is Nothing Then Return
+        Using sfd As New SaveFileDialog()
+            sfd.Filter = "PNG|*.png"
+            If sfd.ShowDialog() = DialogResult.OK Then
+                imgQR.Image.Save(sfd.FileName, System.Drawing.Imaging.ImageFormat.Png)
+            End If
+        End Using
+    End Sub
+    Private Sub Button21_Click(sender As Object, e As EventArgs) Handles Button21.Click, ToolStripStatusLabel1.Click
+        TextBox1.Text = DecodeBase64(TextBox1.Text.Trim)
+    End Sub
+    Private Sub Button22_Click(sender As Object, e As EventArgs) Handles Button22.Click
+        TextBox1.Text = Cls_Invo_Xml_H.ComputeHash(TextBox1.Text)
+    End Sub
+    Private Sub Button6_Click(sender As Object, e As EventArgs) Handles Button6.Click
+        invoiceXML.Show()
+    End Sub
+    ''' <summary>
+    ''' Label11 and Label20 show the vendor's web address; Label28 and Label29 point at the portal
+    ''' that TabPage8's caption names.
+    ''' </summary>
+    Private Sub Label11_Click(sender As Object, e As EventArgs) Handles Label11.Click, Label20.Click
+        Open_Address("https://" & CType(sender, Label).Text.Trim)
+    End Sub
+    Private Sub Label28_Click(sender As Object, e As EventArgs) Handles Label28.Click, Label29.Click
+        Open_Address("https://fatoora.zatca.gov.sa")
+    End Sub
+    ''' <summary>
+    ''' Opens the address in the system's browser; with no browser the error is shown instead.
+    ''' </summary>
+    Private Sub Open_Address(address As String)
+        Try
+            Process.Start(address)
+        Catch ex As Exception
+            MsgBox(ex.Message)
+        End Try
+    End Sub
     Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
         TextBox1.Text = ""
         Try
@@ -169,7 +218,84 @@ Partial Public Class Form1
     End Sub
 
 #Region "version 2"
+    ''' <summary>
+    ''' The Cls_URL environment of the gateway calls: 2 (simulation) while Chevirtual is ticked,
+    ''' otherwise 3 (core).
+    ''' </summary>
+    Private Function Type_Con() As Integer
+        Return If(Chevirtual.Checked, 2, 3)
+    End Function
 
+    ''' <summary>
+    ''' Posts one invoice (hash, uuid, Base64 XML) to url with the Authorization box's credentials,
+    ''' adding "Basic " when the box holds the bare token. The whole reply goes to TextBox1, also for
+    ''' a rejected invoice (400) or bad credentials (401), whose reply comes with the exception.
+    ''' ok_s becomes True only for HTTP 200/202 whose statusField equals okStatus. Returns that
+    ''' status, or the HTTP code when the reply has none.
+    ''' </summary>
+    Private Function Post_Invoice(url As String, hash As String, invoiceUuid As String, invoiceBase64 As String, clearanceStatus As String, version As String, statusField As String, okStatus As String) As String
+        ok_s = False
+        TextBox1.Text = ""
+        Try
+            System.Net.ServicePointManager.SecurityProtocol = System.Net.SecurityProtocolType.Tls12
+            Dim httpRequest As HttpWebRequest = CType(HttpWebRequest.Create(url), HttpWebRequest)
+            httpRequest.Method = "POST"
+            httpRequest.ContentType = "application/json"
+            httpRequest.Accept = "application/json"
+            httpRequest.Headers.Add("accept-language", en.Text.Trim)
+            If version <> "" Then httpRequest.Headers.Add("Accept-Version", version)
+            If clearanceStatus <> "" Then httpRequest.Headers.Add("Clearance-Status", clearanceStatus)
+            Dim token As String = Authorization.Text.Trim
+            If Not token.StartsWith("Basic ") Then token = "Basic " & token
+            httpRequest.Headers.Add("Authorization", token)
+            Dim body As New JObject()
+            body("invoiceHash") = hash
+            body("uuid") = invoiceUuid
+            body("invoice") = invoiceBase64
+            Dim byteReq As Byte() = Encoding.UTF8.GetBytes(body.ToString(Newtonsoft.Json.Formatting.None))
+            Using requestStream As Stream = httpRequest.GetRequestStream
+                requestStream.Write(byteReq, 0, byteReq.Length)
+            End Using
+            Dim httpResponse As HttpWebResponse
+            Try
+                httpResponse = CType(httpRequest.GetResponse(), HttpWebResponse)
+            Catch ex As WebException When ex.Response IsNot Nothing
+                httpResponse = CType(ex.Response, HttpWebResponse)
+            End Try
+            Dim ResponseSTR As String
+            Using SR As New StreamReader(httpResponse.GetResponseStream())
+                ResponseSTR = SR.ReadToEnd
+            End Using
+            TextBox1.Text = ResponseSTR
+            Dim status As String = Nothing
+            Try
+                status = JObject.Parse(ResponseSTR).Value(Of String)(statusField)
+            Catch ex As Exception
+            End Try
+            ok_s = (httpResponse.StatusCode = HttpStatusCode.OK OrElse httpResponse.StatusCode = HttpStatusCode.Accepted) AndAlso status = okStatus
+            Return If(status, CInt(httpResponse.StatusCode).ToString)
+        Catch ex As Exception
+            TextBox1.Text = "Error !!  66666= " & ex.Message
+            Return "Error"
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' Reporting API V2: reports the simplified invoice in invoiceHash, uuid and invoice; the
+    ''' reporting status goes to ReportLabel. Cls_Invo_Xml_H.Reporting_API_V2 calls it on a form it
+    ''' never shows.
+    ''' </summary>
+    Public Sub ButtV2_Click(sender As Object, e As EventArgs) Handles ButtV2.Click
+        ReportLabel.Text = Post_Invoice(New Cls_URL().Type_Conection_reporting(Type_Con()), invoiceHash.Text.Trim, uuid.Text.Trim, invoice.Text.Trim, "", V2.Text.Trim, "reportingStatus", "REPORTED")
+    End Sub
+
+    ''' <summary>
+    ''' Clearance API: sends the standard invoice in invoiceHash_CLR, uuid_CLR and CLEARED for
+    ''' clearance, with the ClearanceStatus header; the clearance status goes to Labcle.
+    ''' </summary>
+    Public Sub Button5_Click(sender As Object, e As EventArgs) Handles Button5.Click
+        Labcle.Text = Post_Invoice(New Cls_URL().Type_Conection(Type_Con()), invoiceHash_CLR.Text.Trim, uuid_CLR.Text.Trim, CLEARED.Text.Trim, ClearanceStatus.Text.Trim, If(ChecV2.Checked, V2.Text.Trim, ""), "clearanceStatus", "CLEARED")
+    End Sub
 #End Region
 
 #Region "Report pdf"

@@ -57,23 +57,37 @@ Partial Public Class invoiceXML
 
 
 
-            Dim p_InvoiceTypeCodex As String = ""
-            ' P_InvoiceTypeCode still holds its initial 0 when the constructor runs, so the Else
-            ' branch is the one taken here.
-            If P_InvoiceTypeCode = 1 Then
-
-                ' Swaps the code inside the setting text so the title shows the 0100000 or 0200000
-                ' form that matches P_InvoiceTypeCode.
-                p_InvoiceTypeCodex = GetSettingItem("InvoiceConfig/InvoiceConfig.ini", "3").Trim.Replace("0200000", "0100000")
-            Else
-
-
-                p_InvoiceTypeCodex = GetSettingItem("InvoiceConfig/InvoiceConfig.ini", "3").Trim.Replace("0100000", "0200000")
-            End If
-            Me.Text = "invoiceXML OAS3 UBL2 " & p_InvoiceTypeCodex
         Catch ex As Exception
             MsgBox(ex.Message)
         End Try
+    End Sub
+
+    ''' <summary>
+    ''' Sets the title on Load, after a caller has had the chance to set P_InvoiceTypeCode.
+    ''' </summary>
+    Private Sub invoiceXML_Load(sender As Object, e As EventArgs) Handles Me.Load
+        Dim p_InvoiceTypeCodex As String = ""
+        If P_InvoiceTypeCode = 1 Then
+
+            ' Swaps the code inside the setting text so the title shows the 0100000 or 0200000
+            ' form that matches P_InvoiceTypeCode.
+            p_InvoiceTypeCodex = GetSettingItem("InvoiceConfig/InvoiceConfig.ini", "3").Trim.Replace("0200000", "0100000")
+        Else
+
+
+            p_InvoiceTypeCodex = GetSettingItem("InvoiceConfig/InvoiceConfig.ini", "3").Trim.Replace("0100000", "0200000")
+        End If
+        Me.Text = "invoiceXML OAS3 UBL2 " & p_InvoiceTypeCodex
+    End Sub
+
+    ''' <summary>
+    ''' The invoice reference and the instruction note are required for 381 and 383 only, so the
+    ''' two boxes are open for those types and closed for the others.
+    ''' </summary>
+    Private Sub InvoiceTypeCodeCOM_TextChanged(sender As Object, e As EventArgs) Handles InvoiceTypeCodeCOM.TextChanged
+        Dim needed As Boolean = InvoiceTypeCodeCOM.Text.Trim = "381" OrElse InvoiceTypeCodeCOM.Text.Trim = "383"
+        Referencetotheinvoice.Enabled = needed
+        InstructionNote.Enabled = needed
     End Sub
 
     Public Function EncodeBase64(ByVal input As String) As String
@@ -137,7 +151,7 @@ Partial Public Class invoiceXML
 
                 Dim xmlString As String = TextBox1.Text.Trim
                 Dim folderPath As String = Application.StartupPath & "\Xml_File\Smulation"
-                Dim fileName As String = Date.Now.ToString("yyyy-MM-dd-hhmmss-Signed") & ".xml"
+                Dim fileName As String = Date.Now.ToString("yyyy-MM-dd-hhmmss'-Signed'") & ".xml"
 
 
                 Dim tcon As Boolean = Directory.Exists(folderPath)
@@ -214,6 +228,63 @@ Partial Public Class invoiceXML
         imgQR.Image = generateQRImage(TextQR.Text)
 
         imgQR.SizeMode = PictureBoxSizeMode.StretchImage
+    End Sub
+
+    Private Sub Butsaveqr_Click(sender As Object, e As EventArgs) Handles Butsaveqr.Click
+        If imgQR.Image Is Nothing Then Return
+        Using sfd As New SaveFileDialog()
+            sfd.Filter = "PNG|*.png"
+            If sfd.ShowDialog() = DialogResult.OK Then
+                imgQR.Image.Save(sfd.FileName, ImageFormat.Png)
+            End If
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' Opens the XML template in the system's editor; with no editor the error is shown instead.
+    ''' </summary>
+    Private Sub Label29_Click(sender As Object, e As EventArgs) Handles Label29.Click
+        Try
+            Process.Start("InvoiceConfig/InvoiceConfig.ini")
+        Catch ex As Exception
+            MsgBox(ex.Message)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Browse file XML: points Patchuser, which the user cannot type into, at a chosen XML file for
+    ''' the signing and checking steps.
+    ''' </summary>
+    Private Sub Button8_Click(sender As Object, e As EventArgs) Handles Button8.Click
+        OpenFileDialog_XML.Filter = "XML Page|*.xml"
+        If OpenFileDialog_XML.ShowDialog() = DialogResult.OK Then
+            sFilePath = OpenFileDialog_XML.FileName
+            Patchuser.Text = sFilePath
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Reads the text file chosen in dialog line by line and joins the lines, leaving out the
+    ''' "-----BEGIN/END ...-----" lines, so a PEM file gives its Base64 body. Nothing when the
+    ''' dialog is cancelled.
+    ''' </summary>
+    Private Function Read_Text_Lines(dialog As OpenFileDialog) As String
+        If dialog.ShowDialog() <> DialogResult.OK Then Return Nothing
+        Dim body As New StringBuilder
+        For Each lineText As String In File.ReadLines(dialog.FileName)
+            If Not lineText.Trim.StartsWith("-----") Then body.Append(lineText.Trim)
+        Next
+        Return body.ToString
+    End Function
+
+    Private Sub Button10_Click(sender As Object, e As EventArgs) Handles Button10.Click
+        Dim keyText As String = Read_Text_Lines(OpenFileDialog2)
+        If keyText IsNot Nothing Then privateKey.Text = keyText
+    End Sub
+
+    Private Sub Button9_Click(sender As Object, e As EventArgs) Handles Button9.Click
+        Dim certificateText As String = Read_Text_Lines(OpenFileDialog1)
+        If certificateText IsNot Nothing Then certificateContent.Text = certificateText
     End Sub
 
     Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click

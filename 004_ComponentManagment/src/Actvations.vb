@@ -33,7 +33,7 @@ Public Class Actvations
 
         If CheckBox1.Checked = False Then
             Dim dt As New TimeSpan
-            dt = Convert.ToDateTime(Now.Day & "/" & Now.Month & "/" & Now.AddYears(1).Year) - DateTimePicker1.Value
+            dt = Now.Date.AddYears(1) - DateTimePicker1.Value
             Activ_day = dt.Days
         Else
             Activ_day = TextBox1.Text

@@ -53,7 +53,7 @@ Public Class Cls_Active
                             End If
                         End If
                     Catch ex As Exception
-                        Dim no As Integer = 0
+                        If Convert.ToString(as1) <> RegFileProf Then Return False
                     End Try
                 Else
                     Return False

@@ -14,9 +14,8 @@ Public Class ClsInvoic
     Private Shared Sub Initial_Insert_Parameters_H(ByRef tr As SqlTransaction)
         com = New SqlCommand
         With com
-            .Connection = Conction_DB.con
-            ' When a transaction is pending on this connection, SqlClient rejects a command whose
-            ' Transaction is not that same one, so tr must have been begun on Conction_DB.con.
+            ' The caller's transaction brings its own open connection.
+            .Connection = If(tr Is Nothing, Conction_DB.con, tr.Connection)
             .Transaction = tr
             ' Each column pairs with the VALUES entry in the same position; adding a column needs
             ' a matching entry here and a parameter below.
@@ -65,7 +64,7 @@ ByVal Branch_no, ByVal Dco_no, ByVal Doc_Code, ByVal Doc_Date, ByVal Safe_no,
        Optional ByVal Discount = Nothing, Optional ByVal Tax = Nothing _
       , Optional ByVal IS_Buy = Nothing, Optional ByVal Salesman = Nothing, Optional ByVal REV_NUMBER = Nothing,
        Optional ByVal REV_Inv_No = Nothing, Optional ByVal Is_PraceWithTax = Nothing, Optional ByVal Details = Nothing _
-        , Optional ByVal Inv_Tax_No = Nothing, Optional ByVal Inv_Resours_ID = Nothing, Optional ByVal CarrentDate = Nothing, Optional ByVal User_no = Nothing, Optional ByVal Frm_on = Nothing, Optional ByRef tr As SqlTransaction = Nothing) As Boolean
+        , Optional ByVal Inv_Tax_No = Nothing, Optional ByVal Inv_Resours_ID = Nothing, Optional ByVal CarrentDate = Nothing, Optional ByVal User_no = Nothing, Optional ByVal Frm_on = Nothing, Optional ByRef tr = Nothing) As Boolean
 
         Initial_Insert_Parameters_H(tr)
         With com

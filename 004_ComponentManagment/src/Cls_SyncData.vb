@@ -38,7 +38,7 @@ Public Class Cls_SyncData
     ''' </summary>
     Private Shared Time_Syn_Data As Decimal = 0
     Private Shared Conction_DB As New Conction_DB
-    Private Shared NotifyIcon1 As NotifyIcon
+    Private Shared NotifyIcon1 As New NotifyIcon With {.Icon = System.Drawing.SystemIcons.Information, .Visible = True}
     Private Shared Name_BackUP_DB As String = String.Empty
     Private Shared Path_BackUP_DB As String = String.Empty
 
@@ -1028,15 +1028,15 @@ Public Class Cls_SyncData
                                         cmd_DataBase_Sub.Parameters.Add("@proc_type", SqlDbType.Int).Value = DataBase_Ro_Sub("proc_type")
                                         cmd_DataBase_Sub.Parameters.Add("@currency_from", SqlDbType.Int).Value = DataBase_Ro_Sub("currency_from")
                                         cmd_DataBase_Sub.Parameters.Add("@unit", SqlDbType.Int).Value = DataBase_Ro_Sub("unit")
-                                        cmd_DataBase_Sub.Parameters.Add("@Val", SqlDbType.Int).Value = DataBase_Ro_Sub("Val")
-                                        cmd_DataBase_Sub.Parameters.Add("@val1", SqlDbType.Int).Value = DataBase_Ro_Sub("val1")
-                                        cmd_DataBase_Sub.Parameters.Add("@exchange_price", SqlDbType.Int).Value = DataBase_Ro_Sub("exchange_price")
-                                        cmd_DataBase_Sub.Parameters.Add("@expire_date", SqlDbType.Int).Value = DataBase_Ro_Sub("expire_date")
-                                        cmd_DataBase_Sub.Parameters.Add("@taxperc", SqlDbType.Int).Value = DataBase_Ro_Sub("taxperc")
-                                        cmd_DataBase_Sub.Parameters.Add("@taxval", SqlDbType.Int).Value = DataBase_Ro_Sub("taxval")
-                                        cmd_DataBase_Sub.Parameters.Add("@discount", SqlDbType.Int).Value = DataBase_Ro_Sub("discount")
-                                        cmd_DataBase_Sub.Parameters.Add("@New_Sal_price", SqlDbType.Int).Value = DataBase_Ro_Sub("New_Sal_price")
-                                        cmd_DataBase_Sub.Parameters.Add("@P_Tax2_Rate", SqlDbType.Int).Value = DataBase_Ro_Sub("P_Tax2_Rate")
+                                        cmd_DataBase_Sub.Parameters.Add("@Val", SqlDbType.Float).Value = DataBase_Ro_Sub("Val")
+                                        cmd_DataBase_Sub.Parameters.Add("@val1", SqlDbType.Float).Value = DataBase_Ro_Sub("val1")
+                                        cmd_DataBase_Sub.Parameters.Add("@exchange_price", SqlDbType.Float).Value = DataBase_Ro_Sub("exchange_price")
+                                        cmd_DataBase_Sub.Parameters.Add("@expire_date", SqlDbType.DateTime).Value = DataBase_Ro_Sub("expire_date")
+                                        cmd_DataBase_Sub.Parameters.Add("@taxperc", SqlDbType.Float).Value = DataBase_Ro_Sub("taxperc")
+                                        cmd_DataBase_Sub.Parameters.Add("@taxval", SqlDbType.Float).Value = DataBase_Ro_Sub("taxval")
+                                        cmd_DataBase_Sub.Parameters.Add("@discount", SqlDbType.Float).Value = DataBase_Ro_Sub("discount")
+                                        cmd_DataBase_Sub.Parameters.Add("@New_Sal_price", SqlDbType.Float).Value = DataBase_Ro_Sub("New_Sal_price")
+                                        cmd_DataBase_Sub.Parameters.Add("@P_Tax2_Rate", SqlDbType.Float).Value = DataBase_Ro_Sub("P_Tax2_Rate")
                                         cmd_DataBase_Sub.ExecuteNonQuery()
                                     Next
                                     Dim Res_id As Integer = 0
@@ -1263,6 +1263,7 @@ Public Class Cls_SyncData
                             For Each Ro As DataRow In DT.Rows
                                 If Not Ro("UpdateProcess") = "i" Then
                                     Max_proc_id = Conction_DB.Get_Colum_One_Val("max(Main_proc_id)", "Mains_proc_id", "proc_id=" & Ro("proc_id"))
+                                    If Max_proc_id.ToString.Length <= 0 Then Max_proc_id = 0
 
                                 Else
                                     Max_proc_id = 0
@@ -1431,15 +1432,15 @@ Public Class Cls_SyncData
                                                 cmd_DataBase_Sub.Parameters.Add("@proc_type", SqlDbType.Int).Value = DataBase_Ro_Sub("proc_type")
                                                 cmd_DataBase_Sub.Parameters.Add("@currency_from", SqlDbType.Int).Value = DataBase_Ro_Sub("currency_from")
                                                 cmd_DataBase_Sub.Parameters.Add("@unit", SqlDbType.Int).Value = DataBase_Ro_Sub("unit")
-                                                cmd_DataBase_Sub.Parameters.Add("@Val", SqlDbType.Int).Value = DataBase_Ro_Sub("Val")
-                                                cmd_DataBase_Sub.Parameters.Add("@val1", SqlDbType.Int).Value = DataBase_Ro_Sub("val1")
-                                                cmd_DataBase_Sub.Parameters.Add("@exchange_price", SqlDbType.Int).Value = DataBase_Ro_Sub("exchange_price")
-                                                cmd_DataBase_Sub.Parameters.Add("@expire_date", SqlDbType.Int).Value = DataBase_Ro_Sub("expire_date")
-                                                cmd_DataBase_Sub.Parameters.Add("@taxperc", SqlDbType.Int).Value = DataBase_Ro_Sub("taxperc")
-                                                cmd_DataBase_Sub.Parameters.Add("@taxval", SqlDbType.Int).Value = DataBase_Ro_Sub("taxval")
-                                                cmd_DataBase_Sub.Parameters.Add("@discount", SqlDbType.Int).Value = DataBase_Ro_Sub("discount")
-                                                cmd_DataBase_Sub.Parameters.Add("@New_Sal_price", SqlDbType.Int).Value = DataBase_Ro_Sub("New_Sal_price")
-                                                cmd_DataBase_Sub.Parameters.Add("@P_Tax2_Rate", SqlDbType.Int).Value = DataBase_Ro_Sub("P_Tax2_Rate")
+                                                cmd_DataBase_Sub.Parameters.Add("@Val", SqlDbType.Float).Value = DataBase_Ro_Sub("Val")
+                                                cmd_DataBase_Sub.Parameters.Add("@val1", SqlDbType.Float).Value = DataBase_Ro_Sub("val1")
+                                                cmd_DataBase_Sub.Parameters.Add("@exchange_price", SqlDbType.Float).Value = DataBase_Ro_Sub("exchange_price")
+                                                cmd_DataBase_Sub.Parameters.Add("@expire_date", SqlDbType.DateTime).Value = DataBase_Ro_Sub("expire_date")
+                                                cmd_DataBase_Sub.Parameters.Add("@taxperc", SqlDbType.Float).Value = DataBase_Ro_Sub("taxperc")
+                                                cmd_DataBase_Sub.Parameters.Add("@taxval", SqlDbType.Float).Value = DataBase_Ro_Sub("taxval")
+                                                cmd_DataBase_Sub.Parameters.Add("@discount", SqlDbType.Float).Value = DataBase_Ro_Sub("discount")
+                                                cmd_DataBase_Sub.Parameters.Add("@New_Sal_price", SqlDbType.Float).Value = DataBase_Ro_Sub("New_Sal_price")
+                                                cmd_DataBase_Sub.Parameters.Add("@P_Tax2_Rate", SqlDbType.Float).Value = DataBase_Ro_Sub("P_Tax2_Rate")
                                                 cmd_DataBase_Sub.ExecuteNonQuery()
                                             Next
                                             Dim Res_id As Integer = 0

@@ -411,6 +411,7 @@ Public Class Conction_DB
         Catch ex As Exception
 
         End Try
+        If IsNothing(db_con) Then db_con = con1
         If db_con.State = ConnectionState.Closed Then db_con.Open()
         cmd1 = New SqlCommand(sql, db_con)
         dr1 = cmd1.ExecuteReader

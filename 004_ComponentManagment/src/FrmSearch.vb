@@ -14,6 +14,9 @@ Public Class FrmSearch
     Public Sub New()
         Me.bs = New BindingSource
         InitializeComponent()
+        ' Reading Handle gives the grid its window before any binding, so the columns the caller
+        ' sets up before ShowDialog are not generated again when the form is shown (Mono does that).
+        Dim h As IntPtr = Me.DGV_Serch.Handle
         Me.DGV_Serch.DataSource = bs
     End Sub
 

@@ -10,12 +10,12 @@ Public Class Functions
     Public Shared Function Is_ValueHave(val As Object) As Boolean
         If IsNullValue(val) Then Return False
 
-        If TypeOf val Is String Then
-            Return Not String.IsNullOrWhiteSpace(CStr(val))
-        End If
-
         If IsNumericValue(val) Then
             Return Convert.ToDecimal(val) <> 0D
+        End If
+
+        If TypeOf val Is String Then
+            Return Not String.IsNullOrWhiteSpace(CStr(val))
         End If
 
         If TypeOf val Is System.Collections.IEnumerable AndAlso Not (TypeOf val Is String) Then

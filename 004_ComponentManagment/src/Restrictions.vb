@@ -25,6 +25,7 @@ End Structure
 
 Public Class Restrictions
     Shared cmd As New SqlClient.SqlCommand
+    Private Shared Conction_DB As New Conction_DB
     Public Shared Sub Creat_Restrictions(ByVal Rest As List(Of P_Restrictions), Optional ByRef db_con As SqlClient.SqlConnection = Nothing, Optional ByRef tr As SqlTransaction = Nothing)
         ' Rows are merged before insert, so fewer rows than were passed in may be written. An
         ' empty or Nothing list inserts nothing.
@@ -36,7 +37,8 @@ Public Class Restrictions
                                                      & " VALUES (@inv_no,@doc_no,@date,@Notes,@acc_no,@Coins_no,@Coins_rate,@sub_Acc_no,@Debit_Amount,@Credit_Amount,@Debit_Equl,@Credit_Equl,@Branch_no,@User_no,@CurrentDate,@Refrence,@doc_code,@Cost_id,@is_Neutral,@Is_Inventory)", db_con, tr)
         Else
             cmd = New SqlClient.SqlCommand("INSERT INTO  Restrictions (inv_no,doc_no,date,Notes,acc_no,Coins_no,Coins_rate,sub_Acc_no,Debit_Amount,Credit_Amount,Debit_Equl,Credit_Equl,Branch_no,User_no,CurrentDate,Refrence,doc_code,Cost_id,is_Neutral,Is_Inventory) " _
-                                                     & " VALUES (@inv_no,@doc_no,@date,@Notes,@acc_no,@Coins_no,@Coins_rate,@sub_Acc_no,@Debit_Amount,@Credit_Amount,@Debit_Equl,@Credit_Equl,@Branch_no,@User_no,@CurrentDate,@Refrence,@doc_code,@Cost_id,@is_Neutral,@Is_Inventory)")
+                                                     & " VALUES (@inv_no,@doc_no,@date,@Notes,@acc_no,@Coins_no,@Coins_rate,@sub_Acc_no,@Debit_Amount,@Credit_Amount,@Debit_Equl,@Credit_Equl,@Branch_no,@User_no,@CurrentDate,@Refrence,@doc_code,@Cost_id,@is_Neutral,@Is_Inventory)", Conction_DB.con1)
+            If Conction_DB.con1.State = ConnectionState.Closed Then Conction_DB.con1.Open()
         End If
 
         For Each Res As P_Restrictions In Restrictions

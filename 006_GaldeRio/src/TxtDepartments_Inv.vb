@@ -11,9 +11,9 @@ Public Class TxtDepartments_Inv
     Private _ShowCheckAll As Boolean = True
     Dim _Text As String
 
-    <ComponentModel.Browsable(True), _
-  ComponentModel.Category("Custom"), _
-  ComponentModel.Description(" ")> _
+    <System.ComponentModel.Browsable(True), _
+  System.ComponentModel.Category("Custom"), _
+  System.ComponentModel.Description(" ")> _
     Public Overloads Property Text() As String
         Get
             Return _Text
@@ -24,9 +24,9 @@ Public Class TxtDepartments_Inv
     End Property
 
 
-    <ComponentModel.Browsable(True), _
-    ComponentModel.Category("Custom"), _
-    ComponentModel.Description("Show CheckBox Column For Select All")> _
+    <System.ComponentModel.Browsable(True), _
+    System.ComponentModel.Category("Custom"), _
+    System.ComponentModel.Description("Show CheckBox Column For Select All")> _
     Public Property ShowCheckAll() As Boolean
         Get
             Return _ShowCheckAll
@@ -54,9 +54,9 @@ Public Class TxtDepartments_Inv
 
 
     Public p_customcondition As String = String.Empty
-    <ComponentModel.Browsable(True), _
-      ComponentModel.Category("Custom"), _
-      ComponentModel.Description("Ex: S.active='0' ")> _
+    <System.ComponentModel.Browsable(True), _
+      System.ComponentModel.Category("Custom"), _
+      System.ComponentModel.Description("Ex: S.active='0' ")> _
   Public Property Custom_Conditions() As String
         Get
             Return p_customcondition

@@ -354,7 +354,7 @@ Public Class TxtEmpeloys
         On Error Resume Next
         MyBase.ResetText()
         MyBase.Tag = ""
-        MyBase.Text = String.Empty
+        Text = String.Empty
         TxtSearch.Text = _Text
     End Sub
     Private Sub TxtSearch_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtSearch.KeyDown

@@ -98,7 +98,7 @@ Public Class TxtFiscal_Year
             FrmSer.Cell_Probrty(3, "Is_Closed", "Is_Closed", "GWIs_Closed", False, DataGridViewAutoSizeColumnMode.Fill)
             FrmSer.Cell_Probrty(4, "حالة", "state", "GWstate", True, DataGridViewAutoSizeColumnMode.Fill)
 
-            FrmSer.search = "Fin_no"
+            FrmSer.search = "Convert(Fin_no, 'System.String')"
             FrmSer.ShowDialog()
             Dim val As Object
             val = Convert.ToString(FrmSer.Search_Cood)
@@ -114,6 +114,7 @@ Public Class TxtFiscal_Year
         End If
         p_customcondition = ""
         Me.Cursor = Cursors.Default
+        RaiseEvent AfterBrowsed(Me)
     End Sub
 
 

@@ -82,8 +82,8 @@ Public Class TxtFroms_Project
 
         ' With no rows the dialog is never shown and Tag and the text stay unchanged.
         If frm.DGV_Serch.Rows.Count > 0 Then
-            frm.Cell_Probrty(0, "اسم الشاشة عربي", "From_AName", "GWFrom_AName", True, DataGridViewAutoSizeColumnMode.Fill)
-            frm.Cell_Probrty(1, "اسم الشاشة انجليزي", "From_EName", "GWFrom_EName", True, DataGridViewAutoSizeColumnMode.Fill)
+            frm.Cell_Probrty(1, "اسم الشاشة عربي", "From_AName", "GWFrom_AName", True, DataGridViewAutoSizeColumnMode.Fill)
+            frm.Cell_Probrty(0, "اسم الشاشة انجليزي", "From_EName", "GWFrom_EName", True, DataGridViewAutoSizeColumnMode.Fill)
             frm.Cell_Probrty(2, "From_Name", "From_Name", "GWFrom_Name", False, DataGridViewAutoSizeColumnMode.Fill)
             frm.Cell_Probrty(3, "serch", "serch", "GWserch", False, DataGridViewAutoSizeColumnMode.Fill)
             frm.search = "serch"
@@ -117,7 +117,7 @@ Public Class TxtFroms_Project
     Public Sub SetStudentName()
         Try
             If Not String.IsNullOrWhiteSpace(Convert.ToString(Tag)) Then
-                _Text = Conction_DB.Get_Colum_One_Val("Name", "Forms", " id in(" & Convert.ToString(Tag) & ")", Nothing, Nothing)
+                _Text = New Conction_DB().Get_Colum_One_Val("Name", "Forms", " FormName='" & Convert.ToString(Tag).Replace("'", "''") & "'", Nothing, Nothing)
 
                 TxtSearch.Text = _Text
             End If
@@ -137,9 +137,9 @@ Public Class TxtFroms_Project
 
     End Sub
     ''' <summary>
-    ''' Only forms compiled into the assembly holding this control are found.
+    ''' The running program's forms are listed.
     ''' </summary>
-    Dim myAssembly As Assembly = Assembly.GetExecutingAssembly()
+    Dim myAssembly As Assembly = Assembly.GetEntryAssembly()
 
     Property Tag As Object
         Get

@@ -106,7 +106,6 @@ Public Property Is_Network As Boolean
             If (p_customcondition.ToLower() <> "and") Then
                 str1 &= "  And " & p_customcondition & " "
             End If
-            Where_condition &= " " & p_customcondition.Trim.Substring(0, 3)
         End If
         str1 = str1 & " " & Where_condition
         Search_form.bs.DataSource = Con.Fill_DataTable_1(str1)

@@ -23,7 +23,7 @@ Public Class TxtSendingParty
     ''' <summary>
     ''' Setting Text only stores the value; TxtSearch is not updated.
     ''' </summary>
-    <ComponentModel.Browsable(True), ComponentModel.Category("SendingParty"), ComponentModel.Description(" ")>
+    <System.ComponentModel.Browsable(True), System.ComponentModel.Category("SendingParty"), System.ComponentModel.Description(" ")>
     Public Shadows Property Text() As String
         Get
             Return _Text
@@ -33,7 +33,7 @@ Public Class TxtSendingParty
         End Set
     End Property
 
-    <ComponentModel.Browsable(True), ComponentModel.Category("SendingParty"), ComponentModel.Description("Show CheckBox Column For Select All")>
+    <System.ComponentModel.Browsable(True), System.ComponentModel.Category("SendingParty"), System.ComponentModel.Description("Show CheckBox Column For Select All")>
     Public Property ShowCheckAll() As Boolean
         Get
             Return _ShowCheckAll
@@ -58,7 +58,7 @@ Public Class TxtSendingParty
         End Set
     End Property
 
-    <ComponentModel.Browsable(True), ComponentModel.Category("SendingParty"), ComponentModel.Description("Ex: S.active='0' ")>
+    <System.ComponentModel.Browsable(True), System.ComponentModel.Category("SendingParty"), System.ComponentModel.Description("Ex: S.active='0' ")>
     Public Property SendingParty_Conditions() As String
         Get
             Return p_SendingPartycondition
@@ -68,7 +68,7 @@ Public Class TxtSendingParty
         End Set
     End Property
 
-    <ComponentModel.Browsable(True), ComponentModel.Category("_Allow_F1"), ComponentModel.Description("Preas F1 To Search")>
+    <System.ComponentModel.Browsable(True), System.ComponentModel.Category("_Allow_F1"), System.ComponentModel.Description("Preas F1 To Search")>
     Public Property Allow_F1() As Boolean
         Get
             Return _Allow_F1

@@ -131,7 +131,7 @@ Public Class TxtUActs
 
         MyBase.ResetText()
         MyBase.Tag = ""
-        MyBase.Text = String.Empty
+        Text = String.Empty
         TxtSearch.Text = _Text
 
 

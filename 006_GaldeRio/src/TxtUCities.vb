@@ -123,7 +123,7 @@ Public Property Custom_Conditions() As String
         On Error Resume Next
         MyBase.ResetText()
         MyBase.Tag = ""
-        MyBase.Text = String.Empty
+        Text = String.Empty
         TxtSearch.Text = _Text
     End Sub
 End Class

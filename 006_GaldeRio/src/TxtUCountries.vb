@@ -149,7 +149,7 @@ Public Class TxtUCountries
         On Error Resume Next
         MyBase.ResetText()
         Tag = ""
-        MyBase.Text = String.Empty
+        Text = String.Empty
         TxtSearch.Text = _Text
     End Sub
     Private Sub TxtSearch_KeyDown(sender As Object, e As KeyEventArgs) Handles TxtSearch.KeyDown

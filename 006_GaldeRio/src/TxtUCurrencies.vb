@@ -169,7 +169,7 @@ Public Class TxtUCurrencies
         MyBase.ResetText()
         ' MyBase.Tag skips the name lookup in the Tag setter.
         MyBase.Tag = ""
-        MyBase.Text = String.Empty
+        Text = String.Empty
         TxtSearch.Text = _Text
     End Sub
 

@@ -159,7 +159,7 @@ Description(" ")>
         On Error Resume Next
         MyBase.ResetText()
         MyBase.Tag = ""
-        MyBase.Text = String.Empty
+        Text = String.Empty
         TxtSearch.Text = _Text
     End Sub
 

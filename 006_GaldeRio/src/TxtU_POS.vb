@@ -133,7 +133,7 @@ Public Class TxtU_POS
         Try
             Dim conc As New Conction_DB
             If Not String.IsNullOrWhiteSpace(Convert.ToString(Tag)) Then
-                _Text = conc.Get_Colum_One_Val("Ops_Name", "Ops_Code", " id in(" & Convert.ToString(Tag) & ")", Nothing, Nothing)
+                _Text = conc.Get_Colum_One_Val("Ops_Name", "Ops_Code", " Ops_Id in(" & Convert.ToString(Tag) & ")", Nothing, Nothing)
                 TxtSearch.Text = _Text
             End If
         Catch ex As Exception

@@ -142,7 +142,7 @@ Public Class TxtUgroups
         On Error Resume Next
         MyBase.ResetText()
         MyBase.Tag = ""
-        MyBase.Text = String.Empty
+        Text = String.Empty
         Me.TxtSearch.Text = Me._Text
     End Sub
 

@@ -91,7 +91,6 @@ Public Class TxtVat_Types
             If p_customcondition.ToLower <> "and" Then
                 Custom_Command &= "  And " & p_customcondition & " "
             End If
-            Condition &= " " & p_customcondition.Trim.Substring(0, 3)
         End If
         Custom_Command &= " " & Condition
         Serch_Frm.bs.DataSource = ConnectionFactoryDB.Fill_DataTable_1(Custom_Command)

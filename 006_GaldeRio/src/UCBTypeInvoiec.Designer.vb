@@ -64,7 +64,7 @@ Partial Class UCBTypeInvoiec
         Me.PerformLayout()
 
     End Sub
-    Friend WithEvents CBType_Inv As System.Windows.Forms.ComboBox
-    Friend WithEvents Chk_Type_Inv As System.Windows.Forms.CheckBox
+    Public WithEvents CBType_Inv As System.Windows.Forms.ComboBox
+    Public WithEvents Chk_Type_Inv As System.Windows.Forms.CheckBox
 
 End Class

@@ -1,0 +1,309 @@
+// Stands in for Microsoft SQL Server: the databases (one SQLite file each), T-SQL rewritten for
+// SQLite, and the SQL Server functions that the rewritten SQL calls.
+using System.Globalization;
+using System.Text;
+using System.Text.RegularExpressions;
+using Microsoft.Data.Sqlite;
+using Microsoft.SqlServer.TransactSql.ScriptDom;
+
+namespace SqlServer
+{
+    /// <summary>A T-SQL error with SQL Server's number.</summary>
+    public class SqlError : Exception
+    {
+        public int Number; public byte Class;
+        public SqlError(int number, string msg, byte cls = 16) : base(msg) { Number = number; Class = cls; }
+    }
+
+    public static class Engine
+    {
+        public static readonly CultureInfo Inv = CultureInfo.InvariantCulture;
+        public const string DateFormat = "yyyy-MM-dd HH:mm:ss.fff";
+
+        static string FileOf(string db) => Path.Combine(Program.DataDir, db + ".db");
+
+        /// <summary>The database's name as created, or null; names compare case-insensitively.</summary>
+        public static string Find(string db)
+        {
+            if (db.Equals("master", StringComparison.OrdinalIgnoreCase)) return "master";
+            return Databases().FirstOrDefault(n => n.Equals(db, StringComparison.OrdinalIgnoreCase));
+        }
+
+        public static List<string> Databases() =>
+            Directory.GetFiles(Program.DataDir, "*.db").Select(f => Path.GetFileNameWithoutExtension(f)).ToList();
+
+        public static SqliteConnection Open(string db)
+        {
+            var con = new SqliteConnection(new SqliteConnectionStringBuilder { DataSource = FileOf(db), Pooling = false, DefaultTimeout = 10 }.ToString());
+            con.Open();
+            Exec(con, "PRAGMA journal_mode=WAL; CREATE TABLE IF NOT EXISTS __procs(name TEXT PRIMARY KEY COLLATE NOCASE, def TEXT);" +
+                "ATTACH ':memory:' AS sys; CREATE TABLE sys.databases(name TEXT COLLATE NOCASE, database_id INT);" +
+                "CREATE TABLE sys.objects(name TEXT COLLATE NOCASE, object_id INT, type TEXT);" +
+                "CREATE VIEW sys.tables AS SELECT name, object_id FROM objects WHERE type='U';" +
+                "CREATE VIEW sys.views AS SELECT name, object_id FROM objects WHERE type='V';" +
+                "CREATE VIEW sys.procedures AS SELECT name, object_id FROM objects WHERE type='P';");
+            Functions(con);
+            return con;
+        }
+
+        public static void Exec(SqliteConnection con, string sql)
+        {
+            using var cmd = con.CreateCommand();
+            cmd.CommandText = sql;
+            cmd.ExecuteNonQuery();
+        }
+
+        /// <summary>Fills the sys catalog tables before a statement that reads them.</summary>
+        public static void RefreshSys(SqliteConnection con)
+        {
+            var sb = new StringBuilder("DELETE FROM sys.databases; DELETE FROM sys.objects;");
+            int id = 1;
+            foreach (var n in new[] { "master", "tempdb", "model", "msdb" }.Concat(Databases().Where(d => d != "master")))
+                sb.Append("INSERT INTO sys.databases VALUES('" + n.Replace("'", "''") + "'," + id++ + ");");
+            sb.Append("INSERT INTO sys.objects SELECT name, rowid, CASE type WHEN 'table' THEN 'U' ELSE 'V' END FROM main.sqlite_master " +
+                "WHERE type IN ('table','view') AND name NOT LIKE 'sqlite%' AND name <> '__procs';" +
+                "INSERT INTO sys.objects SELECT name, 100000 + rowid, 'P' FROM main.__procs;");
+            Exec(con, sb.ToString());
+        }
+
+        static object N(object o) => o is DBNull ? null : o;
+
+        public static bool IsDate(string s) => Regex.IsMatch(s, @"^\d{4}-\d\d-\d\d( \d\d:\d\d(:\d\d(\.\d+)?)?)?$");
+
+        public static DateTime? ToDate(object v)
+        {
+            if (v is string s && DateTime.TryParse(s, Inv, DateTimeStyles.AllowWhiteSpaces, out var d)) return d;
+            if (v is long || v is double) return new DateTime(1900, 1, 1).AddDays(System.Convert.ToDouble(v));
+            return null;
+        }
+
+        static bool IsNumber(object v, out double d)
+        {
+            d = 0;
+            if (v is long l) { d = l; return true; }
+            if (v is double x) { d = x; return true; }
+            return v is string s && double.TryParse(s.Trim(), NumberStyles.Float, Inv, out d);
+        }
+
+        /// <summary>T-SQL's + : strings concatenate, numbers add.</summary>
+        static object Add(object a, object b)
+        {
+            a = N(a); b = N(b);
+            if (a == null || b == null) return null;
+            if (a is string sa && b is string sb) return sa + sb;
+            if (a is string && IsDate((string)a) && IsNumber(b, out var days)) return ToDate(a).Value.AddDays(days).ToString(DateFormat, Inv);
+            if (IsNumber(a, out var x) && IsNumber(b, out var y))
+            {
+                if (a is long la && b is long lb) return la + lb;
+                if (a is string || b is string) return (x + y) % 1 == 0 ? (object)(long)(x + y) : x + y;
+                return x + y;
+            }
+            return Str(a) + Str(b);
+        }
+
+        static string Str(object v) => v switch
+        {
+            null => null,
+            double d => d.ToString("0.############", Inv),
+            byte[] b => "0x" + System.Convert.ToHexString(b),
+            _ => System.Convert.ToString(v, Inv),
+        };
+
+        static string Style0(DateTime d) =>
+            d.ToString("MMM", Inv) + d.Day.ToString().PadLeft(3) + " " + d.Year + " " + (d.Hour % 12 == 0 ? 12 : d.Hour % 12).ToString().PadLeft(2) +
+            ":" + d.ToString("mm", Inv) + (d.Hour < 12 ? "AM" : "PM");
+
+        /// <summary>CONVERT(type, value[, style]) and CAST(value AS type).</summary>
+        static object Convert(string type, object v, object style)
+        {
+            v = N(v);
+            if (v == null) return null;
+            var m = Regex.Match(type.ToLowerInvariant(), @"^(\w+)\s*(?:\(\s*(\w+)\s*(?:,\s*(\d+))?\))?");
+            string t = m.Groups[1].Value, len = m.Groups[2].Value;
+            int st = style == null || style is DBNull ? 0 : System.Convert.ToInt32(style);
+            switch (t)
+            {
+                case "char": case "varchar": case "nchar": case "nvarchar": case "text": case "ntext": case "sysname":
+                    string s;
+                    if (v is string vs && IsDate(vs) && ToDate(vs) is DateTime d)
+                        s = st switch
+                        {
+                            101 => d.ToString("MM/dd/yyyy", Inv), 103 => d.ToString("dd/MM/yyyy", Inv), 111 => d.ToString("yyyy/MM/dd", Inv),
+                            112 => d.ToString("yyyyMMdd", Inv), 23 => d.ToString("yyyy-MM-dd", Inv), 108 => d.ToString("HH:mm:ss", Inv),
+                            120 => d.ToString("yyyy-MM-dd HH:mm:ss", Inv), 121 => d.ToString(DateFormat, Inv), _ => Style0(d),
+                        };
+                    else s = Str(v);
+                    int n = len == "" ? 30 : len == "max" ? int.MaxValue : int.Parse(len);
+                    return s.Length > n ? s.Substring(0, n) : s;
+                case "int": case "bigint": case "smallint": case "tinyint":
+                    if (v is string si && si.Trim().Length == 0) return 0L;
+                    if (!IsNumber(v, out var i)) throw new SqlError(245, "Conversion failed when converting the value '" + v + "' to data type " + t + ".");
+                    return (long)Math.Truncate(i);
+                case "bit":
+                    if (v is string sb2 && bool.TryParse(sb2, out var bv)) return bv ? 1L : 0L;
+                    return IsNumber(v, out var b) ? (b != 0 ? 1L : 0L) : throw new SqlError(245, "Conversion failed when converting the value '" + v + "' to data type bit.");
+                case "decimal": case "numeric": case "money": case "smallmoney": case "float": case "real":
+                    if (!IsNumber(v, out var f)) throw new SqlError(8114, "Error converting data type " + v.GetType().Name + " to " + t + ".");
+                    int scale = t == "decimal" || t == "numeric" ? (m.Groups[3].Success ? int.Parse(m.Groups[3].Value) : 0) : t.EndsWith("money") ? 4 : -1;
+                    return scale >= 0 ? Math.Round(f, scale, MidpointRounding.AwayFromZero) : f;
+                case "date":
+                    return ToDate(v)?.Date.ToString(DateFormat, Inv);
+                case "datetime": case "smalldatetime": case "datetime2":
+                    return ToDate(v)?.ToString(DateFormat, Inv) ?? throw new SqlError(241, "Conversion failed when converting date and/or time from character string.");
+                default: return v;
+            }
+        }
+
+        static DateTime D(object v) => ToDate(N(v)) ?? throw new SqlError(241, "Conversion failed when converting date and/or time from character string.");
+
+        static string Part(object p) => (p?.ToString() ?? "").ToLowerInvariant() switch
+        {
+            "yy" or "yyyy" or "year" => "y", "mm" or "m" or "month" => "m", "dd" or "d" or "day" or "dy" or "y" or "dayofyear" => "d",
+            "hh" or "hour" => "h", "mi" or "n" or "minute" => "n", "ss" or "s" or "second" => "s", "wk" or "ww" or "week" => "w", var x => x,
+        };
+
+        static void Functions(SqliteConnection con)
+        {
+            con.CreateFunction("getdate", () => DateTime.Now.ToString(DateFormat, Inv));
+            con.CreateFunction("newid", () => Guid.NewGuid().ToString().ToUpperInvariant());
+            con.CreateFunction<object, object, object>("tsql_add", Add, true);
+            con.CreateFunction<string, object, object>("tsql_convert", (t, v) => Convert(t, v, null), true);
+            con.CreateFunction<string, object, object, object>("tsql_convert", Convert, true);
+            con.CreateFunction<object, object>("len", v => N(v) == null ? null : Str(v).TrimEnd(' ').Length, true);
+            con.CreateFunction<object, object>("year", v => N(v) == null ? null : D(v).Year, true);
+            con.CreateFunction<object, object>("month", v => N(v) == null ? null : D(v).Month, true);
+            con.CreateFunction<object, object>("day", v => N(v) == null ? null : D(v).Day, true);
+            con.CreateFunction<object, object, object, object>("dateadd", (p, n, v) =>
+            {
+                if (N(v) == null || N(n) == null) return null;
+                var d = D(v); var k = System.Convert.ToDouble(n, Inv);
+                return (Part(p) switch
+                {
+                    "y" => d.AddYears((int)k), "m" => d.AddMonths((int)k), "h" => d.AddHours(k), "n" => d.AddMinutes(k), "s" => d.AddSeconds(k), "w" => d.AddDays(7 * k), _ => d.AddDays(k),
+                }).ToString(DateFormat, Inv);
+            }, true);
+            con.CreateFunction<object, object, object, object>("datediff", (p, a, b) =>
+            {
+                if (N(a) == null || N(b) == null) return null;
+                DateTime x = D(a), y = D(b);
+                return Part(p) switch
+                {
+                    "y" => y.Year - x.Year, "m" => (y.Year - x.Year) * 12 + y.Month - x.Month, "h" => (long)(y - x).TotalHours,
+                    "n" => (long)(y - x).TotalMinutes, "s" => (long)(y - x).TotalSeconds, _ => (long)(y.Date - x.Date).TotalDays,
+                };
+            }, true);
+            con.CreateFunction<object, object, object>("datepart", (p, v) =>
+            {
+                if (N(v) == null) return null;
+                var d = D(v);
+                return Part(p) switch { "y" => d.Year, "m" => d.Month, "h" => d.Hour, "n" => d.Minute, "s" => d.Second, "dw" or "weekday" => (int)d.DayOfWeek + 1, _ => d.Day };
+            }, true);
+        }
+    }
+
+    /// <summary>Rewrites one T-SQL fragment into SQLite's dialect by replacing parts of its text.</summary>
+    public class Rewriter : TSqlFragmentVisitor
+    {
+        readonly string script; readonly TSqlFragment skipTop;
+        readonly List<(int s, int e, string x)> edits = new();
+
+        Rewriter(string script, TSqlFragment skipTop) { this.script = script; this.skipTop = skipTop; }
+
+        public static int End(TSqlFragment f) => f.StartOffset + f.FragmentLength;
+        public static string Text(TSqlFragment f, string script) => script.Substring(f.StartOffset, f.FragmentLength);
+        public static string Quote(string name) => "\"" + name.Replace("\"", "\"\"") + "\"";
+
+        public static string Rw(TSqlFragment f, string script, TSqlFragment skipTop = null)
+        {
+            var r = new Rewriter(script, skipTop);
+            if (skipTop is QuerySpecification q) r.Rep(q.TopRowFilter.StartOffset, End(q.TopRowFilter), "");
+            f.Accept(r);
+            var sb = new StringBuilder();
+            int at = f.StartOffset;
+            foreach (var e in r.edits.OrderBy(e => e.s).ThenByDescending(e => e.e))
+            {
+                if (e.s < at) continue;
+                sb.Append(script, at, e.s - at).Append(e.x);
+                at = e.e;
+            }
+            return sb.Append(script, at, End(f) - at).ToString();
+        }
+
+        string Rw(TSqlFragment f) => Rw(f, script);
+        void Rep(int s, int e, string x) => edits.Add((s, e, x.Length > 0 ? " " + x + " " : x));
+        void Rep(TSqlFragment f, string x) => Rep(f.StartOffset, End(f), x);
+
+        public override void Visit(Identifier n)
+        {
+            if (n.QuoteType != QuoteType.NotQuoted || n.Value.StartsWith("#")) Rep(n, Quote(n.Value));
+        }
+
+        public override void Visit(StringLiteral n)
+        {
+            if (n.IsNational) Rep(n.StartOffset, n.StartOffset + 1, "");
+        }
+
+        public override void Visit(SchemaObjectName n)
+        {
+            var schema = n.SchemaIdentifier?.Value?.ToLowerInvariant();
+            if (n.BaseIdentifier != null && (n.DatabaseIdentifier != null || schema != null) && schema != "sys")
+                Rep(n.StartOffset, n.BaseIdentifier.StartOffset, "");
+        }
+
+        public override void Visit(BooleanComparisonExpression n)
+        {
+            foreach (var side in new[] { n.FirstExpression, n.SecondExpression })
+                if (side is StringLiteral l && (l.Value.Equals("true", StringComparison.OrdinalIgnoreCase) || l.Value.Equals("false", StringComparison.OrdinalIgnoreCase)))
+                    Rep(l, l.Value.Equals("true", StringComparison.OrdinalIgnoreCase) ? "1" : "0");
+        }
+
+        public override void Visit(BinaryExpression n)
+        {
+            if (n.BinaryExpressionType == BinaryExpressionType.Add)
+                Rep(n, "tsql_add(" + Rw(n.FirstExpression) + ", " + Rw(n.SecondExpression) + ")");
+        }
+
+        public override void Visit(ConvertCall n) =>
+            Rep(n, "tsql_convert('" + Text(n.DataType, script) + "', " + Rw(n.Parameter) + (n.Style != null ? ", " + Rw(n.Style) : "") + ")");
+        public override void Visit(TryConvertCall n) =>
+            Rep(n, "tsql_convert('" + Text(n.DataType, script) + "', " + Rw(n.Parameter) + (n.Style != null ? ", " + Rw(n.Style) : "") + ")");
+        public override void Visit(CastCall n) => Rep(n, "tsql_convert('" + Text(n.DataType, script) + "', " + Rw(n.Parameter) + ")");
+        public override void Visit(TryCastCall n) => Rep(n, "tsql_convert('" + Text(n.DataType, script) + "', " + Rw(n.Parameter) + ")");
+
+        public override void Visit(FunctionCall n)
+        {
+            var name = n.FunctionName.Value.ToUpperInvariant();
+            string to = name switch { "ISNULL" => "ifnull", "SCOPE_IDENTITY" => "last_insert_rowid", "SYSDATETIME" => "getdate", "GETUTCDATE" => "getdate", _ => null };
+            if (to != null) Rep(n.FunctionName, to);
+            if ((name == "DATEADD" || name == "DATEDIFF" || name == "DATEPART") && n.Parameters.Count > 0)
+                Rep(n.Parameters[0], "'" + Text(n.Parameters[0], script) + "'");
+        }
+
+        public override void Visit(ParameterlessCall n)
+        {
+            if (n.ParameterlessCallType == ParameterlessCallType.CurrentTimestamp) Rep(n, "getdate()");
+        }
+
+        public override void Visit(GlobalVariableExpression n)
+        {
+            var name = n.Name.ToUpperInvariant();
+            if (name == "@@IDENTITY") Rep(n, "last_insert_rowid()");
+            else if (name == "@@ROWCOUNT") Rep(n, "changes()");
+        }
+
+        public override void Visit(QuerySpecification n)
+        {
+            if (n.TopRowFilter != null && n != skipTop)
+                Rep(n, Rw(n, script, n) + " LIMIT " + Rw(n.TopRowFilter.Expression));
+        }
+
+        public override void Visit(DeleteSpecification n)
+        {
+            var toks = n.ScriptTokenStream;
+            int i = n.FirstTokenIndex + 1;
+            while (i <= n.LastTokenIndex && (toks[i].TokenType == TSqlTokenType.WhiteSpace || toks[i].TokenType.ToString().Contains("Comment"))) i++;
+            if (toks[i].TokenType != TSqlTokenType.From)
+                Rep(toks[n.FirstTokenIndex].Offset, toks[n.FirstTokenIndex].Offset + 6, "DELETE FROM");
+        }
+    }
+}
