@@ -1161,11 +1161,10 @@ Public Class Cls_Invo_Xml_H
             xmlSubmission = New XmlDocument()
             xmlSubmission.Load(pathInvoice)
             xmlSubmissionNodes = xmlSubmission?.ChildNodes
-            ' Only the direct children of the document's first node are searched. That node must
-            ' be the Invoice element for its own cbc:UUID to be found, otherwise invoiceUuid stays
-            ' empty. The cbc:UUID inside AdditionalDocumentReference is nested one level deeper
+            ' Only the direct children of the Invoice element are searched, so its own cbc:UUID is
+            ' found. The cbc:UUID inside AdditionalDocumentReference is nested one level deeper
             ' and is never matched.
-            Dim currentPropNodes As XmlNodeList = xmlSubmissionNodes(0).ChildNodes
+            Dim currentPropNodes As XmlNodeList = xmlSubmission.DocumentElement.ChildNodes
             For i As Integer = 0 To currentPropNodes.Count - 1
                 If currentPropNodes(i).Name = "cbc:UUID" Then
                     invoiceUuid = currentPropNodes(i).InnerText

@@ -298,6 +298,182 @@ Partial Public Class Form1
     End Sub
 #End Region
 
+#Region "Onboarding"
+    ''' <summary>
+    ''' The working folder of a column of OpenSSL steps on tab "1 - Compliance CSID": "32" for the
+    ''' left column (under Label34), "64" for the right one (under Label33), where Csr_Config writes.
+    ''' </summary>
+    Private Function Column(sender As Object) As String
+        Return If({Button15, Button14, Button13, Button12, taxpayer, Button20, Button18}.Contains(sender), "32", "64")
+    End Function
+
+    ''' <summary>
+    ''' Runs openssl with args in folder (created when missing) and shows the command, its output
+    ''' and errors in TextBox1. Returns True when openssl succeeds.
+    ''' </summary>
+    Private Function Run_OpenSsl(folder As String, args As String) As Boolean
+        Try
+            Directory.CreateDirectory(folder)
+            Dim psi As New ProcessStartInfo("openssl", args) With {.WorkingDirectory = Path.GetFullPath(folder), .UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True}
+            Using p As Process = Process.Start(psi)
+                Dim output As String = p.StandardOutput.ReadToEnd & p.StandardError.ReadToEnd
+                p.WaitForExit()
+                TextBox1.Text = folder & "> openssl " & args & vbCrLf & output
+                Return p.ExitCode = 0
+            End Using
+        Catch ex As Exception
+            TextBox1.Text = "Error !!  66666= " & ex.Message
+            Return False
+        End Try
+    End Function
+
+    Private Sub Button11_Click(sender As Object, e As EventArgs) Handles Button11.Click, Button15.Click
+        Run_OpenSsl(Column(sender), "ecparam -name secp256k1 -genkey -noout -out privatekey.pem")
+    End Sub
+
+    Private Sub Button9_Click(sender As Object, e As EventArgs) Handles Button9.Click, Button14.Click
+        Run_OpenSsl(Column(sender), "ec -in privatekey.pem -pubout -conv_form compressed -out publickey.pem")
+    End Sub
+
+    Private Sub Button8_Click(sender As Object, e As EventArgs) Handles Button8.Click, Button13.Click
+        Run_OpenSsl(Column(sender), "base64 -d -in publickey.pem -out publickey.bin")
+    End Sub
+
+    ''' <summary>
+    ''' Writes the request settings (64\csr_config.txt) for the QR tab's tax number and seller and
+    ''' the current environment, then makes taxpayer.csr from privatekey.pem.
+    ''' </summary>
+    Private Sub Button7_Click(sender As Object, e As EventArgs) Handles Button7.Click, Button12.Click
+        Try
+            Directory.CreateDirectory("64")
+            Dim config As New Csr_Config With {.TaxNo = TaxNumber1.Text.Trim, .Comp_Name = Seller1.Text.Trim, .Owner_Name = Seller1.Text.Trim}
+            config.WriteFile(Type_Con())
+        Catch ex As Exception
+            TextBox1.Text = "Error !!  66666= " & ex.Message
+            Return
+        End Try
+        Run_OpenSsl(Column(sender), "req -new -sha256 -utf8 -key privatekey.pem -extensions v3_req -config """ & Path.GetFullPath("64/csr_config.txt") & """ -out taxpayer.csr")
+    End Sub
+
+    ''' <summary>
+    ''' The CSR in Base64 (of its PEM text), saved as taxpayerCSRbase64Encoded.txt and put into cst2
+    ''' for the Compliance CSID request.
+    ''' </summary>
+    Private Sub Button10_Click(sender As Object, e As EventArgs) Handles Button10.Click, taxpayer.Click
+        If Run_OpenSsl(Column(sender), "base64 -A -in taxpayer.csr -out taxpayerCSRbase64Encoded.txt") Then
+            cst2.Text = File.ReadAllText(Path.Combine(Column(sender), "taxpayerCSRbase64Encoded.txt")).Trim
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' cert.pem from the binarySecurityToken of the last CSID reply in TextBox1 (the token is the
+    ''' Base64 of the certificate's Base64 text); openssl then shows the certificate.
+    ''' </summary>
+    Private Sub Button19_Click(sender As Object, e As EventArgs) Handles Button19.Click, Button20.Click
+        Try
+            Dim certificate As String = DecodeBase64(JObject.Parse(TextBox1.Text).Value(Of String)("binarySecurityToken"))
+            Directory.CreateDirectory(Column(sender))
+            File.WriteAllText(Path.Combine(Column(sender), "cert.pem"), "-----BEGIN CERTIFICATE-----" & vbLf & System.Text.RegularExpressions.Regex.Replace(certificate, ".{1,64}", "$0" & vbLf) & "-----END CERTIFICATE-----" & vbLf)
+        Catch ex As Exception
+            TextBox1.Text = "Error !!  66666= " & ex.Message
+            Return
+        End Try
+        Run_OpenSsl(Column(sender), "x509 -in cert.pem -noout -subject -issuer -dates")
+    End Sub
+
+    ''' <summary>
+    ''' csr to crt: a certificate for the CSR signed with its own private key (taxpayer.crt).
+    ''' </summary>
+    Private Sub Button17_Click(sender As Object, e As EventArgs) Handles Button17.Click, Button18.Click
+        Run_OpenSsl(Column(sender), "x509 -req -days 365 -in taxpayer.csr -signkey privatekey.pem -out taxpayer.crt")
+    End Sub
+
+    Private Sub Label33_Click(sender As Object, e As EventArgs) Handles Label33.Click, Label34.Click
+        TextBox1.Text = "System OS = " & If(Environment.Is64BitOperatingSystem, "64", "32")
+    End Sub
+
+    Private Sub Button16_Click(sender As Object, e As EventArgs) Handles Button16.Click
+        Application.Restart()
+    End Sub
+
+    ''' <summary>
+    ''' Sends a JSON request to the gateway with the Basic credentials (the prefix is added when the
+    ''' box holds the bare token) and the headers given as name, value pairs (empty values are left
+    ''' out). The reply goes to TextBox1, also an error reply.
+    ''' </summary>
+    Private Sub Send_Gateway(method As String, url As String, credentials As String, body As JObject, ParamArray headers() As String)
+        TextBox1.Text = ""
+        Try
+            System.Net.ServicePointManager.SecurityProtocol = System.Net.SecurityProtocolType.Tls12
+            Dim httpRequest As HttpWebRequest = CType(HttpWebRequest.Create(url), HttpWebRequest)
+            httpRequest.Method = method
+            httpRequest.ContentType = "application/json"
+            httpRequest.Accept = "application/json"
+            httpRequest.Headers.Add("Authorization", If(credentials.Trim.StartsWith("Basic "), credentials.Trim, "Basic " & credentials.Trim))
+            For i As Integer = 0 To headers.Length - 2 Step 2
+                If headers(i + 1) <> "" Then httpRequest.Headers.Add(headers(i), headers(i + 1))
+            Next
+            Dim byteReq As Byte() = Encoding.UTF8.GetBytes(body.ToString(Newtonsoft.Json.Formatting.None))
+            Using requestStream As Stream = httpRequest.GetRequestStream
+                requestStream.Write(byteReq, 0, byteReq.Length)
+            End Using
+            Dim httpResponse As WebResponse
+            Try
+                httpResponse = httpRequest.GetResponse()
+            Catch ex As WebException When ex.Response IsNot Nothing
+                httpResponse = ex.Response
+            End Try
+            Using SR As New StreamReader(httpResponse.GetResponseStream())
+                TextBox1.Text = SR.ReadToEnd
+            End Using
+        Catch ex As Exception
+            TextBox1.Text = "Error !!  66666= " & ex.Message
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Compliance Invoice: checks the invoice in invoiceHash2, uuid2 and invoice2 with the
+    ''' compliance credentials in Authorization_COM.
+    ''' </summary>
+    Private Sub Button4_Click(sender As Object, e As EventArgs) Handles Button4.Click
+        Send_Gateway("POST", New Cls_URL().Type_compliance_invoice(Type_Con()), Authorization_COM.Text,
+            New JObject From {{"invoiceHash", invoiceHash2.Text.Trim}, {"uuid", uuid2.Text.Trim}, {"invoice", invoice2.Text.Trim}},
+            "accept-language", en2.Text.Trim, "Accept-Version", If(CheckV3Option.Checked, TextV3Input.Text.Trim, ""))
+    End Sub
+
+    Private Sub Buuid_Click(sender As Object, e As EventArgs) Handles Buuid.Click
+        uuid2.Text = Guid.NewGuid().ToString()
+    End Sub
+
+    Private Sub BuuuidDF_Click(sender As Object, e As EventArgs) Handles BuuuidDF.Click
+        uuid2.Text = "16e78469-64af-406d-9cfd-895e724198f0"
+    End Sub
+
+    Private Sub GuidADD_Click(sender As Object, e As EventArgs) Handles GuidADD.Click
+        uuid.Text = Guid.NewGuid().ToString()
+    End Sub
+
+    ''' <summary>
+    ''' Production CSID: asks for the production credentials of compliance_request_id with the
+    ''' compliance credentials in Authorization_CRYPT.
+    ''' </summary>
+    Private Sub Button2_Click(sender As Object, e As EventArgs) Handles Button2.Click
+        Send_Gateway("POST", New Cls_URL().Type_Conection_csids(Type_Con()), Authorization_CRYPT.Text,
+            New JObject From {{"compliance_request_id", compliance_request_id.Text.Trim}},
+            "Accept-Version", If(CheckV2Flag.Checked, VersionTextV2.Text.Trim, ""))
+    End Sub
+
+    ''' <summary>
+    ''' Production CSID (Renewal): new production credentials for the CSR in csr, with the OTP and
+    ''' the current production credentials in currentPCSID.
+    ''' </summary>
+    Private Sub Button3_Click(sender As Object, e As EventArgs) Handles Button3.Click
+        Send_Gateway("PATCH", New Cls_URL().Type_Conection_csids(Type_Con()), currentPCSID.Text,
+            New JObject From {{"csr", csr.Text.Trim}},
+            "OTP", OTP.Text.Trim, "accept-language", "en", "Accept-Version", TextV2Input.Text.Trim)
+    End Sub
+#End Region
+
 #Region "Report pdf"
 
 #End Region

@@ -297,4 +297,28 @@ Partial Public Class invoiceXML
         End If
     End Sub
 
+    ''' <summary>
+    ''' Step 3: submits the signed file in Patchuser through Cls_Invo_Xml_H.Reporting_API_V2 with the
+    ''' production credentials in the main window's Authorization box (without "Basic ", which
+    ''' Reporting_API_V2 adds): clearance for a standard invoice, reporting for a simplified one.
+    ''' Whether the gateway accepted the invoice goes to TextBox1.
+    ''' </summary>
+    Private Sub Submit_Invoice(reporting As Boolean, title As String)
+        Try
+            Dim token As String = Form1.Authorization.Text.Trim
+            If token.StartsWith("Basic ") Then token = token.Substring(6).Trim
+            TextBox1.Text = title.Trim & " = " & New Cls_Invo_Xml_H().Reporting_API_V2(Patchuser.Text.Trim, reporting, token, "V2")
+        Catch ex As Exception
+            TextBox1.Text = "Error !!  66666= " & ex.Message
+        End Try
+    End Sub
+
+    Private Sub Buttcle_Click(sender As Object, e As EventArgs) Handles Buttcle.Click
+        Submit_Invoice(False, Buttcle.Text)
+    End Sub
+
+    Private Sub ReportButton_Click(sender As Object, e As EventArgs) Handles ReportButton.Click
+        Submit_Invoice(True, ReportButton.Text)
+    End Sub
+
 End Class

@@ -69,9 +69,6 @@ Public Class FrmSearch
                 ' The returned code is always the first column of the current row, whether or not
                 ' that column is visible.
                 _Search_Cood = Convert.ToString(DGV_Serch.CurrentRow.Cells(0).Value)
-                ' Clearing a non-empty text fires TextChanged, which drops the filter before the
-                ' dialog closes.
-                Txt_search.Text = String.Empty
                 Me.DialogResult = Windows.Forms.DialogResult.OK
             End If
         Catch ex As Exception

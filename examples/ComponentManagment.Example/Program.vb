@@ -1,10 +1,11 @@
 ''' <summary>
 ''' What a host program does with Component_Managment at start: the licence check (the activation
-''' form when it fails), then a search dialog over rows read through Conction_DB from the database
-''' that LocalSqlPath.xml (in the current directory) names.
+''' form when it fails), the user's login (arguments: user name and password), then a search dialog
+''' over rows read through Conction_DB from the database that LocalSqlPath.xml (in the current
+''' directory) names. Its user and units go into the database when the tables are empty.
 ''' </summary>
 Module Program
-    Sub Main()
+    Sub Main(ByVal args() As String)
         Application.EnableVisualStyles()
         If Not Cls_Active.App_Is_Activation("FinestPRO") Then
             Using f As New Actvations
@@ -15,6 +16,14 @@ Module Program
         Dim db As New Conction_DB
         Dim rows As DataTable
         Try
+            If db.Get_Colum_Count("id", "Users") = 0 Then db.OprationDB("insert into Users(id,emp,username,pwd) values(1,1,'admin','admin')")
+            If db.Get_Colum_Count("id", "units") = 0 Then db.OprationDB("insert into units(id,name) values(1,N'حبة'),(2,N'كرتون')")
+            Dim emp As String = New Login_User().log(If(args.Length > 0, args(0), "admin"), If(args.Length > 1, args(1), "admin"))
+            If emp = "" Then
+                MessageBox.Show("اسم المستخدم أو كلمة المرور غير صحيحة")
+                Return
+            End If
+            MainClass.EmpNo = CInt(emp)
             rows = db.Fill_DataTable_1("select id, name, (convert(nvarchar, id) + name) serch from units")
         Catch ex As Exception
             MessageBox.Show(ex.Message)

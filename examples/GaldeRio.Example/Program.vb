@@ -2,8 +2,8 @@ Imports System.Data.SqlClient
 
 ''' <summary>
 ''' A form hosting each GaldeRio control against the database LocalSqlPath.xml (in the current
-''' directory) names. The database is made through 002's UpdateDB when missing, and each empty
-''' table the pickers read gets one row.
+''' directory) names. The database is made through 002's UpdateDB when missing, and each table the
+''' pickers read gets a row with key 1 when it lacks one; each picker's Tag is then 1.
 ''' </summary>
 Module Program
     Sub Main()
@@ -57,11 +57,11 @@ Module Program
         flow.Controls.Add(ctl)
     End Sub
 
-    ''' <summary>Puts one row into table when it has none.</summary>
+    ''' <summary>Puts the row into table unless a row with its key (the first column) is there.</summary>
     Private Sub Seed(table As String, columns As String, ParamArray values() As Object)
         Dim db As New Conction_DB
-        If db.Fill_DataTable_1("select * from " & table).Rows.Count > 0 Then Return
-        Using cmd As New SqlCommand("insert into " & table & " (" & columns & ") values (" & String.Join(",", values.Select(Function(v, i) "@p" & i)) & ")", db.con)
+        Dim key = columns.Split(","c)(0)
+        Using cmd As New SqlCommand("if not exists (select * from " & table & " where " & key & "=@p0) insert into " & table & " (" & columns & ") values (" & String.Join(",", values.Select(Function(v, i) "@p" & i)) & ")", db.con)
             For i = 0 To values.Length - 1
                 cmd.Parameters.AddWithValue("@p" & i, values(i))
             Next

@@ -6,7 +6,6 @@ using System.Security.Cryptography;
 using System.Security.Cryptography.X509Certificates;
 using System.Text;
 using System.Text.Json;
-using System.Xml;
 
 namespace Gateways
 {
@@ -26,7 +25,7 @@ namespace Gateways
         public static void Map(WebApplication app, X509Certificate2 issuer)
         {
             ca = issuer;
-            otps = JsonDocument.Parse(File.ReadAllText("einvoicing.json")).RootElement.GetProperty("Otps").EnumerateArray().Select(o => o.GetString()).ToArray();
+            otps = JsonDocument.Parse(File.ReadAllText("einvoicing.json"), new JsonDocumentOptions { CommentHandling = JsonCommentHandling.Skip }).RootElement.GetProperty("Otps").EnumerateArray().Select(o => o.GetString()).ToArray();
 
             app.MapPost("/e-invoicing/{env}/compliance", async (HttpRequest req) =>
             {
@@ -119,7 +118,7 @@ namespace Gateways
             return Results.Json(new { requestID = cred.RequestId, tokenType = "http://docs.oasis-open.org/wss/2004/01/oasis-200401-wss-x509-token-profile-1.0#X509v3", dispositionMessage = "ISSUED", binarySecurityToken = token, secret = cred.Secret, errors = (object)null });
         }
 
-        // Basic credentials "token:secret" of an issued credential of the given kind, or Nothing.
+        // The issued credential of the given kind whose Basic credentials "token:secret" the request holds, or null.
         static Credential Authorized(HttpRequest req, string kind)
         {
             string auth = req.Headers.Authorization.ToString();

@@ -17,10 +17,10 @@ namespace Gateways
         {
             var errors = new Dictionary<string, string>();
             standard = false;
-            var doc = new XmlDocument { PreserveWhitespace = true };
+            XmlDocument doc;
             try
             {
-                doc.LoadXml(Encoding.UTF8.GetString(Convert.FromBase64String(invoice ?? "")).TrimStart('\uFEFF'));
+                doc = EInvoiceCore.Parse(Encoding.UTF8.GetString(Convert.FromBase64String(invoice ?? "")).TrimStart('\uFEFF'));
             }
             catch (Exception ex)
             {

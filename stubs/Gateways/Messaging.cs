@@ -28,7 +28,7 @@ namespace Gateways
 
         public static void Map(WebApplication app)
         {
-            accounts = JsonSerializer.Deserialize<List<Account>>(File.ReadAllText("accounts.json"));
+            accounts = JsonSerializer.Deserialize<List<Account>>(File.ReadAllText("accounts.json"), new JsonSerializerOptions { ReadCommentHandling = JsonCommentHandling.Skip });
             Directory.CreateDirectory("outbox");
 
             // Link a device: a fresh linking code for a known account and number, drawn as a QR image.
@@ -87,7 +87,7 @@ namespace Gateways
 
         static void Record(string kind, object item)
         {
-            string name = DateTime.UtcNow.ToString("yyyyMMddHHmmssfff") + "-" + Interlocked.Increment(ref seq) + "-" + kind + ".json";
+            string name = DateTime.UtcNow.ToString("yyyyMMddHHmmssfff") + "-" + Interlocked.Increment(ref seq).ToString("D6") + "-" + kind + ".json";
             File.WriteAllText(Path.Combine("outbox", name), JsonSerializer.Serialize(item));
         }
     }

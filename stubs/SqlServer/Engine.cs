@@ -72,8 +72,10 @@ namespace SqlServer
 
         public static DateTime? ToDate(object v)
         {
-            if (v is string s && DateTime.TryParse(s, Inv, DateTimeStyles.AllowWhiteSpaces, out var d)) return d;
-            if (v is long || v is double) return new DateTime(1900, 1, 1).AddDays(System.Convert.ToDouble(v));
+            if (v is string s && (DateTime.TryParseExact(s.Trim(), new[] { "yyyyMMdd", "yyyyMMdd HH:mm:ss", "yyyyMMdd HH:mm:ss.fff", "yyyyMMdd HH:mm" }, Inv, DateTimeStyles.None, out var d) ||
+                DateTime.TryParse(s, Inv, DateTimeStyles.AllowWhiteSpaces, out d))) return d;
+            if (v is long l && l >= 17530101 && l <= 99991231) return ToDate(l.ToString());
+            if ((v is long || v is double) && Math.Abs(System.Convert.ToDouble(v)) < 2958463) return new DateTime(1900, 1, 1).AddDays(System.Convert.ToDouble(v));
             return null;
         }
 
@@ -233,9 +235,22 @@ namespace SqlServer
         void Rep(int s, int e, string x) => edits.Add((s, e, x.Length > 0 ? " " + x + " " : x));
         void Rep(TSqlFragment f, string x) => Rep(f.StartOffset, End(f), x);
 
+        readonly HashSet<Identifier> functionNames = new();
+
         public override void Visit(Identifier n)
         {
-            if (n.QuoteType != QuoteType.NotQuoted || n.Value.StartsWith("#")) Rep(n, Quote(n.Value));
+            if (!functionNames.Contains(n) && !n.Value.StartsWith("@")) Rep(n, Quote(n.Value));
+        }
+
+        /// <summary>A date literal in one of SQL Server's unambiguous forms, in the stored form.</summary>
+        static string DateLiteral(ScalarExpression e) =>
+            e is StringLiteral l && Regex.IsMatch(l.Value, @"^(\d{8}|\d{4}[-/]\d\d?[-/]\d\d?)([ T]\d\d?:\d\d(:\d\d(\.\d+)?)?)?$") && Engine.ToDate(l.Value) is DateTime d
+                ? "'" + d.ToString(Engine.DateFormat, Engine.Inv) + "'" : null;
+
+        public override void Visit(BooleanTernaryExpression n)
+        {
+            foreach (var side in new[] { n.SecondExpression, n.ThirdExpression })
+                if (DateLiteral(side) is string x) Rep(side, x);
         }
 
         public override void Visit(StringLiteral n)
@@ -255,6 +270,7 @@ namespace SqlServer
             foreach (var side in new[] { n.FirstExpression, n.SecondExpression })
                 if (side is StringLiteral l && (l.Value.Equals("true", StringComparison.OrdinalIgnoreCase) || l.Value.Equals("false", StringComparison.OrdinalIgnoreCase)))
                     Rep(l, l.Value.Equals("true", StringComparison.OrdinalIgnoreCase) ? "1" : "0");
+                else if (!(n.FirstExpression is Literal && n.SecondExpression is Literal) && DateLiteral(side) is string x) Rep(side, x);
         }
 
         public override void Visit(BinaryExpression n)
@@ -272,6 +288,7 @@ namespace SqlServer
 
         public override void Visit(FunctionCall n)
         {
+            functionNames.Add(n.FunctionName);
             var name = n.FunctionName.Value.ToUpperInvariant();
             string to = name switch { "ISNULL" => "ifnull", "SCOPE_IDENTITY" => "last_insert_rowid", "SYSDATETIME" => "getdate", "GETUTCDATE" => "getdate", _ => null };
             if (to != null) Rep(n.FunctionName, to);

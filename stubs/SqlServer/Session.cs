@@ -142,7 +142,7 @@ namespace SqlServer
                 var p = Tail("failed:").Split('.');
                 return (515, "Cannot insert the value NULL into column '" + p.Last() + "', table '" + p[0] + "'; column does not allow nulls. The statement has been terminated.");
             }
-            if (m.Contains("already exists")) return (2714, "There is already an object named '" + m.Split(' ').Reverse().Skip(2).FirstOrDefault() + "' in the database.");
+            if (m.Contains("already exists")) return (2714, "There is already an object named '" + m.Split(' ').Reverse().Skip(2).FirstOrDefault()?.Trim('"') + "' in the database.");
             if (m.Contains("Must add values for the following parameters:")) return (137, "Must declare the scalar variable \"" + Tail("parameters:") + "\".");
             if (m.Contains("syntax error")) return (102, "Incorrect syntax: " + m);
             return (50000, m);
@@ -260,7 +260,10 @@ namespace SqlServer
                 case UseStatement u: Use(u.DatabaseName.Value, t); Done(0); break;
                 case AlterTableAddTableElementStatement a:
                     foreach (var c in a.Definition.ColumnDefinitions)
+                    {
                         Engine.Exec(con, "ALTER TABLE " + Rewriter.Quote(a.SchemaObjectName.BaseIdentifier.Value) + " ADD COLUMN " + ColumnDef(c, sc, out _));
+                        if (IsDateType(c)) foreach (var tr in DateTriggers(a.SchemaObjectName.BaseIdentifier.Value, c.ColumnIdentifier.Value)) Engine.Exec(con, tr);
+                    }
                     Done(0);
                     break;
                 case CreateIndexStatement ci:
@@ -289,6 +292,7 @@ namespace SqlServer
                 return sb.Append("GENERATED ALWAYS AS (" + Rewriter.Rw(c.ComputedColumnExpression, sc) + ")").ToString();
             var type = System.Text.RegularExpressions.Regex.Replace(Rewriter.Text(c.DataType, sc).Replace("[", "").Replace("]", ""), @"\(\s*max\s*\)", "", System.Text.RegularExpressions.RegexOptions.IgnoreCase);
             sb.Append(type);
+            if (IsDateType(c)) sb.Append(" TEXT");
             if (Texts.Any(x => type.StartsWith(x, StringComparison.OrdinalIgnoreCase) && (type.Length == x.Length || !char.IsLetter(type[x.Length]))))
                 sb.Append(" COLLATE NOCASE");
             foreach (var k in c.Constraints)
@@ -298,6 +302,20 @@ namespace SqlServer
             }
             if (c.DefaultConstraint != null) sb.Append(" DEFAULT (" + Rewriter.Rw(c.DefaultConstraint.Expression, sc) + ")");
             return sb.ToString();
+        }
+
+        static bool IsDateType(ColumnDefinition c) =>
+            (c.DataType as SqlDataTypeReference)?.SqlDataTypeOption is SqlDataTypeOption.DateTime or SqlDataTypeOption.Date or SqlDataTypeOption.SmallDateTime or SqlDataTypeOption.DateTime2;
+
+        /// <summary>Datetime values are kept as text in one sortable form; these triggers bring
+        /// values written in other forms ('20260110', '2026/1/10') into it.</summary>
+        static IEnumerable<string> DateTriggers(string table, string col)
+        {
+            string t = Rewriter.Quote(table), c = Rewriter.Quote(col);
+            foreach (var ev in new[] { "INSERT", "UPDATE OF " + c })
+                yield return "CREATE TRIGGER " + Rewriter.Quote(table + "_" + col + "_" + ev.Split(' ')[0].ToLowerInvariant() + "_date") + " AFTER " + ev + " ON " + t +
+                    " WHEN typeof(NEW." + c + ") = 'text' AND NEW." + c + " NOT GLOB '[0-9][0-9][0-9][0-9]-[0-9][0-9]-[0-9][0-9] [0-9][0-9]:[0-9][0-9]:[0-9][0-9].[0-9][0-9][0-9]'" +
+                    " BEGIN UPDATE " + t + " SET " + c + " = tsql_convert('datetime', NEW." + c + ") WHERE rowid = NEW.rowid; END";
         }
 
         void CreateTable(CreateTableStatement ct, string sc)
@@ -323,6 +341,7 @@ namespace SqlServer
                         " IS NULL BEGIN UPDATE " + Rewriter.Quote(name) + " SET " + Rewriter.Quote(col) + " = (SELECT IFNULL(MAX(" + Rewriter.Quote(col) + "), 0) + 1 FROM " +
                         Rewriter.Quote(name) + ") WHERE rowid = NEW.rowid; END");
                 parts.Add(def);
+                if (IsDateType(c)) triggers.AddRange(DateTriggers(name, col));
             }
             if (pk.Count > 0) parts.Add("PRIMARY KEY (" + string.Join(", ", pk.Select(Rewriter.Quote)) + ")");
             foreach (var u in defs.TableConstraints.OfType<UniqueConstraintDefinition>().Where(u => !u.IsPrimaryKey))
@@ -411,7 +430,7 @@ namespace SqlServer
             {
                 string decl = "";
                 try { decl = r.GetDataTypeName(i); } catch (InvalidOperationException) { }
-                cols.Add((r.GetName(i), decl.ToLowerInvariant()));
+                cols.Add((r.GetName(i), decl.Split(' ')[0].ToLowerInvariant()));
             }
             var rows = new List<object[]>();
             while (r.Read())

@@ -15,6 +15,8 @@ Public Class DatabaseJobsTests
         Using d As New Dialogs
             Call New UpdateDB().DatabaseCreateed()
         End Using
+        ' Also for a database that exists without its tables; objects already there stay.
+        Call New UpdateDB().Create_Tables()
         Return New Conction_DB
     End Function
 

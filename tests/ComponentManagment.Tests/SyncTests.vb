@@ -26,12 +26,14 @@ Public Class SyncTests
                 Call New DLLSetting_Server.UpdateDB().Create_Tables()
             End Using
             For Each db In {MainDb, BranchDb}
-                If CInt(Table(Login & "master", "SELECT COUNT(*) FROM sys.databases WHERE name = @p0", db).Rows(0)(0)) = 0 Then
+                Try
                     Exec(Login & "master", "CREATE DATABASE [" & db & "]")
-                    For Each batch In Regex.Split(script, "^\s*GO\s*$", RegexOptions.Multiline Or RegexOptions.IgnoreCase)
-                        If batch.Trim() <> "" Then Exec(Login & db, batch)
-                    Next
-                End If
+                Catch ex As SqlException When ex.Number = 1801
+                    Continue For
+                End Try
+                For Each batch In Regex.Split(script, "^\s*GO\s*$", RegexOptions.Multiline Or RegexOptions.IgnoreCase)
+                    If batch.Trim() <> "" Then Exec(Login & db, batch)
+                Next
             Next
             Ready = True
         End If

@@ -10,14 +10,16 @@ Public Class PickerData
     Public Sub New()
         Try
             Call New Conction_DB().Fill_DataTable_1("select count(*) from units")
-        Catch ex As Exception
+        Catch ex As SqlException
             ' Create_Tables reads db_script.sql beside the running program, here the test runner.
             File.Copy("db_script.sql", Path.Combine(Application.StartupPath, "db_script.sql"), True)
-            Try
-                Call New DLLSetting_Server.UpdateDB().Create_Tables()
-            Catch missing As Exception
+            If ex.Number = 4060 Then
                 Call New DLLSetting_Server.UpdateDB().DatabaseCreateed()
-            End Try
+            Else
+                Call New DLLSetting_Server.UpdateDB().Create_Tables()
+            End If
+            ' The pool keeps the failed login to the missing database for a while.
+            SqlConnection.ClearAllPools()
         End Try
         Row("units", "id,name", 901, "كرتون", 902, "حبة")
         Row("groups", "id,name", 901, "مشروبات", 902, "حلويات")
