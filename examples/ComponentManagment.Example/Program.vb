@@ -1,8 +1,9 @@
 ''' <summary>
 ''' What a host program does with Component_Managment at start: the licence check (the activation
-''' form when it fails), the user's login (arguments: user name and password), then a search dialog
-''' over rows read through Conction_DB from the database that LocalSqlPath.xml (in the current
-''' directory) names. Its user and units go into the database when the tables are empty.
+''' form when it fails), the user's login (arguments: user name and password), the branch sync,
+''' then a search dialog over rows read through Conction_DB from the database that LocalSqlPath.xml
+''' (in the current directory) names. Its user and units go into the database when the tables are
+''' empty.
 ''' </summary>
 Module Program
     Sub Main(ByVal args() As String)
@@ -24,6 +25,17 @@ Module Program
                 Return
             End If
             MainClass.EmpNo = CInt(emp)
+            ' Branch sync, started as the host starts it (third argument: this branch's number): the
+            ' master tables pushed once to the servers of Branches_Addresses/POS_Adress, then the
+            ' invoice queue pushed on its own thread to the main server of Beakup_Connction.txt.
+            MainClass.BranchNo = If(args.Length > 2, CInt(args(2)), 1)
+            MainClass.Database = "[" & New SqlClient.SqlConnectionStringBuilder(db.Connction_String).InitialCatalog & "]"
+            If IO.File.Exists(IO.Path.Combine(Application.StartupPath, "Beakup_Connction.txt")) Then
+                Dim sync As New Cls_SyncData
+                Cls_SyncData.Syn_Besac_Data()
+                Dim t As New Threading.Thread(AddressOf Cls_SyncData.Syn_Inv) With {.IsBackground = True}
+                t.Start()
+            End If
             rows = db.Fill_DataTable_1("select id, name, (convert(nvarchar, id) + name) serch from units")
         Catch ex As Exception
             MessageBox.Show(ex.Message)

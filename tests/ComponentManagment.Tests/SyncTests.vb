@@ -52,6 +52,11 @@ Public Class SyncTests
 
     Public Sub Dispose() Implements IDisposable.Dispose
         File.Delete(BakFile)
+        ' Mono keeps the last tray balloon in its theme; the finalizer of the icon that showed it
+        ' closes it again when the test domain unloads, and that fails and times the unload out.
+        Dim theme As Object = GetType(Form).Assembly.GetType("System.Windows.Forms.ThemeEngine").GetProperty("Current", Reflection.BindingFlags.Static Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.NonPublic).GetValue(Nothing)
+        Dim balloon = theme.GetType().GetField("balloon_window", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+        If balloon IsNot Nothing Then balloon.SetValue(theme, Nothing)
     End Sub
 
     Private Shared Sub Exec(ByVal cs As String, ByVal sql As String, ParamArray ps() As Object)
