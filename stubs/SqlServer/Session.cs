@@ -61,6 +61,7 @@ namespace SqlServer
                 if (ok) { t.ReturnStatus(returnStatus); t.Done(0xFE, 0, 0, 0); }
             }
             catch (SqlError e) { Fail(e.Number, e.Class, e.Message); }
+            catch (Exception e) when (!(e is IOException)) { Fail(50000, 16, e.Message); }
         }
 
         public void TransactionRequest(Tokens reply, byte[] d, int pos)
@@ -97,6 +98,7 @@ namespace SqlServer
         void Start(Tokens reply, byte doneToken, Dictionary<string, object> v) { t = reply; done = doneToken; vars = v; returnStatus = 0; }
 
         string last = "";
+        static readonly bool Trace = Environment.GetEnvironmentVariable("SQLSTANDIN_TRACE") == "1";
 
         void Fail(int number, byte cls, string msg)
         {
@@ -109,6 +111,7 @@ namespace SqlServer
         bool Run(string sql)
         {
             last = sql;
+            if (Trace) Console.WriteLine(db + "> " + sql + (vars.Count > 0 ? "  -- " + string.Join(", ", vars.Select(v => v.Key + "=" + v.Value)) : ""));
             var parser = new TSql160Parser(true);
             var script = parser.Parse(new StringReader(sql), out var errors) as TSqlScript;
             if (errors.Count > 0) { Fail(102, 15, "Incorrect syntax near '" + Near(sql, errors[0].Offset) + "'. " + errors[0].Message); return false; }
@@ -120,6 +123,7 @@ namespace SqlServer
             catch (ReturnSignal) { }
             catch (SqlError e) { Fail(e.Number, e.Class, e.Message); return false; }
             catch (SqliteException e) { var (n, m) = Map(e); Fail(n, 16, m); return false; }
+            catch (Exception e) when (!(e is IOException)) { Fail(50000, 16, e.Message); return false; }
             return true;
         }
 
@@ -262,7 +266,7 @@ namespace SqlServer
                     foreach (var c in a.Definition.ColumnDefinitions)
                     {
                         Engine.Exec(con, "ALTER TABLE " + Rewriter.Quote(a.SchemaObjectName.BaseIdentifier.Value) + " ADD COLUMN " + ColumnDef(c, sc, out _));
-                        if (IsDateType(c)) foreach (var tr in DateTriggers(a.SchemaObjectName.BaseIdentifier.Value, c.ColumnIdentifier.Value)) Engine.Exec(con, tr);
+                        foreach (var tr in WriteTriggers(c, a.SchemaObjectName.BaseIdentifier.Value)) Engine.Exec(con, tr);
                     }
                     Done(0);
                     break;
@@ -307,15 +311,20 @@ namespace SqlServer
         static bool IsDateType(ColumnDefinition c) =>
             (c.DataType as SqlDataTypeReference)?.SqlDataTypeOption is SqlDataTypeOption.DateTime or SqlDataTypeOption.Date or SqlDataTypeOption.SmallDateTime or SqlDataTypeOption.DateTime2;
 
-        /// <summary>Datetime values are kept as text in one sortable form; these triggers bring
-        /// values written in other forms ('20260110', '2026/1/10') into it.</summary>
-        static IEnumerable<string> DateTriggers(string table, string col)
+        static bool IsBit(ColumnDefinition c) => (c.DataType as SqlDataTypeReference)?.SqlDataTypeOption == SqlDataTypeOption.Bit;
+
+        /// <summary>Datetime values are kept as text in one sortable form, bits as 0/1; these triggers
+        /// bring values written in other forms ('20260110', '2026/1/10', 'True') into it, as SQL
+        /// Server converts them on write.</summary>
+        static IEnumerable<string> WriteTriggers(ColumnDefinition cd, string table)
         {
-            string t = Rewriter.Quote(table), c = Rewriter.Quote(col);
+            string col = cd.ColumnIdentifier.Value, t = Rewriter.Quote(table), c = Rewriter.Quote(col);
+            string when = IsDateType(cd) ? "typeof(NEW." + c + ") = 'text' AND NEW." + c + " NOT GLOB '[0-9][0-9][0-9][0-9]-[0-9][0-9]-[0-9][0-9] [0-9][0-9]:[0-9][0-9]:[0-9][0-9].[0-9][0-9][0-9]'"
+                : IsBit(cd) ? "typeof(NEW." + c + ") = 'text'" : null;
+            if (when == null) yield break;
             foreach (var ev in new[] { "INSERT", "UPDATE OF " + c })
-                yield return "CREATE TRIGGER " + Rewriter.Quote(table + "_" + col + "_" + ev.Split(' ')[0].ToLowerInvariant() + "_date") + " AFTER " + ev + " ON " + t +
-                    " WHEN typeof(NEW." + c + ") = 'text' AND NEW." + c + " NOT GLOB '[0-9][0-9][0-9][0-9]-[0-9][0-9]-[0-9][0-9] [0-9][0-9]:[0-9][0-9]:[0-9][0-9].[0-9][0-9][0-9]'" +
-                    " BEGIN UPDATE " + t + " SET " + c + " = tsql_convert('datetime', NEW." + c + ") WHERE rowid = NEW.rowid; END";
+                yield return "CREATE TRIGGER " + Rewriter.Quote(table + "_" + col + "_" + ev.Split(' ')[0].ToLowerInvariant()) + " AFTER " + ev + " ON " + t +
+                    " WHEN " + when + " BEGIN UPDATE " + t + " SET " + c + " = tsql_convert('" + (IsBit(cd) ? "bit" : "datetime") + "', NEW." + c + ") WHERE rowid = NEW.rowid; END";
         }
 
         void CreateTable(CreateTableStatement ct, string sc)
@@ -341,7 +350,7 @@ namespace SqlServer
                         " IS NULL BEGIN UPDATE " + Rewriter.Quote(name) + " SET " + Rewriter.Quote(col) + " = (SELECT IFNULL(MAX(" + Rewriter.Quote(col) + "), 0) + 1 FROM " +
                         Rewriter.Quote(name) + ") WHERE rowid = NEW.rowid; END");
                 parts.Add(def);
-                if (IsDateType(c)) triggers.AddRange(DateTriggers(name, col));
+                triggers.AddRange(WriteTriggers(c, name));
             }
             if (pk.Count > 0) parts.Add("PRIMARY KEY (" + string.Join(", ", pk.Select(Rewriter.Quote)) + ")");
             foreach (var u in defs.TableConstraints.OfType<UniqueConstraintDefinition>().Where(u => !u.IsPrimaryKey))
@@ -388,7 +397,7 @@ namespace SqlServer
 
         SqliteCommand Command(string sql)
         {
-            if (sql.Contains("sys.", StringComparison.OrdinalIgnoreCase)) Engine.RefreshSys(con);
+            if (System.Text.RegularExpressions.Regex.IsMatch(sql, @"\bsys""?\s*\.", System.Text.RegularExpressions.RegexOptions.IgnoreCase)) Engine.RefreshSys(con);
             var cmd = con.CreateCommand();
             cmd.CommandText = sql;
             foreach (System.Text.RegularExpressions.Match m in System.Text.RegularExpressions.Regex.Matches(sql, @"(?<![@\w])@\w+"))

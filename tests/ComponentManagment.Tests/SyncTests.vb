@@ -192,6 +192,8 @@ Public Class SyncTests
         MainClass.Database = "[" & New SqlConnectionStringBuilder(Local).InitialCatalog & "]"
         Cls_SyncData.BackUp_DB()
         Assert.Single(Directory.GetFiles(dir, "BackUp_Project_Store_*.back"))
+        ' Mono shows the tray balloon as a form of its own.
+        Assert.Contains("تم انشاء النسخة الاحتياطية قبل عملية المزامنة", Application.OpenForms.Cast(Of Form)().Select(Function(f) f.Text))
         Directory.Delete(dir, True)
     End Sub
 End Class

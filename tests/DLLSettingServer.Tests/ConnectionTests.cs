@@ -1,5 +1,8 @@
 using System.Data;
 using System.Data.SqlClient;
+using System.IO;
+using System.Linq;
+using System.Windows.Forms;
 using DLLSetting_Server;
 using Xunit;
 
@@ -11,18 +14,17 @@ namespace DLLSettingServer.Tests
     {
         static Local_Main_SqlServer Shipped()
         {
+            // The database the settings name must exist for a login to it: 002's own "create database"
+            // job makes it when missing (its message box is closed by the timer).
+            File.Copy("db_script.sql", Path.Combine(Application.StartupPath, "db_script.sql"), true);
+            using (var timer = new Timer { Interval = 100 })
+            {
+                timer.Tick += (o, e) => { foreach (var f in Application.OpenForms.Cast<Form>().ToList()) f.Close(); };
+                timer.Start();
+                new UpdateDB().DatabaseCreateed();
+            }
             var server = new Local_Main_SqlServer();
             server.ConnectionSqlServer();
-            // The database the settings name must exist on the server for a login to it to succeed.
-            using (var master = new SqlConnection("server=" + server.PC_IP + "\\" + server.Server_Name +
-                ";database=master;User ID=" + server.Username + ";Password=" + server.Password))
-            {
-                master.Open();
-                var count = new SqlCommand("SELECT COUNT(*) FROM sys.databases WHERE name = @name", master);
-                count.Parameters.AddWithValue("@name", server.Database_Name);
-                if (System.Convert.ToInt32(count.ExecuteScalar()) == 0)
-                    new SqlCommand("CREATE DATABASE [" + server.Database_Name.Replace("]", "]]") + "]", master).ExecuteNonQuery();
-            }
             return server;
         }
 
