@@ -227,57 +227,24 @@ Partial Public Class Form1
     End Function
 
     ''' <summary>
-    ''' Posts one invoice (hash, uuid, Base64 XML) to url with the Authorization box's credentials,
-    ''' adding "Basic " when the box holds the bare token. The whole reply goes to TextBox1, also for
-    ''' a rejected invoice (400) or bad credentials (401), whose reply comes with the exception.
-    ''' ok_s becomes True only for HTTP 200/202 whose statusField equals okStatus. Returns that
-    ''' status, or the HTTP code when the reply has none.
+    ''' Posts one invoice (hash, uuid, Base64 XML) to url with the Authorization box's credentials
+    ''' through Send_Gateway; the whole reply goes to TextBox1, also for a rejected invoice (400) or
+    ''' bad credentials (401). ok_s becomes True only for HTTP 200/202 whose statusField equals
+    ''' okStatus. Returns that status, or the HTTP code when the reply has none.
     ''' </summary>
     Private Function Post_Invoice(url As String, hash As String, invoiceUuid As String, invoiceBase64 As String, clearanceStatus As String, version As String, statusField As String, okStatus As String) As String
         ok_s = False
-        TextBox1.Text = ""
+        Dim code As Integer = Send_Gateway("POST", url, Authorization.Text,
+            New JObject From {{"invoiceHash", hash}, {"uuid", invoiceUuid}, {"invoice", invoiceBase64}},
+            "accept-language", en.Text.Trim, "Accept-Version", version, "Clearance-Status", clearanceStatus)
+        If code = 0 Then Return "Error"
+        Dim status As String = Nothing
         Try
-            System.Net.ServicePointManager.SecurityProtocol = System.Net.SecurityProtocolType.Tls12
-            Dim httpRequest As HttpWebRequest = CType(HttpWebRequest.Create(url), HttpWebRequest)
-            httpRequest.Method = "POST"
-            httpRequest.ContentType = "application/json"
-            httpRequest.Accept = "application/json"
-            httpRequest.Headers.Add("accept-language", en.Text.Trim)
-            If version <> "" Then httpRequest.Headers.Add("Accept-Version", version)
-            If clearanceStatus <> "" Then httpRequest.Headers.Add("Clearance-Status", clearanceStatus)
-            Dim token As String = Authorization.Text.Trim
-            If Not token.StartsWith("Basic ") Then token = "Basic " & token
-            httpRequest.Headers.Add("Authorization", token)
-            Dim body As New JObject()
-            body("invoiceHash") = hash
-            body("uuid") = invoiceUuid
-            body("invoice") = invoiceBase64
-            Dim byteReq As Byte() = Encoding.UTF8.GetBytes(body.ToString(Newtonsoft.Json.Formatting.None))
-            Using requestStream As Stream = httpRequest.GetRequestStream
-                requestStream.Write(byteReq, 0, byteReq.Length)
-            End Using
-            Dim httpResponse As HttpWebResponse
-            Try
-                httpResponse = CType(httpRequest.GetResponse(), HttpWebResponse)
-            Catch ex As WebException When ex.Response IsNot Nothing
-                httpResponse = CType(ex.Response, HttpWebResponse)
-            End Try
-            Dim ResponseSTR As String
-            Using SR As New StreamReader(httpResponse.GetResponseStream())
-                ResponseSTR = SR.ReadToEnd
-            End Using
-            TextBox1.Text = ResponseSTR
-            Dim status As String = Nothing
-            Try
-                status = JObject.Parse(ResponseSTR).Value(Of String)(statusField)
-            Catch ex As Exception
-            End Try
-            ok_s = (httpResponse.StatusCode = HttpStatusCode.OK OrElse httpResponse.StatusCode = HttpStatusCode.Accepted) AndAlso status = okStatus
-            Return If(status, CInt(httpResponse.StatusCode).ToString)
+            status = JObject.Parse(TextBox1.Text).Value(Of String)(statusField)
         Catch ex As Exception
-            TextBox1.Text = "Error !!  66666= " & ex.Message
-            Return "Error"
         End Try
+        ok_s = (code = HttpStatusCode.OK OrElse code = HttpStatusCode.Accepted) AndAlso status = okStatus
+        Return If(status, code.ToString)
     End Function
 
     ''' <summary>
@@ -399,9 +366,10 @@ Partial Public Class Form1
     ''' <summary>
     ''' Sends a JSON request to the gateway with the Basic credentials (the prefix is added when the
     ''' box holds the bare token) and the headers given as name, value pairs (empty values are left
-    ''' out). The reply goes to TextBox1, also an error reply.
+    ''' out). The reply goes to TextBox1, also an error reply. Returns the HTTP status, 0 when no
+    ''' reply came.
     ''' </summary>
-    Private Sub Send_Gateway(method As String, url As String, credentials As String, body As JObject, ParamArray headers() As String)
+    Private Function Send_Gateway(method As String, url As String, credentials As String, body As JObject, ParamArray headers() As String) As Integer
         TextBox1.Text = ""
         Try
             System.Net.ServicePointManager.SecurityProtocol = System.Net.SecurityProtocolType.Tls12
@@ -417,19 +385,21 @@ Partial Public Class Form1
             Using requestStream As Stream = httpRequest.GetRequestStream
                 requestStream.Write(byteReq, 0, byteReq.Length)
             End Using
-            Dim httpResponse As WebResponse
+            Dim httpResponse As HttpWebResponse
             Try
-                httpResponse = httpRequest.GetResponse()
+                httpResponse = CType(httpRequest.GetResponse(), HttpWebResponse)
             Catch ex As WebException When ex.Response IsNot Nothing
-                httpResponse = ex.Response
+                httpResponse = CType(ex.Response, HttpWebResponse)
             End Try
             Using SR As New StreamReader(httpResponse.GetResponseStream())
                 TextBox1.Text = SR.ReadToEnd
             End Using
+            Return CInt(httpResponse.StatusCode)
         Catch ex As Exception
             TextBox1.Text = "Error !!  66666= " & ex.Message
+            Return 0
         End Try
-    End Sub
+    End Function
 
     ''' <summary>
     ''' Compliance Invoice: checks the invoice in invoiceHash2, uuid2 and invoice2 with the

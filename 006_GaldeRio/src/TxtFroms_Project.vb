@@ -117,7 +117,13 @@ Public Class TxtFroms_Project
     Public Sub SetStudentName()
         Try
             If Not String.IsNullOrWhiteSpace(Convert.ToString(Tag)) Then
-                _Text = New Conction_DB().Get_Colum_One_Val("Name", "Forms", " FormName='" & Convert.ToString(Tag).Replace("'", "''") & "'", Nothing, Nothing)
+                Dim db As New Conction_DB
+                Using cmd As New SqlClient.SqlCommand("select Name from Forms where FormName=@FormName", db.con1)
+                    cmd.Parameters.AddWithValue("@FormName", Convert.ToString(Tag))
+                    db.con1.Open()
+                    _Text = Convert.ToString(cmd.ExecuteScalar)
+                    db.con1.Close()
+                End Using
 
                 TxtSearch.Text = _Text
             End If

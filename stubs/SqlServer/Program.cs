@@ -59,7 +59,7 @@ namespace SqlServer
                 using (client)
                 {
                     var tds = new TdsStream(client.GetStream());
-                    var pre = tds.Read();
+                    tds.Read();
                     tds.Send(4, new byte[] { 0, 0, 11, 0, 6, 1, 0, 17, 0, 1, 0xFF, 15, 0, 7, 0xD0, 0, 0, 2 });
                     var login = tds.Read().data;
                     s = Login(tds, login);

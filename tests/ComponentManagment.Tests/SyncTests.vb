@@ -143,7 +143,7 @@ Public Class SyncTests
         Exec(Local, "insert into Banks(id,name,notes) values(1,N'Bank one',N'x')")
         Exec(Local, "insert into Banks(id,name,notes) values(2,N'Bank two',N'y')")
         Exec(Local, "insert into Branches_Addresses(Branch_No,Address,Server_Name,User_Name,Password,DB_Name) values(2,'127.0.0.1','SQLEXPRESS','sa','Callebex2026',@p0)", BranchDb)
-        Exec(Local, "insert into POS_Adress(Branch_No,Address,Server_Name,User_Name,Password,DB_Name) values(3,'203.0.113.5','SQLEXPRESS','sa','Callebex2026',@p0)", BranchDb)
+        Exec(Local, "insert into POS_Adress(Branch_No,Address,Server_Name,User_Name,Password,DB_Name) values(3,'127.0.0.2','SQLEXPRESS','sa','Callebex2026',@p0)", BranchDb)
         Exec(Login & BranchDb, "insert into Banks(id,name) values(9,N'Old bank')")
         Dim sync As New Cls_SyncData()
         Using d As New Dialogs
