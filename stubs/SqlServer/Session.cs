@@ -114,7 +114,7 @@ namespace SqlServer
             if (Trace) Console.WriteLine(db + "> " + sql + (vars.Count > 0 ? "  -- " + string.Join(", ", vars.Select(v => v.Key + "=" + v.Value)) : ""));
             var parser = new TSql160Parser(true);
             var script = parser.Parse(new StringReader(sql), out var errors) as TSqlScript;
-            if (errors.Count > 0) { Fail(102, 15, "Incorrect syntax near '" + Near(sql, errors[0].Offset) + "'. " + errors[0].Message); return false; }
+            if (errors.Count > 0) { Fail(102, 15, "Incorrect syntax near '" + Near(sql, errors[0].Offset) + "'."); return false; }
             try
             {
                 foreach (var b in script.Batches)
