@@ -37,11 +37,7 @@ namespace SqlServer
             var con = new SqliteConnection(new SqliteConnectionStringBuilder { DataSource = FileOf(db), Pooling = false, DefaultTimeout = 10 }.ToString());
             con.Open();
             Exec(con, "PRAGMA journal_mode=WAL; CREATE TABLE IF NOT EXISTS __procs(name TEXT PRIMARY KEY COLLATE NOCASE, def TEXT);" +
-                "ATTACH ':memory:' AS sys; CREATE TABLE sys.databases(name TEXT COLLATE NOCASE, database_id INT);" +
-                "CREATE TABLE sys.objects(name TEXT COLLATE NOCASE, object_id INT, type TEXT);" +
-                "CREATE VIEW sys.tables AS SELECT name, object_id FROM objects WHERE type='U';" +
-                "CREATE VIEW sys.views AS SELECT name, object_id FROM objects WHERE type='V';" +
-                "CREATE VIEW sys.procedures AS SELECT name, object_id FROM objects WHERE type='P';");
+                "ATTACH ':memory:' AS sys; CREATE TABLE sys.databases(name TEXT COLLATE NOCASE, database_id INT);");
             Functions(con);
             return con;
         }
@@ -53,16 +49,13 @@ namespace SqlServer
             cmd.ExecuteNonQuery();
         }
 
-        /// <summary>Fills the sys catalog tables before a statement that reads them.</summary>
+        /// <summary>Fills sys.databases before a statement that reads it.</summary>
         public static void RefreshSys(SqliteConnection con)
         {
-            var sb = new StringBuilder("DELETE FROM sys.databases; DELETE FROM sys.objects;");
+            var sb = new StringBuilder("DELETE FROM sys.databases;");
             int id = 1;
             foreach (var n in new[] { "master", "tempdb", "model", "msdb" }.Concat(Databases().Where(d => d != "master")))
                 sb.Append("INSERT INTO sys.databases VALUES('" + n.Replace("'", "''") + "'," + id++ + ");");
-            sb.Append("INSERT INTO sys.objects SELECT name, rowid, CASE type WHEN 'table' THEN 'U' ELSE 'V' END FROM main.sqlite_master " +
-                "WHERE type IN ('table','view') AND name NOT LIKE 'sqlite%' AND name <> '__procs';" +
-                "INSERT INTO sys.objects SELECT name, 100000 + rowid, 'P' FROM main.__procs;");
             Exec(con, sb.ToString());
         }
 
@@ -156,50 +149,11 @@ namespace SqlServer
             }
         }
 
-        static DateTime D(object v) => ToDate(N(v)) ?? throw new SqlError(241, "Conversion failed when converting date and/or time from character string.");
-
-        static string Part(object p) => (p?.ToString() ?? "").ToLowerInvariant() switch
-        {
-            "yy" or "yyyy" or "year" => "y", "mm" or "m" or "month" => "m", "dd" or "d" or "day" or "dy" or "y" or "dayofyear" => "d",
-            "hh" or "hour" => "h", "mi" or "n" or "minute" => "n", "ss" or "s" or "second" => "s", "wk" or "ww" or "week" => "w", var x => x,
-        };
-
         static void Functions(SqliteConnection con)
         {
-            con.CreateFunction("getdate", () => DateTime.Now.ToString(DateFormat, Inv));
-            con.CreateFunction("newid", () => Guid.NewGuid().ToString().ToUpperInvariant());
             con.CreateFunction<object, object, object>("tsql_add", Add, true);
             con.CreateFunction<string, object, object>("tsql_convert", (t, v) => Convert(t, v, null), true);
             con.CreateFunction<string, object, object, object>("tsql_convert", Convert, true);
-            con.CreateFunction<object, object>("len", v => N(v) == null ? null : Str(v).TrimEnd(' ').Length, true);
-            con.CreateFunction<object, object>("year", v => N(v) == null ? null : D(v).Year, true);
-            con.CreateFunction<object, object>("month", v => N(v) == null ? null : D(v).Month, true);
-            con.CreateFunction<object, object>("day", v => N(v) == null ? null : D(v).Day, true);
-            con.CreateFunction<object, object, object, object>("dateadd", (p, n, v) =>
-            {
-                if (N(v) == null || N(n) == null) return null;
-                var d = D(v); var k = System.Convert.ToDouble(n, Inv);
-                return (Part(p) switch
-                {
-                    "y" => d.AddYears((int)k), "m" => d.AddMonths((int)k), "h" => d.AddHours(k), "n" => d.AddMinutes(k), "s" => d.AddSeconds(k), "w" => d.AddDays(7 * k), _ => d.AddDays(k),
-                }).ToString(DateFormat, Inv);
-            }, true);
-            con.CreateFunction<object, object, object, object>("datediff", (p, a, b) =>
-            {
-                if (N(a) == null || N(b) == null) return null;
-                DateTime x = D(a), y = D(b);
-                return Part(p) switch
-                {
-                    "y" => y.Year - x.Year, "m" => (y.Year - x.Year) * 12 + y.Month - x.Month, "h" => (long)(y - x).TotalHours,
-                    "n" => (long)(y - x).TotalMinutes, "s" => (long)(y - x).TotalSeconds, _ => (long)(y.Date - x.Date).TotalDays,
-                };
-            }, true);
-            con.CreateFunction<object, object, object>("datepart", (p, v) =>
-            {
-                if (N(v) == null) return null;
-                var d = D(v);
-                return Part(p) switch { "y" => d.Year, "m" => d.Month, "h" => d.Hour, "n" => d.Minute, "s" => d.Second, "dw" or "weekday" => (int)d.DayOfWeek + 1, _ => d.Day };
-            }, true);
         }
     }
 
@@ -247,12 +201,6 @@ namespace SqlServer
             e is StringLiteral l && Regex.IsMatch(l.Value, @"^(\d{8}|\d{4}[-/]\d\d?[-/]\d\d?)([ T]\d\d?:\d\d(:\d\d(\.\d+)?)?)?$") && Engine.ToDate(l.Value) is DateTime d
                 ? "'" + d.ToString(Engine.DateFormat, Engine.Inv) + "'" : null;
 
-        public override void Visit(BooleanTernaryExpression n)
-        {
-            foreach (var side in new[] { n.SecondExpression, n.ThirdExpression })
-                if (DateLiteral(side) is string x) Rep(side, x);
-        }
-
         public override void Visit(StringLiteral n)
         {
             if (n.IsNational) Rep(n.StartOffset, n.StartOffset + 1, "");
@@ -281,31 +229,12 @@ namespace SqlServer
 
         public override void Visit(ConvertCall n) =>
             Rep(n, "tsql_convert('" + Text(n.DataType, script) + "', " + Rw(n.Parameter) + (n.Style != null ? ", " + Rw(n.Style) : "") + ")");
-        public override void Visit(TryConvertCall n) =>
-            Rep(n, "tsql_convert('" + Text(n.DataType, script) + "', " + Rw(n.Parameter) + (n.Style != null ? ", " + Rw(n.Style) : "") + ")");
         public override void Visit(CastCall n) => Rep(n, "tsql_convert('" + Text(n.DataType, script) + "', " + Rw(n.Parameter) + ")");
-        public override void Visit(TryCastCall n) => Rep(n, "tsql_convert('" + Text(n.DataType, script) + "', " + Rw(n.Parameter) + ")");
 
         public override void Visit(FunctionCall n)
         {
             functionNames.Add(n.FunctionName);
-            var name = n.FunctionName.Value.ToUpperInvariant();
-            string to = name switch { "ISNULL" => "ifnull", "SCOPE_IDENTITY" => "last_insert_rowid", "SYSDATETIME" => "getdate", "GETUTCDATE" => "getdate", _ => null };
-            if (to != null) Rep(n.FunctionName, to);
-            if ((name == "DATEADD" || name == "DATEDIFF" || name == "DATEPART") && n.Parameters.Count > 0)
-                Rep(n.Parameters[0], "'" + Text(n.Parameters[0], script) + "'");
-        }
-
-        public override void Visit(ParameterlessCall n)
-        {
-            if (n.ParameterlessCallType == ParameterlessCallType.CurrentTimestamp) Rep(n, "getdate()");
-        }
-
-        public override void Visit(GlobalVariableExpression n)
-        {
-            var name = n.Name.ToUpperInvariant();
-            if (name == "@@IDENTITY") Rep(n, "last_insert_rowid()");
-            else if (name == "@@ROWCOUNT") Rep(n, "changes()");
+            if (n.FunctionName.Value.Equals("ISNULL", StringComparison.OrdinalIgnoreCase)) Rep(n.FunctionName, "ifnull");
         }
 
         public override void Visit(QuerySpecification n)

@@ -9,30 +9,17 @@ namespace SqlServer
 {
     public class Session
     {
-        readonly string loginDb;
-        string db; SqliteConnection con;
+        SqliteConnection con;
         long tranId, tranSeq;
-        Tokens t; byte done; Dictionary<string, object> vars; int returnStatus;
+        Tokens t; byte done; Dictionary<string, object> vars;
 
-        class ReturnSignal : Exception { }
-
-        public Session(string db) { loginDb = this.db = db; con = Engine.Open(db); }
+        public Session(string db) { con = Engine.Open(db); }
 
         public void Close() { con?.Dispose(); con = null; }
 
         public void Reset(Tokens reply)
         {
             if (tranId != 0) { Engine.Exec(con, "ROLLBACK"); tranId = 0; }
-            if (db != loginDb) Use(loginDb, reply);
-        }
-
-        void Use(string name, Tokens reply)
-        {
-            var found = Engine.Find(name) ?? throw new SqlError(911, "Database '" + name + "' does not exist. Make sure that the name is entered correctly.");
-            con.Dispose();
-            con = Engine.Open(found);
-            reply?.EnvChange(1, found, db);
-            db = found;
         }
 
         // ---- requests ----
@@ -58,7 +45,7 @@ namespace SqlServer
                     ok = Run((string)ps[0].value);
                 }
                 else ok = Call(name, ps);
-                if (ok) { t.ReturnStatus(returnStatus); t.Done(0xFE, 0, 0, 0); }
+                if (ok) { t.ReturnStatus(0); t.Done(0xFE, 0, 0, 0); }
             }
             catch (SqlError e) { Fail(e.Number, e.Class, e.Message); }
             catch (Exception e) when (!(e is IOException)) { Fail(50000, 16, e.Message); }
@@ -95,10 +82,9 @@ namespace SqlServer
             finally { t.EnvChangeBytes(kind, new byte[0], BitConverter.GetBytes(tranId)); tranId = 0; }
         }
 
-        void Start(Tokens reply, byte doneToken, Dictionary<string, object> v) { t = reply; done = doneToken; vars = v; returnStatus = 0; }
+        void Start(Tokens reply, byte doneToken, Dictionary<string, object> v) { t = reply; done = doneToken; vars = v; }
 
         string last = "";
-        static readonly bool Trace = Environment.GetEnvironmentVariable("SQLSTANDIN_TRACE") == "1";
 
         void Fail(int number, byte cls, string msg)
         {
@@ -111,7 +97,6 @@ namespace SqlServer
         bool Run(string sql)
         {
             last = sql;
-            if (Trace) Console.WriteLine(db + "> " + sql + (vars.Count > 0 ? "  -- " + string.Join(", ", vars.Select(v => v.Key + "=" + v.Value)) : ""));
             var parser = new TSql160Parser(true);
             var script = parser.Parse(new StringReader(sql), out var errors) as TSqlScript;
             if (errors.Count > 0) { Fail(102, 15, "Incorrect syntax near '" + Near(sql, errors[0].Offset) + "'."); return false; }
@@ -120,7 +105,6 @@ namespace SqlServer
                 foreach (var b in script.Batches)
                     foreach (var st in b.Statements) Statement(st, sql);
             }
-            catch (ReturnSignal) { }
             catch (SqlError e) { Fail(e.Number, e.Class, e.Message); return false; }
             catch (SqliteException e) { var (n, m) = Map(e); Fail(n, 16, m); return false; }
             catch (Exception e) when (!(e is IOException)) { Fail(50000, 16, e.Message); return false; }
@@ -159,16 +143,6 @@ namespace SqlServer
             string Rw(TSqlFragment f) => Rewriter.Rw(f, sc);
             switch (st)
             {
-                case SelectStatement s when s.QueryExpression is QuerySpecification q && q.SelectElements.Any(e => e is SelectSetVariable):
-                    {
-                        var cols = q.SelectElements.Cast<SelectSetVariable>().ToList();
-                        var text = "SELECT " + string.Join(", ", cols.Select(c => Rw(c.Expression))) +
-                            Rewriter.Rw(q, sc, q.TopRowFilter != null ? q : null).Substring(Rewriter.End(cols.Last()) - q.StartOffset);
-                        var rows = Query(text).rows;
-                        if (rows.Count > 0) for (int i = 0; i < cols.Count; i++) vars[cols[i].Variable.Name] = rows.Last()[i];
-                        DoneCount(0xC1, rows.Count);
-                        break;
-                    }
                 case SelectStatement s: Result(Rw(s), Unnamed(s)); break;
                 case InsertStatement: NonQuery(Rw(st), 0xC3); break;
                 case UpdateStatement: NonQuery(Rw(st), 0xC5); break;
@@ -177,7 +151,6 @@ namespace SqlServer
                 case ViewStatementBody v:
                     {
                         var name = Rewriter.Quote(v.SchemaObjectName.BaseIdentifier.Value);
-                        if (!(v is CreateViewStatement)) Engine.Exec(con, "DROP VIEW IF EXISTS " + name);
                         var cols = v.Columns.Count > 0 ? "(" + string.Join(", ", v.Columns.Select(c => Rewriter.Quote(c.Value))) + ")" : "";
                         Engine.Exec(con, "CREATE VIEW " + name + cols + " AS " + Rw(v.SelectStatement));
                         Done(0);
@@ -191,44 +164,10 @@ namespace SqlServer
                         Done(0);
                         break;
                     }
-                case DropProcedureStatement dp:
-                    foreach (var o in dp.Objects)
-                        if (Exec("DELETE FROM __procs WHERE name=@n", ("@n", o.BaseIdentifier.Value)) == 0 && !dp.IsIfExists)
-                            throw new SqlError(3701, "Cannot drop the procedure '" + o.BaseIdentifier.Value + "', because it does not exist or you do not have permission.");
-                    Done(0);
-                    break;
-                case DropObjectsStatement d:
-                    foreach (var o in d.Objects)
-                        Engine.Exec(con, "DROP " + (d is DropViewStatement ? "VIEW " : "TABLE ") + (d.IsIfExists ? "IF EXISTS " : "") + Rewriter.Quote(o.BaseIdentifier.Value));
-                    Done(0);
-                    break;
-                case ExecuteStatement e when e.ExecuteSpecification.ExecutableEntity is ExecutableProcedureReference pr:
-                    {
-                        var ps = pr.Parameters.Select(x => (x.Variable?.Name, Eval(x.ParameterValue, sc))).ToList();
-                        var saved = (done, vars);
-                        done = 0xFF; vars = new Dictionary<string, object>(StringComparer.OrdinalIgnoreCase);
-                        try { Call(pr.ProcedureReference.ProcedureReference.Name.BaseIdentifier.Value, ps, false); }
-                        finally { (done, vars) = saved; }
-                        Done(0);
-                        break;
-                    }
-                case DeclareVariableStatement dv:
-                    foreach (var d in dv.Declarations) vars[d.VariableName.Value] = d.Value != null ? Eval(d.Value, sc) : null;
-                    break;
-                case SetVariableStatement sv: vars[sv.Variable.Name] = Eval(sv.Expression, sc); break;
                 case IfStatement i:
                     if (Equals(Eval("CASE WHEN " + Rw(i.Predicate) + " THEN 1 ELSE 0 END"), 1L)) Statement(i.ThenStatement, sc);
                     else if (i.ElseStatement != null) Statement(i.ElseStatement, sc);
                     break;
-                case BeginEndBlockStatement be:
-                    foreach (var x in be.StatementList.Statements) Statement(x, sc);
-                    break;
-                case ReturnStatement r:
-                    returnStatus = r.Expression != null ? Convert.ToInt32(Eval(r.Expression, sc)) : 0;
-                    throw new ReturnSignal();
-                case BeginTransactionStatement: Begin(); Done(0); break;
-                case CommitTransactionStatement: EndTran("COMMIT", 9); Done(0); break;
-                case RollbackTransactionStatement: EndTran("ROLLBACK", 10); Done(0); break;
                 case CreateDatabaseStatement cd:
                     {
                         var name = cd.DatabaseName.Value;
@@ -261,25 +200,7 @@ namespace SqlServer
                         Done(0);
                         break;
                     }
-                case UseStatement u: Use(u.DatabaseName.Value, t); Done(0); break;
-                case AlterTableAddTableElementStatement a:
-                    foreach (var c in a.Definition.ColumnDefinitions)
-                    {
-                        Engine.Exec(con, "ALTER TABLE " + Rewriter.Quote(a.SchemaObjectName.BaseIdentifier.Value) + " ADD COLUMN " + ColumnDef(c, sc, out _));
-                        foreach (var tr in WriteTriggers(c, a.SchemaObjectName.BaseIdentifier.Value)) Engine.Exec(con, tr);
-                    }
-                    Done(0);
-                    break;
-                case CreateIndexStatement ci:
-                    {
-                        var table = ci.OnName.BaseIdentifier.Value;
-                        Engine.Exec(con, "CREATE " + (ci.Unique ? "UNIQUE " : "") + "INDEX " + Rewriter.Quote(table + "_" + ci.Name.Value) + " ON " + Rewriter.Quote(table) +
-                            "(" + string.Join(", ", ci.Columns.Select(c => Rewriter.Quote(c.Column.MultiPartIdentifier.Identifiers.Last().Value))) + ")");
-                        Done(0);
-                        break;
-                    }
-                case TruncateTableStatement tt: NonQuery("DELETE FROM " + Rewriter.Quote(tt.TableName.BaseIdentifier.Value), 0); break;
-                case PrintStatement: case PredicateSetStatement: case SetIdentityInsertStatement: case SetRowCountStatement: break;
+                case PredicateSetStatement: break;
                 default: NonQuery(Rw(st), 0); break;
             }
         }
@@ -292,19 +213,11 @@ namespace SqlServer
         {
             identity = c.IdentityOptions != null;
             var sb = new StringBuilder(Rewriter.Quote(c.ColumnIdentifier.Value) + " ");
-            if (c.ComputedColumnExpression != null)
-                return sb.Append("GENERATED ALWAYS AS (" + Rewriter.Rw(c.ComputedColumnExpression, sc) + ")").ToString();
             var type = System.Text.RegularExpressions.Regex.Replace(Rewriter.Text(c.DataType, sc).Replace("[", "").Replace("]", ""), @"\(\s*max\s*\)", "", System.Text.RegularExpressions.RegexOptions.IgnoreCase);
             sb.Append(type);
             if (IsDateType(c)) sb.Append(" TEXT");
             if (Texts.Any(x => type.StartsWith(x, StringComparison.OrdinalIgnoreCase) && (type.Length == x.Length || !char.IsLetter(type[x.Length]))))
                 sb.Append(" COLLATE NOCASE");
-            foreach (var k in c.Constraints)
-            {
-                if (k is NullableConstraintDefinition n && !n.Nullable) sb.Append(" NOT NULL");
-                if (k is UniqueConstraintDefinition u && !u.IsPrimaryKey) sb.Append(" UNIQUE");
-            }
-            if (c.DefaultConstraint != null) sb.Append(" DEFAULT (" + Rewriter.Rw(c.DefaultConstraint.Expression, sc) + ")");
             return sb.ToString();
         }
 
@@ -345,17 +258,11 @@ namespace SqlServer
                     def = Rewriter.Quote(col) + " INTEGER PRIMARY KEY AUTOINCREMENT";
                     pk.Clear();
                 }
-                else if (identity)
-                    triggers.Add("CREATE TRIGGER " + Rewriter.Quote(name + "_" + col + "_identity") + " AFTER INSERT ON " + Rewriter.Quote(name) + " WHEN NEW." + Rewriter.Quote(col) +
-                        " IS NULL BEGIN UPDATE " + Rewriter.Quote(name) + " SET " + Rewriter.Quote(col) + " = (SELECT IFNULL(MAX(" + Rewriter.Quote(col) + "), 0) + 1 FROM " +
-                        Rewriter.Quote(name) + ") WHERE rowid = NEW.rowid; END");
                 parts.Add(def);
                 triggers.AddRange(WriteTriggers(c, name));
             }
             if (pk.Count > 0) parts.Add("PRIMARY KEY (" + string.Join(", ", pk.Select(Rewriter.Quote)) + ")");
-            foreach (var u in defs.TableConstraints.OfType<UniqueConstraintDefinition>().Where(u => !u.IsPrimaryKey))
-                parts.Add("UNIQUE (" + string.Join(", ", u.Columns.Select(c => Rewriter.Quote(c.Column.MultiPartIdentifier.Identifiers.Last().Value))) + ")");
-            Engine.Exec(con, "CREATE " + (name.StartsWith("#") ? "TEMP " : "") + "TABLE " + Rewriter.Quote(name) + " (" + string.Join(", ", parts) + ")");
+            Engine.Exec(con, "CREATE TABLE " + Rewriter.Quote(name) + " (" + string.Join(", ", parts) + ")");
             foreach (var tr in triggers) Engine.Exec(con, tr);
             Done(0);
         }
@@ -370,8 +277,8 @@ namespace SqlServer
             return cmd.ExecuteScalar() as string;
         }
 
-        /// <summary>Runs a stored procedure; the reply ends with RETURNSTATUS and DONEPROC when it is the request itself.</summary>
-        bool Call(string name, List<(string name, object value)> args, bool request = true)
+        /// <summary>Runs a stored procedure that is the request itself (its reply ends with RETURNSTATUS and DONEPROC).</summary>
+        bool Call(string name, List<(string name, object value)> args)
         {
             name = name.Replace("[", "").Replace("]", "").Split('.').Last();
             var def = Proc(name) ?? throw new SqlError(2812, "Could not find stored procedure '" + name + "'.");
@@ -386,9 +293,7 @@ namespace SqlServer
                     vars[pn] = p.Parameters[i].Value != null ? Eval(p.Parameters[i].Value, def) : null;
                 else vars[pn] = a.value;
             }
-            if (!request) { try { foreach (var st in p.StatementList.Statements) Statement(st, def); } catch (ReturnSignal) { } return true; }
             try { foreach (var st in p.StatementList.Statements) Statement(st, def); }
-            catch (ReturnSignal) { }
             catch (SqliteException e) { var (n, m) = Map(e); Fail(n, 16, m); return false; }
             return true;
         }
@@ -492,7 +397,6 @@ namespace SqlServer
             BinaryExpression b when b.BinaryExpressionType == BinaryExpressionType.Add =>
                 Hint(b.FirstExpression) == Col.NVarChar || Hint(b.SecondExpression) == Col.NVarChar ? Col.NVarChar : null,
             SearchedCaseExpression c => Hint(c.WhenClauses[0].ThenExpression) ?? (c.ElseExpression != null ? Hint(c.ElseExpression) : null),
-            FunctionCall f when f.FunctionName.Value.Equals("getdate", StringComparison.OrdinalIgnoreCase) => Col.DateTime,
             FunctionCall f when f.Parameters.Count > 0 && f.FunctionName.Value.ToLowerInvariant() is "isnull" or "coalesce" => Hint(f.Parameters[0]),
             _ => null,
         };
