@@ -148,11 +148,17 @@ Partial Public Class Form1
         TextSTR.Text = HexToString(Texthex.Text)
     End Sub
     Private Sub Butsaveqr_Click(sender As Object, e As EventArgs) Handles Butsaveqr.Click
-        If imgQR.Image Is Nothing Then Return
+        Save_Image(imgQR.Image)
+    End Sub
+    ''' <summary>
+    ''' Saves a picture as PNG to a file the user chooses; without a picture it does nothing.
+    ''' </summary>
+    Friend Shared Sub Save_Image(image As System.Drawing.Image)
+        If image Is Nothing Then Return
         Using sfd As New SaveFileDialog()
             sfd.Filter = "PNG|*.png"
             If sfd.ShowDialog() = DialogResult.OK Then
-                imgQR.Image.Save(sfd.FileName, System.Drawing.Imaging.ImageFormat.Png)
+                image.Save(sfd.FileName, System.Drawing.Imaging.ImageFormat.Png)
             End If
         End Using
     End Sub
@@ -178,7 +184,7 @@ Partial Public Class Form1
     ''' <summary>
     ''' Opens the address in the system's browser; with no browser the error is shown instead.
     ''' </summary>
-    Private Sub Open_Address(address As String)
+    Friend Shared Sub Open_Address(address As String)
         Try
             Process.Start(address)
         Catch ex As Exception

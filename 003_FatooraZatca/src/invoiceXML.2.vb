@@ -231,24 +231,14 @@ Partial Public Class invoiceXML
     End Sub
 
     Private Sub Butsaveqr_Click(sender As Object, e As EventArgs) Handles Butsaveqr.Click
-        If imgQR.Image Is Nothing Then Return
-        Using sfd As New SaveFileDialog()
-            sfd.Filter = "PNG|*.png"
-            If sfd.ShowDialog() = DialogResult.OK Then
-                imgQR.Image.Save(sfd.FileName, ImageFormat.Png)
-            End If
-        End Using
+        Form1.Save_Image(imgQR.Image)
     End Sub
 
     ''' <summary>
     ''' Opens the XML template in the system's editor; with no editor the error is shown instead.
     ''' </summary>
     Private Sub Label29_Click(sender As Object, e As EventArgs) Handles Label29.Click
-        Try
-            Process.Start("InvoiceConfig/InvoiceConfig.ini")
-        Catch ex As Exception
-            MsgBox(ex.Message)
-        End Try
+        Form1.Open_Address("InvoiceConfig/InvoiceConfig.ini")
     End Sub
 
     ''' <summary>
