@@ -144,8 +144,12 @@ Partial Public Class Form1
     ''' TextSTR.
     ''' </summary>
     Private Sub Butenc_Click(sender As Object, e As EventArgs) Handles Butenc.Click
-        Texthex.Text = BitConverter.ToString(Convert.FromBase64String(txtTextoLibre.Text.Trim)).Replace("-", "")
-        TextSTR.Text = HexToString(Texthex.Text)
+        Try
+            Texthex.Text = BitConverter.ToString(Convert.FromBase64String(txtTextoLibre.Text.Trim)).Replace("-", "")
+            TextSTR.Text = HexToString(Texthex.Text)
+        Catch ex As Exception
+            TextBox1.Text = "Error !!  66666= " & ex.Message
+        End Try
     End Sub
     Private Sub Butsaveqr_Click(sender As Object, e As EventArgs) Handles Butsaveqr.Click
         Save_Image(imgQR.Image)
@@ -163,7 +167,11 @@ Partial Public Class Form1
         End Using
     End Sub
     Private Sub Button21_Click(sender As Object, e As EventArgs) Handles Button21.Click, ToolStripStatusLabel1.Click
-        TextBox1.Text = DecodeBase64(TextBox1.Text.Trim)
+        Try
+            TextBox1.Text = DecodeBase64(TextBox1.Text.Trim)
+        Catch ex As Exception
+            TextBox1.Text = "Error !!  66666= " & ex.Message
+        End Try
     End Sub
     Private Sub Button22_Click(sender As Object, e As EventArgs) Handles Button22.Click
         TextBox1.Text = Cls_Invo_Xml_H.ComputeHash(TextBox1.Text)

@@ -62,6 +62,10 @@ Public Class QrToolsTests
             Click(Ctl(Of Button)(f, "Butenc"))
             Assert.Equal(hex, Ctl(Of TextBox)(f, "Texthex").Text)
             Assert.Equal(str, Ctl(Of TextBox)(f, "TextSTR").Text)
+            ' Text that is not Base64 is answered in the bottom box instead of ending the program.
+            Ctl(Of TextBox)(f, "txtTextoLibre").Text = "abc!"
+            Click(Ctl(Of Button)(f, "Butenc"))
+            Assert.StartsWith("Error !!  66666= ", Ctl(Of TextBox)(f, "TextBox1").Text)
         End Using
     End Sub
 
@@ -77,6 +81,9 @@ Public Class QrToolsTests
             console.Text = "YWJj"
             CType(Member(f, "ToolStripStatusLabel1"), ToolStripItem).PerformClick()
             Assert.Equal("abc", console.Text)
+            console.Text = "abc!"
+            Click(Ctl(Of Button)(f, "Button21"))
+            Assert.StartsWith("Error !!  66666= ", console.Text)
         End Using
     End Sub
 
