@@ -12,6 +12,8 @@ Module Program
             Call New Conction_DB().Fill_DataTable_1("select count(*) from units")
         Catch ex As Exception
             Call New DLLSetting_Server.UpdateDB().DatabaseCreateed()
+            ' The pool keeps the failed open above for a while; the next open must reach the new database.
+            SqlConnection.ClearAllPools()
         End Try
         Seed("units", "id,name", 1, "حبة")
         Seed("groups", "id,name", 1, "مشروبات")
