@@ -82,7 +82,13 @@ namespace SqlServer
             W.Write((byte)now.Length); W.Write(now); W.Write((byte)old.Length); W.Write(old);
         }
 
-        public void Collation() => EnvChangeBytes(7, new byte[] { 0x09, 0x04, 0xD0, 0x00, 0x34 }, new byte[0]);
+        // Arabic_CI_AS, the collation the program's databases are created with: LCID 0x0401, case-,
+        // kana- and width-insensitive, sort id 0. Clients encode varchar values in its code page, 1256.
+        public static readonly byte[] ArabicCiAs = { 0x01, 0x04, 0xD0, 0x00, 0x00 };
+        public static readonly Encoding VarCharEncoding = CodePages();
+        static Encoding CodePages() { Encoding.RegisterProvider(CodePagesEncodingProvider.Instance); return Encoding.GetEncoding(1256); }
+
+        public void Collation() => EnvChangeBytes(7, ArabicCiAs, new byte[0]);
 
         public void LoginAck()
         {
@@ -122,7 +128,7 @@ namespace SqlServer
                     case Col.Float: W.Write((byte)0x6D); W.Write((byte)8); break;
                     case Col.Decimal: W.Write((byte)0x6A); W.Write((byte)17); W.Write((byte)38); W.Write(c.scale); break;
                     case Col.DateTime: W.Write((byte)0x6F); W.Write((byte)8); break;
-                    case Col.NVarChar: W.Write((byte)0xE7); W.Write((ushort)(c.big ? 0xFFFF : 8000)); W.Write(new byte[] { 0x09, 0x04, 0xD0, 0x00, 0x34 }); break;
+                    case Col.NVarChar: W.Write((byte)0xE7); W.Write((ushort)(c.big ? 0xFFFF : 8000)); W.Write(ArabicCiAs); break;
                     case Col.Binary: W.Write((byte)0xA5); W.Write((ushort)(c.big ? 0xFFFF : 8000)); break;
                 }
                 BVarChar(c.name);
@@ -258,7 +264,7 @@ namespace SqlServer
                         else { int n = U16(); b = n == 0xFFFF ? null : Bytes(n); }
                         if (b == null) return (name, output, null);
                         if (!text) return (name, output, b);
-                        return (name, output, (t == 0xE7 || t == 0xEF) ? Encoding.Unicode.GetString(b) : Encoding.Latin1.GetString(b));
+                        return (name, output, (t == 0xE7 || t == 0xEF) ? Encoding.Unicode.GetString(b) : Tokens.VarCharEncoding.GetString(b));
                     }
                 case 0x22: case 0x23: case 0x63:
                     {
@@ -268,7 +274,7 @@ namespace SqlServer
                         if (n == -1) return (name, output, null);
                         var b = Bytes(n);
                         if (t == 0x22) return (name, output, b);
-                        return (name, output, t == 0x63 ? Encoding.Unicode.GetString(b) : Encoding.Latin1.GetString(b));
+                        return (name, output, t == 0x63 ? Encoding.Unicode.GetString(b) : Tokens.VarCharEncoding.GetString(b));
                     }
                 default: throw new NotSupportedException("parameter type 0x" + t.ToString("X2"));
             }

@@ -26,6 +26,17 @@ Public Class DatabaseJobsTests
         Next
     End Sub
 
+    ''' <summary>One statement whose values are passed as @p0, @p1, ...</summary>
+    Private Shared Sub Exec_With_Parameters(ByVal sql As String, ByVal ParamArray ps() As Object)
+        Using con As New SqlConnection(Db.Connction_String), cmd As New SqlCommand(sql, con)
+            For i = 0 To ps.Length - 1
+                cmd.Parameters.AddWithValue("@p" & i, ps(i))
+            Next
+            con.Open()
+            cmd.ExecuteNonQuery()
+        End Using
+    End Sub
+
     Private Shared Function Num(ByVal sql As String) As Decimal
         Return Convert.ToDecimal(Db.Fill_DataTable_1(sql).Rows(0)(0))
     End Function
@@ -78,9 +89,9 @@ Public Class DatabaseJobsTests
 
     <Fact>
     Public Sub Login_Returns_The_Employee_And_Records_The_Session_Until_Exit()
-        Exec("delete from Users", "delete from User_Lging", "insert into Users(id,emp,username,pwd) values(5,12,'ali','pw1')")
-        Assert.Equal("12", New Login_User().log("ali", "pw1"))
-        Assert.Equal("ali", Db.Get_Colum_One_Val("Username", "User_Lging", "User_id=5"))
+        Exec("delete from Users", "delete from User_Lging", "insert into Users(id,emp,username,pwd) values(5,12,N'سارة','pw1')")
+        Assert.Equal("12", New Login_User().log("سارة", "pw1"))
+        Assert.Equal("سارة", Db.Get_Colum_One_Val("Username", "User_Lging", "User_id=5"))
         Assert.True(Login_User.Eixt_User("5"))
         Assert.Equal(0, Db.Get_Colum_Count("User_id", "User_Lging"))
     End Sub
@@ -157,8 +168,9 @@ Public Class DatabaseJobsTests
 
     <Fact>
     Public Sub User_Setting_Is_Applied_To_The_Form()
-        Exec("delete from UserSetting", "insert into UserSetting(FontName,FontSize,StyleName,ForeColor,BackColor,user_id,ActiveSett) values('Tahoma',12,N'عريض'," &
-             Color.Red.ToArgb() & "," & Color.Yellow.ToArgb() & ",1,1)")
+        Exec("delete from UserSetting")
+        Exec_With_Parameters("insert into UserSetting(FontName,FontSize,StyleName,ForeColor,BackColor,user_id,ActiveSett) values('Tahoma',12,N'عريض',@p0,@p1,1,1)",
+                             Color.Red.ToArgb(), Color.Yellow.ToArgb())
         MainClass.UserID = 1
         MainClass.RefreshUserSettingCache()
         Using f As New Form, p As New Panel, b As New Button
@@ -276,9 +288,9 @@ Public Class DatabaseJobsTests
     Public Sub Stock_Balance_Adds_Purchases_And_Takes_Sales_Up_To_The_Date()
         Items()
         Exec("delete from Inv", "delete from Inv_Sub", "insert into Inv(IS_Buy,safe,date) values(1,1,'20260110')")
-        Exec("insert into Inv_Sub(proc_id,currency_from,val) values(" & Db.Max_ID("proc_id", "Inv") & ",1,10)",
-             "insert into Inv(IS_Buy,safe,date) values(0,1,'20260112')")
-        Exec("insert into Inv_Sub(proc_id,currency_from,val) values(" & Db.Max_ID("proc_id", "Inv") & ",1,3)")
+        Exec("insert into Inv_Sub(proc_id,currency_from,val) values((select max(proc_id) from Inv),1,10)",
+             "insert into Inv(IS_Buy,safe,date) values(0,1,'20260112')",
+             "insert into Inv_Sub(proc_id,currency_from,val) values((select max(proc_id) from Inv),1,3)")
         Dim t = Cls_Stores_Gard.Get_Stores_Balances("1", #1/31/2026#)
         Assert.Equal(7D, Convert.ToDecimal(t.Rows(0)("balanc")))
         Assert.Equal(14D, Convert.ToDecimal(t.Rows(0)("Sum_Cust")))
@@ -329,7 +341,8 @@ Public Class DatabaseJobsTests
     Public Sub Backup_Writes_The_File_Into_Path_BackUp()
         Dim dir = Path.Combine(Path.GetTempPath(), "bk" & Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(dir)
-        Exec("delete from System_Initialization", "insert into System_Initialization(Path_BackUp) values(N'" & dir & "')")
+        Exec("delete from System_Initialization")
+        Exec_With_Parameters("insert into System_Initialization(Path_BackUp) values(@p0)", dir)
         Dim g As New Cls_Gneral_Opthions
         Assert.True(g.BackUp_DB())
         Assert.Single(Directory.GetFiles(dir, "BackUp_Project_Store_*.back"))

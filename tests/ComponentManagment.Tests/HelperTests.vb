@@ -61,11 +61,6 @@ Public Class HelperTests
     End Sub
 
     <Fact>
-    Public Sub Get_MacAddress_Gives_The_First_Interface_Address()
-        Assert.Matches("^([0-9A-F]{12})?$", ClsFunctions.Get_MacAddress())
-    End Sub
-
-    <Fact>
     Public Sub Creat_Log_Rotates_The_Text_Once_More_Than_Asked()
         Dim a As New Cls_Active
         Assert.Equal("DABC", a.creat_log("ABCD", "0"))

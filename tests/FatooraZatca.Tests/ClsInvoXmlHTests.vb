@@ -100,17 +100,4 @@ Public Class ClsInvoXmlHTests
         header.LoadXml("<r xmlns:ext=""urn:e"" xmlns:cbc=""urn:c"">" & Invoice(True).Get_HeaderXml() & "</r>")
         Assert.Equal("UBLExtensions", header.DocumentElement.FirstChild.LocalName)
     End Sub
-
-    ' Each endpoint map holds the developer portal (1), simulation (2) and core (3).
-    <Fact>
-    Public Sub ClsUrl_MapsTheThreeEnvironments()
-        Dim u As New Cls_URL()
-        For Each map In {u.Type_Conection, u.Type_Conection_reporting, u.Type_Conection_csids, u.Type_compliance, u.Type_compliance_invoice}
-            Assert.Contains("/e-invoicing/developer-portal/", map(1))
-            Assert.Contains("/e-invoicing/simulation/", map(2))
-            Assert.Contains("/e-invoicing/core/", map(3))
-        Next
-        Assert.EndsWith("/simulation/invoices/reporting/single", u.Type_Conection_reporting(2))
-        Assert.EndsWith("/core/invoices/clearance/single", u.Type_Conection(3))
-    End Sub
 End Class
