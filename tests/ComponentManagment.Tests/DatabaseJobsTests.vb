@@ -26,17 +26,6 @@ Public Class DatabaseJobsTests
         Next
     End Sub
 
-    ''' <summary>One statement whose values are passed as @p0, @p1, ...</summary>
-    Private Shared Sub Exec_With_Parameters(ByVal sql As String, ByVal ParamArray ps() As Object)
-        Using con As New SqlConnection(Db.Connction_String), cmd As New SqlCommand(sql, con)
-            For i = 0 To ps.Length - 1
-                cmd.Parameters.AddWithValue("@p" & i, ps(i))
-            Next
-            con.Open()
-            cmd.ExecuteNonQuery()
-        End Using
-    End Sub
-
     Private Shared Function Num(ByVal sql As String) As Decimal
         Return Convert.ToDecimal(Db.Fill_DataTable_1(sql).Rows(0)(0))
     End Function
@@ -169,8 +158,8 @@ Public Class DatabaseJobsTests
     <Fact>
     Public Sub User_Setting_Is_Applied_To_The_Form()
         Exec("delete from UserSetting")
-        Exec_With_Parameters("insert into UserSetting(FontName,FontSize,StyleName,ForeColor,BackColor,user_id,ActiveSett) values('Tahoma',12,N'عريض',@p0,@p1,1,1)",
-                             Color.Red.ToArgb(), Color.Yellow.ToArgb())
+        SyncTests.Exec(Db.Connction_String, "insert into UserSetting(FontName,FontSize,StyleName,ForeColor,BackColor,user_id,ActiveSett) values('Tahoma',12,N'عريض',@p0,@p1,1,1)",
+                       Color.Red.ToArgb(), Color.Yellow.ToArgb())
         MainClass.UserID = 1
         MainClass.RefreshUserSettingCache()
         Using f As New Form, p As New Panel, b As New Button
@@ -342,7 +331,7 @@ Public Class DatabaseJobsTests
         Dim dir = Path.Combine(Path.GetTempPath(), "bk" & Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(dir)
         Exec("delete from System_Initialization")
-        Exec_With_Parameters("insert into System_Initialization(Path_BackUp) values(@p0)", dir)
+        SyncTests.Exec(Db.Connction_String, "insert into System_Initialization(Path_BackUp) values(@p0)", dir)
         Dim g As New Cls_Gneral_Opthions
         Assert.True(g.BackUp_DB())
         Assert.Single(Directory.GetFiles(dir, "BackUp_Project_Store_*.back"))

@@ -59,7 +59,7 @@ Public Class SyncTests
         If balloon IsNot Nothing Then balloon.SetValue(theme, Nothing)
     End Sub
 
-    Private Shared Sub Exec(ByVal cs As String, ByVal sql As String, ParamArray ps() As Object)
+    Friend Shared Sub Exec(ByVal cs As String, ByVal sql As String, ParamArray ps() As Object)
         Using con As New SqlConnection(cs), cmd As New SqlCommand(sql, con)
             For i = 0 To ps.Length - 1
                 cmd.Parameters.AddWithValue("@p" & i, ps(i))
