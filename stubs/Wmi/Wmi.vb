@@ -1,6 +1,7 @@
-' Stand-in for the Windows WMI service (the "winmgmts:" moniker of GetObject), which Mono has not.
-' A global Module, so that a GetObject call in a project that references this library finds it before
-' Microsoft.VisualBasic's. Only the two classes the callers read are answered, from this machine.
+' Stand-in for the Windows WMI service (the "winmgmts:" moniker of GetObject, and System.Management's
+' ManagementObjectSearcher), which Mono has not. A global Module, so that a GetObject call in a project
+' that references this library finds it before Microsoft.VisualBasic's. Only the three classes the
+' callers read are answered, from this machine.
 Imports System.IO
 Imports System.Linq
 
@@ -16,6 +17,7 @@ Public Class WmiService
         Select Case ClassName.ToLowerInvariant()
             Case "win32_baseboard" : Return {New Win32_BaseBoard}
             Case "win32_processor" : Return Processors()
+            Case "win32_bios" : Return {New Win32_BIOS}
         End Select
         Throw New ArgumentException("Class not found: " & ClassName)
     End Function
@@ -36,14 +38,28 @@ Public Class Win32_BaseBoard
     ''' <summary>The board serial of the firmware tables, else the machine id.</summary>
     Public ReadOnly Property SerialNumber As String
         Get
-            For Each f In {"/sys/class/dmi/id/board_serial", "/etc/machine-id"}
-                Try
-                    Dim s As String = File.ReadAllText(f).Trim()
-                    If s.Length > 0 Then Return s
-                Catch ex As Exception
-                End Try
-            Next
-            Return ""
+            Return Serial("/sys/class/dmi/id/board_serial")
+        End Get
+    End Property
+
+    ''' <summary>The given file of the firmware tables, else the machine id.</summary>
+    Friend Shared Function Serial(ByVal firmwareFile As String) As String
+        For Each f In {firmwareFile, "/etc/machine-id"}
+            Try
+                Dim s As String = File.ReadAllText(f).Trim()
+                If s.Length > 0 Then Return s
+            Catch ex As Exception
+            End Try
+        Next
+        Return ""
+    End Function
+End Class
+
+Public Class Win32_BIOS
+    ''' <summary>The system serial of the firmware tables, else the machine id.</summary>
+    Public ReadOnly Property SerialNumber As String
+        Get
+            Return Win32_BaseBoard.Serial("/sys/class/dmi/id/product_serial")
         End Get
     End Property
 End Class
@@ -68,3 +84,32 @@ Public Class Win32_Processor
         ProcessorId = edx.ToString("X8") & eax.ToString("X8")
     End Sub
 End Class
+
+Namespace System.Management
+    ''' <summary>Answers "SELECT … FROM &lt;class&gt;" through the WMI stand-in.</summary>
+    Public Class ManagementObjectSearcher
+        Private ReadOnly Query As String
+
+        Public Sub New(ByVal queryString As String)
+            Query = queryString
+        End Sub
+
+        Public Function [Get]() As ManagementObject()
+            Return New WmiService().ExecQuery(Query).Select(Function(o) New ManagementObject(o)).ToArray()
+        End Function
+    End Class
+
+    Public Class ManagementObject
+        Private ReadOnly Instance As Object
+
+        Friend Sub New(ByVal instance As Object)
+            Me.Instance = instance
+        End Sub
+
+        Default Public ReadOnly Property Item(ByVal propertyName As String) As Object
+            Get
+                Return CallByName(Instance, propertyName, CallType.Get)
+            End Get
+        End Property
+    End Class
+End Namespace

@@ -60,6 +60,7 @@ Public Class GatewayTests
                 Click(f, step1To5)
             Next
             Assert.True(File.Exists("64/publickey.bin"), console.Text)
+            Assert.Matches("(?m)^SN=1-Info\|2-Info\|3-\S+", File.ReadAllText("64/csr_config.txt"))
             Dim csr = File.ReadAllText("64/taxpayer.csr")
             Assert.Contains("BEGIN CERTIFICATE REQUEST", csr)
             Assert.Equal(Convert.ToBase64String(System.Text.Encoding.ASCII.GetBytes(csr)), Ctl(Of TextBox)(f, "cst2").Text)
