@@ -381,10 +381,8 @@ Public Class Cls_Invo_Xml_H
     Public P_cbcPayableAmountcurrencyIDSAR As String = ""
     Public InvoiceDone As String = GetSettingItem("InvoiceConfig/InvoiceConfig.ini", "216").Trim
     ''' <summary>
-    ''' Set True by the first Get_TaxSubtotal call that writes the cac:TaxTotal amount, and never
-    ''' reset on this instance. It makes only one subtotal group per document carry that amount.
-    ''' Because it survives across calls, a second Create_XmlString on the same object behaves
-    ''' differently for invoices with no "S" lines. Use one instance per invoice.
+    ''' Set True by the first Get_TaxSubtotal call that writes the cac:TaxTotal amount, and reset by
+    ''' each Create_XmlString. It makes only one subtotal group per document carry that amount.
     ''' </summary>
     Private is_cbcTaxAmountcurrencyIDSAR As Boolean = False
     ''' <summary>
@@ -393,7 +391,10 @@ Public Class Cls_Invo_Xml_H
     ''' </summary>
     Public Function Create_XmlString(ByVal P_Cls_Invo_Xml_D As List(Of Cls_Invo_Xml_D))
         Try
-
+            ' Each call builds a new document: the lines and the tax-amount flag of an earlier call
+            ' on this object are dropped.
+            fatora_line = ""
+            is_cbcTaxAmountcurrencyIDSAR = False
             Dim header As String = Get_HeaderXml()
             cbcID = "<cbc:ID>" & EscapeXmlText(P_cbcID) & "</cbc:ID>"
             ' A new GUID on every call, so rebuilding the same invoice gives it a new UUID.
@@ -535,10 +536,10 @@ Public Class Cls_Invo_Xml_H
             Dim cbcAllowanceChargeDONEIs As String = String.Empty
 
             ' P_currencyID is a String compared numerically through late-bound conversion. "12.5"
-            ' gives True. An empty or non-numeric value throws InvalidCastException, which the
-            ' outer Try swallows, leaving XML02 unchanged. The document-level discount block is
+            ' gives True; the empty default means no discount. A non-numeric value throws
+            ' InvalidCastException to the caller. The document-level discount block is
             ' written only for a positive value, formatted "0.00", so "12.5" becomes "12.50".
-            If P_currencyID > 0 Then
+            If P_currencyID <> "" AndAlso P_currencyID > 0 Then
                 currencyID = GetSettingItem("InvoiceConfig/InvoiceConfig.ini", "125").Trim & System.Convert.ToDecimal(P_currencyID).ToString("0.00").Trim & GetSettingItem("InvoiceConfig/InvoiceConfig.ini", "126").Trim
                 schemeAgencyID = GetSettingItem("InvoiceConfig/InvoiceConfig.ini", "128").Trim & P_schemeAgencyID.Trim & GetSettingItem("InvoiceConfig/InvoiceConfig.ini", "129").Trim
                 cbcPercent = GetSettingItem("InvoiceConfig/InvoiceConfig.ini", "130").Trim & P_cbcPercent.Trim & GetSettingItem("InvoiceConfig/InvoiceConfig.ini", "131").Trim
@@ -565,8 +566,8 @@ Public Class Cls_Invo_Xml_H
             cbcLineExtensionAmountcurrencyIDSAR = GetSettingItem("InvoiceConfig/InvoiceConfig.ini", "163").Trim & P_cbcLineExtensionAmountcurrencyIDSAR.Trim & GetSettingItem("InvoiceConfig/InvoiceConfig.ini", "164").Trim
             cbcTaxExclusiveAmountcurrencyIDSAR = GetSettingItem("InvoiceConfig/InvoiceConfig.ini", "165").Trim & P_cbcTaxExclusiveAmountcurrencyIDSAR.Trim & GetSettingItem("InvoiceConfig/InvoiceConfig.ini", "166").Trim
             ' The tax-inclusive amount is computed rather than passed in: 100 exclusive plus 15
-            ' tax gives "115.00". Both inputs must parse as numbers. An empty string throws, and
-            ' the catch keeps the old XML02.
+            ' tax gives "115.00". Both inputs must parse as numbers. An empty string throws to
+            ' the caller.
             cbcTaxInclusiveAmountcurrencyIDSAR = GetSettingItem("InvoiceConfig/InvoiceConfig.ini", "167").Trim & (System.Convert.ToDouble(P_cbcTaxExclusiveAmountcurrencyIDSAR) + System.Convert.ToDouble(P_cbcTaxAmountcurrencyIDSAR)).ToString("0.00") & GetSettingItem("InvoiceConfig/InvoiceConfig.ini", "168").Trim
             cbcAllowanceTotalAmountcurrencyIDSAR = GetSettingItem("InvoiceConfig/InvoiceConfig.ini", "169").Trim & P_cbcAllowanceTotalAmountcurrencyIDSAR.Trim & GetSettingItem("InvoiceConfig/InvoiceConfig.ini", "170").Trim
             cbcPayableAmountcurrencyIDSAR = GetSettingItem("InvoiceConfig/InvoiceConfig.ini", "173").Trim & P_cbcPayableAmountcurrencyIDSAR.Trim & GetSettingItem("InvoiceConfig/InvoiceConfig.ini", "174").Trim
@@ -661,9 +662,7 @@ Public Class Cls_Invo_Xml_H
 
                     counter += 1
 
-                    ' fatora_line here is the class field, appended with &= and never cleared.
-                    ' Calling Create_XmlString twice on one instance therefore repeats the first
-                    ' invoice's lines in the second document.
+                    ' fatora_line here is the class field, cleared at the start of each call.
                     fatora_line &= cacInvoiceLine.Trim & vbNewLine _
                                 & cbcIDNEWN.Trim & vbNewLine _
                                 & cbcInvoicedQuantityunitCodePCE.Trim & vbNewLine _
@@ -731,7 +730,6 @@ Public Class Cls_Invo_Xml_H
                        & cacSignature.Trim & vbNewLine _
                       & cbcID_cacSignature.Trim & vbNewLine _
                       & cbcSignatureMethod.Trim & vbNewLine _
-                      & cbcSignatureMethod.Trim & vbNewLine _
                       & cacSignatureDONE.Trim & vbNewLine _
                       & cacAccountingSupplierParty.Trim & vbNewLine _
                       & cacParty.Trim & vbNewLine _
@@ -788,10 +786,10 @@ Public Class Cls_Invo_Xml_H
                       & InvoiceDone.Trim
 
         Catch ex As Exception
-
+            ' On any failure the previous document is dropped and the error goes to the caller.
+            XML02 = Nothing
+            Throw
         End Try
-        ' The catch is empty, so on any failure this returns whatever XML02 already held. That is
-        ' Nothing on a fresh instance, or the previous invoice's document on a reused one.
         Return XML02
     End Function
     ''' <summary>
@@ -1028,9 +1026,9 @@ Public Class Cls_Invo_Xml_H
             CertificateContent = Certificate_End.Trim
 
             PrivateKey = P_privet_Key.Trim
-            ' The unsigned file is expected at path\nameInvNo.xml, even when path is blank and the
-            ' signed copy is saved through the dialog.
-            Patchuser = path & "\" & nameInvNo & ".xml"
+            ' The unsigned file is expected at path\nameInvNo.xml, or, when path is blank, where
+            ' Xml_Save last wrote it through the dialog.
+            Patchuser = If(String.IsNullOrWhiteSpace(path), Inv_XML_Path, path & "\" & nameInvNo & ".xml")
 
             If String.IsNullOrWhiteSpace(CertificateContent) OrElse String.IsNullOrWhiteSpace(PrivateKey) Then
                 Return False

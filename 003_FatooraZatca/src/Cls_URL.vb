@@ -48,7 +48,7 @@ Public Class Cls_URL
 
         Type_compliance_invoice = New Dictionary(Of Integer, String)
         Type_compliance_invoice.Add(1, "https://gw-fatoora.zatca.gov.sa/e-invoicing/developer-portal/compliance/invoices")
-        Type_compliance_invoice.Add(2, "https://gw-fatoora.zatca.gov.sa/e-invoicing/simulation/precompliance/invoices")
+        Type_compliance_invoice.Add(2, "https://gw-fatoora.zatca.gov.sa/e-invoicing/simulation/compliance/invoices")
         Type_compliance_invoice.Add(3, "https://gw-fatoora.zatca.gov.sa/e-invoicing/core/compliance/invoices")
     End Sub
 End Class

@@ -31,7 +31,8 @@ Public Class Csr_Config
             ' الحصول على الرقم التسلسلي
             For Each obj As ManagementObject In searcher.Get()
                 ' If WMI returns several BIOS objects, the last one wins.
-                serialNumber = obj("SerialNumber")?.ToString()
+                ' A null serial, as many virtual machines report, counts as empty.
+                serialNumber = If(obj("SerialNumber")?.ToString(), "")
             Next
         Catch ex As Exception
             ' معالجة الأخطاء في حال حدوث مشكلة

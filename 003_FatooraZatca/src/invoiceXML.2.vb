@@ -43,9 +43,8 @@ Partial Public Class invoiceXML
             Dim originalValue3 As Decimal = 966
             Dim originalValue4 As Decimal = 2
             Dim originalValue5 As Decimal = 15
-            ' The string is converted to Decimal by the current culture's number format.
-            Dim originalValue6 As Decimal = "144.90"
-            Dim originalValue7 As Decimal = "1108.90"
+            Dim originalValue6 As Decimal = 144.90D
+            Dim originalValue7 As Decimal = 1108.90D
 
 
             ' Adds one sample row with every number formatted to two decimals, so 22 becomes
@@ -118,18 +117,19 @@ Partial Public Class invoiceXML
     End Function
     Public Function GetSettingItem(ByVal File As String, ByVal Identifier As String) As String
         Try
-            Dim sr As New StreamReader(File)
-            Dim txt As String = ""
-            Do While sr.Peek <> -1
-                Dim lineText As String = sr.ReadLine
-                If lineText.ToLower.StartsWith(Identifier.ToLower & "=") Then
-                    ' Skips the identifier, the equals sign and one more character, so lines are
-                    ' read as "key= value": "3= abc" gives "abc". Matching ignores case, a later
-                    ' matching line overrides an earlier one, and a missing key returns "".
-                    txt = lineText.Substring(Identifier.Length + 2)
-                End If
-            Loop
-            Return txt
+            Using sr As New StreamReader(File)
+                Dim txt As String = ""
+                Do While sr.Peek <> -1
+                    Dim lineText As String = sr.ReadLine
+                    If lineText.ToLower.StartsWith(Identifier.ToLower & "=") Then
+                        ' Skips the identifier, the equals sign and one more character, so lines are
+                        ' read as "key= value": "3= abc" gives "abc". Matching ignores case, a later
+                        ' matching line overrides an earlier one, and a missing key returns "".
+                        txt = lineText.Substring(Identifier.Length + 2)
+                    End If
+                Loop
+                Return txt
+            End Using
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical, "Alert")
         End Try

@@ -22,8 +22,8 @@ Partial Public Class invoiceXML
             Databarcood.AllowUserToAddRows = False
             Try
                 Dim mtRow As Boolean = True
-                ' Loop through all rows
-                For Each selectedRow As DataGridViewRow In Databarcood.Rows
+                ' Loop through a copy of the rows, so that removing one skips none
+                For Each selectedRow As DataGridViewRow In Databarcood.Rows.Cast(Of DataGridViewRow)().ToList()
                     mtRow = True
 
                     ' Loop through cells in the current row
@@ -62,7 +62,7 @@ Partial Public Class invoiceXML
             Dim P2 As String = GetSettingItem("InvoiceConfig/InvoiceConfig.ini", "2").Trim
 
             Dim P3 As String = "<cbc:ProfileID>reporting:1.0</cbc:ProfileID>"
-            Dim P4 As String = "<cbc:ID>" & ComPIH.Text.Trim & "</cbc:ID>"
+            Dim P4 As String = "<cbc:ID>" & System.Security.SecurityElement.Escape(ComPIH.Text.Trim) & "</cbc:ID>"
 
             ' A new UUID is generated on every click, so two runs on the same data never produce
             ' the same document. UUIDte shows the value written into this run's XML.
@@ -93,7 +93,7 @@ Partial Public Class invoiceXML
             Dim P10_1 As String = "<cac:BillingReference>"
             Dim P10_11 As String = "<cac:InvoiceDocumentReference>"
 
-            Dim P10_12 As String = "<cbc:ID>" & Referencetotheinvoice.Text.Trim & "</cbc:ID>"
+            Dim P10_12 As String = "<cbc:ID>" & System.Security.SecurityElement.Escape(Referencetotheinvoice.Text.Trim) & "</cbc:ID>"
             Dim P10_13 As String = "</cac:InvoiceDocumentReference>"
             Dim P10_14 As String = "</cac:BillingReference>"
 
@@ -125,9 +125,9 @@ Partial Public Class invoiceXML
             Dim P21 As String = GetSettingItem("InvoiceConfig/InvoiceConfig.ini", "17").Trim
             Dim P22 As String = GetSettingItem("InvoiceConfig/InvoiceConfig.ini", "18").Trim
             Dim P23 As String = GetSettingItem("InvoiceConfig/InvoiceConfig.ini", "19").Trim
-            ' Form text is joined into the XML without escaping. Characters such as & or < in any
-            ' text box or grid cell go into the output as they are, and the values must already be
-            ' valid XML character data.
+            ' Form text is joined into the XML as it is, except the free texts (invoice number,
+            ' reference, company name, note, item name), whose & and < are escaped. Other values
+            ' must already be valid XML character data.
             Dim P24 As String = GetSettingItem("InvoiceConfig/InvoiceConfig.ini", "20").Trim & TextQR.Text.Trim & GetSettingItem("InvoiceConfig/InvoiceConfig.ini", "21").Trim
             Dim P25 As String = GetSettingItem("InvoiceConfig/InvoiceConfig.ini", "22").Trim
             Dim P26 As String = GetSettingItem("InvoiceConfig/InvoiceConfig.ini", "23").Trim
@@ -173,7 +173,7 @@ Partial Public Class invoiceXML
             Dim P52 As String = GetSettingItem("InvoiceConfig/InvoiceConfig.ini", "61").Trim
             Dim P53 As String = GetSettingItem("InvoiceConfig/InvoiceConfig.ini", "62").Trim
 
-            Dim P54 As String = GetSettingItem("InvoiceConfig/InvoiceConfig.ini", "63").Trim & cbcRegistrationNametext.Text.Trim & GetSettingItem("InvoiceConfig/InvoiceConfig.ini", "64").Trim
+            Dim P54 As String = GetSettingItem("InvoiceConfig/InvoiceConfig.ini", "63").Trim & System.Security.SecurityElement.Escape(cbcRegistrationNametext.Text.Trim) & GetSettingItem("InvoiceConfig/InvoiceConfig.ini", "64").Trim
             Dim P55 As String = GetSettingItem("InvoiceConfig/InvoiceConfig.ini", "65").Trim
             Dim P56 As String = GetSettingItem("InvoiceConfig/InvoiceConfig.ini", "66").Trim
             Dim P57 As String = GetSettingItem("InvoiceConfig/InvoiceConfig.ini", "67").Trim
@@ -221,7 +221,7 @@ Partial Public Class invoiceXML
             Dim P793 As String = GetSettingItem("InvoiceConfig/InvoiceConfig.ini", "114").Trim
 
             Dim P80 As String = GetSettingItem("InvoiceConfig/InvoiceConfig.ini", "115").Trim & CombocacPaymentMeans.Text.Trim & GetSettingItem("InvoiceConfig/InvoiceConfig.ini", "116").Trim
-            Dim P81 As String = "<cbc:InstructionNote>" & InstructionNote.Text.Trim & "</cbc:InstructionNote>"
+            Dim P81 As String = "<cbc:InstructionNote>" & System.Security.SecurityElement.Escape(InstructionNote.Text.Trim) & "</cbc:InstructionNote>"
             Dim P8122 As String = GetSettingItem("InvoiceConfig/InvoiceConfig.ini", "117").Trim
 
             Dim P82 As String = GetSettingItem("InvoiceConfig/InvoiceConfig.ini", "118").Trim
@@ -315,9 +315,10 @@ Partial Public Class invoiceXML
                 End If
 
 
-                ' The sum at 272 reads ValueTax, which is only refreshed when Cheline is checked.
-                ' With Cheline off, ValueTax keeps whatever value it held before.
+                ' The sum reads ValueTax, which is only refreshed when Cheline is checked; with
+                ' Cheline off, it is taken from this row's tax cell here.
                 If Chectottax.Checked = True Then
+                    If Cheline.Checked = False Then ValueTax = Databarcood.Item(6, RowC).Value
                     ' Example: 200 + 30 = 230, written as "230.00".
                     ValueTaxandTotal = Databarcood.Item(3, RowC).Value + ValueTax
 
@@ -331,7 +332,7 @@ Partial Public Class invoiceXML
 
                 Dim line22 As String = GetSettingItem("InvoiceConfig/InvoiceConfig.ini", "188").Trim
                 Dim line23 As String = GetSettingItem("InvoiceConfig/InvoiceConfig.ini", "189").Trim
-                Dim line9 As String = GetSettingItem("InvoiceConfig/InvoiceConfig.ini", "190").Trim & Databarcood.Item(0, RowC).Value & GetSettingItem("InvoiceConfig/InvoiceConfig.ini", "191").Trim
+                Dim line9 As String = GetSettingItem("InvoiceConfig/InvoiceConfig.ini", "190").Trim & System.Security.SecurityElement.Escape(Databarcood.Item(0, RowC).Value) & GetSettingItem("InvoiceConfig/InvoiceConfig.ini", "191").Trim
 
 
 
@@ -367,7 +368,7 @@ Partial Public Class invoiceXML
             Dim P98 As String = GetSettingItem("InvoiceConfig/InvoiceConfig.ini", "216").Trim
             ' This fixed sequence defines the document layout. The line blocks come after P97 and
             ' before the closing fragment P98.
-            XML02 = P1.Trim & vbCrLf & P2.Trim & vbCrLf & P3.Trim & vbCrLf & P4.Trim & vbCrLf & P5.Trim & vbCrLf & P6.Trim & vbCrLf & P7.Trim & vbCrLf & P8.Trim & vbCrLf & P9.Trim & vbCrLf & P10.Trim & vbCrLf & P10_1.Trim & vbCrLf & P10_11.Trim & vbCrLf & P10_12.Trim & vbCrLf & P10_13 & vbCrLf & P10_14 & vbCrLf & P11.Trim & vbCrLf & P12.Trim & vbCrLf & P13.Trim & vbCrLf & P14.Trim & vbCrLf & P15.Trim & vbCrLf & P16.Trim & vbCrLf & P17.Trim & vbCrLf & P18.Trim & vbCrLf & P19.Trim & vbCrLf & P20.Trim & vbCrLf & P21.Trim & vbCrLf & P22.Trim & vbCrLf & P23.Trim & vbCrLf & P24.Trim & vbCrLf & P25.Trim & vbCrLf & P26.Trim & vbCrLf & P27.Trim & vbCrLf & P28.Trim & vbCrLf & P29.Trim & vbCrLf & P29.Trim & vbCrLf & P30.Trim & vbCrLf & P31.Trim & vbCrLf & P32.Trim & vbCrLf & P33.Trim & vbCrLf & P34.Trim & vbCrLf & P37.Trim & vbCrLf & P38.Trim & vbCrLf & P39.Trim & vbCrLf & P40.Trim & vbCrLf & P410.Trim & vbCrLf & P41.Trim & vbCrLf & P42.Trim & vbCrLf & P43.Trim & vbCrLf & P44.Trim & vbCrLf & P45.Trim & vbCrLf & P46.Trim & vbCrLf & P475.Trim & vbCrLf & P476.Trim & vbCrLf & P477.Trim & vbCrLf & P48.Trim & vbCrLf & P49.Trim & vbCrLf & P50.Trim & vbCrLf & P51.Trim & vbCrLf & P52.Trim & vbCrLf & P53.Trim & vbCrLf & P54.Trim & vbCrLf & P55.Trim & vbCrLf & P56.Trim & vbCrLf & P57.Trim & vbCrLf & P58.Trim & vbCrLf & P59.Trim & vbCrLf & P60.Trim & vbCrLf & P61.Trim & vbCrLf & P62.Trim & vbCrLf & P63.Trim & vbCrLf & P64.Trim & vbCrLf & P65.Trim & vbCrLf & P66.Trim & vbCrLf & P67.Trim & vbCrLf & P68.Trim & vbCrLf & P69.Trim & vbCrLf & P70.Trim & vbCrLf & P71.Trim & vbCrLf & P72.Trim & vbCrLf & P73.Trim & vbCrLf & P742.Trim & vbCrLf & P743.Trim & vbCrLf & P744.Trim & vbCrLf & P745.Trim & vbCrLf & P746.Trim & vbCrLf & P747.Trim & vbCrLf & P748.Trim & vbCrLf & P749.Trim & vbCrLf & P750.Trim & vbCrLf & P751.Trim & vbCrLf & P76.Trim & vbCrLf & P77.Trim & vbCrLf & P78.Trim & vbCrLf & P79.Trim & vbCrLf & P791.Trim & vbCrLf & P792.Trim & vbCrLf & P793.Trim & vbCrLf & P80.Trim & vbCrLf & P81.Trim & vbCrLf & P8122.Trim & vbCrLf & P82.Trim & vbCrLf & P83.Trim & vbCrLf & P84.Trim & vbCrLf & P85.Trim & vbCrLf & P86.Trim & vbCrLf & P87.Trim & vbCrLf & P88.Trim & vbCrLf & P881.Trim & vbCrLf & P882.Trim & vbCrLf & P89.Trim & vbCrLf & P90.Trim & vbCrLf & P91.Trim & vbCrLf & P92.Trim & vbCrLf & P93.Trim & vbCrLf & P94.Trim & vbCrLf & P95.Trim & vbCrLf & P951.Trim & vbCrLf & P952.Trim & vbCrLf & P953.Trim & vbCrLf & P954.Trim & vbCrLf & P955.Trim & vbCrLf & P956.Trim & vbCrLf & P957.Trim & vbCrLf & P958.Trim & vbCrLf & P959.Trim & vbCrLf & P960.Trim & vbCrLf & P961.Trim & vbCrLf & P962.Trim & vbCrLf & P963.Trim & vbCrLf & P964.Trim & vbCrLf & P965.Trim & vbCrLf & P966.Trim & vbCrLf & P967.Trim & vbCrLf & P9671.Trim & vbCrLf & P96.Trim & vbCrLf & P9672.Trim & vbCrLf & P968.Trim & vbCrLf & P97.Trim & vbCrLf & fatora_line & P98.Trim
+            XML02 = P1.Trim & vbCrLf & P2.Trim & vbCrLf & P3.Trim & vbCrLf & P4.Trim & vbCrLf & P5.Trim & vbCrLf & P6.Trim & vbCrLf & P7.Trim & vbCrLf & P8.Trim & vbCrLf & P9.Trim & vbCrLf & P10.Trim & vbCrLf & P10_1.Trim & vbCrLf & P10_11.Trim & vbCrLf & P10_12.Trim & vbCrLf & P10_13 & vbCrLf & P10_14 & vbCrLf & P11.Trim & vbCrLf & P12.Trim & vbCrLf & P13.Trim & vbCrLf & P14.Trim & vbCrLf & P15.Trim & vbCrLf & P16.Trim & vbCrLf & P17.Trim & vbCrLf & P18.Trim & vbCrLf & P19.Trim & vbCrLf & P20.Trim & vbCrLf & P21.Trim & vbCrLf & P22.Trim & vbCrLf & P23.Trim & vbCrLf & P24.Trim & vbCrLf & P25.Trim & vbCrLf & P26.Trim & vbCrLf & P27.Trim & vbCrLf & P28.Trim & vbCrLf & P29.Trim & vbCrLf & P30.Trim & vbCrLf & P31.Trim & vbCrLf & P32.Trim & vbCrLf & P33.Trim & vbCrLf & P34.Trim & vbCrLf & P37.Trim & vbCrLf & P38.Trim & vbCrLf & P39.Trim & vbCrLf & P40.Trim & vbCrLf & P410.Trim & vbCrLf & P41.Trim & vbCrLf & P42.Trim & vbCrLf & P43.Trim & vbCrLf & P44.Trim & vbCrLf & P45.Trim & vbCrLf & P46.Trim & vbCrLf & P475.Trim & vbCrLf & P476.Trim & vbCrLf & P477.Trim & vbCrLf & P48.Trim & vbCrLf & P49.Trim & vbCrLf & P50.Trim & vbCrLf & P51.Trim & vbCrLf & P52.Trim & vbCrLf & P53.Trim & vbCrLf & P54.Trim & vbCrLf & P55.Trim & vbCrLf & P56.Trim & vbCrLf & P57.Trim & vbCrLf & P58.Trim & vbCrLf & P59.Trim & vbCrLf & P60.Trim & vbCrLf & P61.Trim & vbCrLf & P62.Trim & vbCrLf & P63.Trim & vbCrLf & P64.Trim & vbCrLf & P65.Trim & vbCrLf & P66.Trim & vbCrLf & P67.Trim & vbCrLf & P68.Trim & vbCrLf & P69.Trim & vbCrLf & P70.Trim & vbCrLf & P71.Trim & vbCrLf & P72.Trim & vbCrLf & P73.Trim & vbCrLf & P742.Trim & vbCrLf & P743.Trim & vbCrLf & P744.Trim & vbCrLf & P745.Trim & vbCrLf & P746.Trim & vbCrLf & P747.Trim & vbCrLf & P748.Trim & vbCrLf & P749.Trim & vbCrLf & P750.Trim & vbCrLf & P751.Trim & vbCrLf & P76.Trim & vbCrLf & P77.Trim & vbCrLf & P78.Trim & vbCrLf & P79.Trim & vbCrLf & P791.Trim & vbCrLf & P792.Trim & vbCrLf & P793.Trim & vbCrLf & P80.Trim & vbCrLf & P81.Trim & vbCrLf & P8122.Trim & vbCrLf & P82.Trim & vbCrLf & P83.Trim & vbCrLf & P84.Trim & vbCrLf & P85.Trim & vbCrLf & P86.Trim & vbCrLf & P87.Trim & vbCrLf & P88.Trim & vbCrLf & P881.Trim & vbCrLf & P882.Trim & vbCrLf & P89.Trim & vbCrLf & P90.Trim & vbCrLf & P91.Trim & vbCrLf & P92.Trim & vbCrLf & P93.Trim & vbCrLf & P94.Trim & vbCrLf & P95.Trim & vbCrLf & P951.Trim & vbCrLf & P952.Trim & vbCrLf & P953.Trim & vbCrLf & P954.Trim & vbCrLf & P955.Trim & vbCrLf & P956.Trim & vbCrLf & P957.Trim & vbCrLf & P958.Trim & vbCrLf & P959.Trim & vbCrLf & P960.Trim & vbCrLf & P961.Trim & vbCrLf & P962.Trim & vbCrLf & P963.Trim & vbCrLf & P964.Trim & vbCrLf & P965.Trim & vbCrLf & P966.Trim & vbCrLf & P967.Trim & vbCrLf & P9671.Trim & vbCrLf & P96.Trim & vbCrLf & P9672.Trim & vbCrLf & P968.Trim & vbCrLf & P97.Trim & vbCrLf & fatora_line & P98.Trim
             FATORA.Text = XML02
 
             ' The file is written only when the assembled text is longer than 10 characters.

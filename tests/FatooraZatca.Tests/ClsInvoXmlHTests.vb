@@ -75,6 +75,38 @@ Public Class ClsInvoXmlHTests
         Assert.Null(h.Inv_XML_Sign_Path)
     End Sub
 
+    ' One builder, two invoices: the second holds only its own line, its tax amount and one signature
+    ' method; the empty discount is none; a bad amount is an error, not the last document.
+    <Fact>
+    Public Sub ReusedBuilder_BuildsOnlyTheNewInvoice_AndABadAmountThrows()
+        Dim h = Invoice(True)
+        h.P_currencyID = ""
+        h.Create_XmlString(New List(Of Cls_Invo_Xml_D) From {Line("item A", "Z", 100, 0, 0)})
+        Dim doc As New XmlDocument()
+        doc.LoadXml(CStr(h.Create_XmlString(New List(Of Cls_Invo_Xml_D) From {Line("item B", "Z", 100, 0, 0)})))
+        Assert.Equal({"item B"}, Texts(doc, "//cac:InvoiceLine/cac:Item/cbc:Name"))
+        Assert.Equal(2, doc.SelectNodes("/i:Invoice/cac:TaxTotal/cbc:TaxAmount", Ns(doc)).Count)
+        Assert.Equal(1, doc.SelectNodes("//cbc:SignatureMethod", Ns(doc)).Count)
+        Assert.Equal(0, doc.SelectNodes("/i:Invoice/cac:AllowanceCharge", Ns(doc)).Count)
+        h.P_cbcTaxExclusiveAmountcurrencyIDSAR = "n/a"
+        Assert.ThrowsAny(Of Exception)(Function() h.Create_XmlString(New List(Of Cls_Invo_Xml_D) From {Line("item C", "Z", 100, 0, 0)}))
+        Assert.Null(h.XML02)
+    End Sub
+
+    ' Saved and signed through the dialogs (blank paths): the signer reads the file the first dialog saved.
+    <Fact>
+    Public Sub SavedAndSignedThroughTheDialogs_SignsTheSavedFile()
+        Dim h = Invoice(True)
+        h.Create_XmlString(New List(Of Cls_Invo_Xml_D) From {Line("item S", "S", 100, 15, 0)})
+        Dim folder = Path.Combine(TestKeys.Folder, "dialogs")
+        Directory.CreateDirectory(folder)
+        SaveThrough(Sub() h.Xml_Save("INV-9", ""), Path.Combine(folder, "INV-9.xml"))
+        Dim signed As Boolean
+        SaveThrough(Sub() signed = h.Signing_E_Invoice("INV-9", "", "", TestKeys.Body(TestKeys.CertFile), TestKeys.Body(TestKeys.KeyFile)), Path.Combine(folder, "signed.xml"))
+        Assert.True(signed)
+        Assert.Equal(New HashingValidator().GenerateEInvoiceHashing(Path.Combine(folder, "INV-9.xml")).ResultedValue, h.P_HASH)
+    End Sub
+
     ' The amounts' rounding rule and the PIH seed's hash.
     <Fact>
     Public Sub Rounding_IsHalfAwayFromZero_AndComputeHashIsLowerHexSha256()

@@ -13,18 +13,6 @@ Public Class GatewayTests
         c.GetType().GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {EventArgs.Empty})
     End Sub
 
-    ''' <summary>Closes any message box a failing step opens, so that the test fails instead of hanging.</summary>
-    Private Shared Function CloseDialogs() As Timer
-        Dim t As New Timer With {.Interval = 500}
-        AddHandler t.Tick, Sub()
-                               For Each d In Application.OpenForms.Cast(Of Form)().Where(Function(o) o.Modal).ToList()
-                                   d.DialogResult = DialogResult.Cancel
-                               Next
-                           End Sub
-        t.Start()
-        Return t
-    End Function
-
     ''' <summary>The Basic credentials of a CSID reply: Base64 of "binarySecurityToken:secret".</summary>
     Private Shared Function Credentials(reply As JObject, Optional secret As String = Nothing) As String
         Return Convert.ToBase64String(System.Text.Encoding.UTF8.GetBytes(reply.Value(Of String)("binarySecurityToken") & ":" & If(secret, reply.Value(Of String)("secret"))))

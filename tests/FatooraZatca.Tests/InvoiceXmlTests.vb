@@ -25,6 +25,35 @@ Public Class InvoiceXmlTests
         End Using
     End Sub
 
+    ' Step 1 with two empty grid rows, a company name holding & and <, and the line tax taken from
+    ' the grid: the empty rows are dropped, the name is kept, each line total adds its row's tax, and
+    ' the signature method is written once.
+    <Fact>
+    Public Sub Step1_DropsEmptyRows_KeepsTheName_AndTotalsWithTheGridTax()
+        Using t = CloseDialogs(), f As New FatooraZatca.invoiceXML()
+            f.Show()
+            Dim grid = Ctl(Of DataGridView)(f, "Databarcood")
+            grid.Rows.Add()
+            grid.Rows.Add()
+            grid.Rows.Add("item 2", "100.00", "1.00", "100.00", "0.00", "15.00", "15.00", "115.00")
+            Ctl(Of TextBox)(f, "cbcRegistrationNametext").Text = "A & B <Co>"
+            Ctl(Of CheckBox)(f, "Cheline").Checked = False
+            f.Button7_Click(Nothing, Nothing)
+            Dim written = Ctl(Of TextBox)(f, "Patchuser").Text
+            Assert.NotEqual("", written)
+            Dim doc As New XmlDocument()
+            Try
+                doc.LoadXml(File.ReadAllText(written))
+            Finally
+                File.Delete(written)
+            End Try
+            Assert.Equal({"item 1", "item 2"}, Texts(doc, "/i:Invoice/cac:InvoiceLine/cac:Item/cbc:Name"))
+            Assert.Equal({"1110.90", "115.00"}, Texts(doc, "/i:Invoice/cac:InvoiceLine/cac:TaxTotal/cbc:RoundingAmount"))
+            Assert.Equal({"A & B <Co>"}, Texts(doc, "//cac:AccountingSupplierParty//cbc:RegistrationName"))
+            Assert.Equal(1, doc.SelectNodes("//cbc:SignatureMethod", Ns(doc)).Count)
+        End Using
+    End Sub
+
     ' Step 2 and the checks: the key and certificate come from PEM files (Button10, Button9), Button6
     ' signs the step-1 file, fills the hash and the QR; the three checks pass, and fail once an
     ' amount in the signed file is changed (the file picked with Button8).

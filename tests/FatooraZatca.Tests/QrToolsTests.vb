@@ -9,32 +9,6 @@ Public Class QrToolsTests
         c.GetType().GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {EventArgs.Empty})
     End Sub
 
-    ''' <summary>Clicks a Save button and answers the save dialog it opens with path, as a user who types the name and presses Save.</summary>
-    Private Shared Sub SaveThrough(button As Control, path As String)
-        Dim t As New Timer With {.Interval = 100}
-        AddHandler t.Tick, Sub()
-                               For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
-                                   Dim name = AllControls(f).OfType(Of ComboBox)().FirstOrDefault(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown)
-                                   Dim save = AllControls(f).OfType(Of Button)().FirstOrDefault(Function(b) b.Text.Replace("&", "") = "Save")
-                                   If name IsNot Nothing AndAlso save IsNot Nothing Then
-                                       t.Stop()
-                                       name.Text = path
-                                       save.PerformClick()
-                                   End If
-                               Next
-                           End Sub
-        t.Start()
-        Try
-            Click(button)
-        Finally
-            t.Dispose()
-        End Try
-    End Sub
-
-    Private Shared Function AllControls(c As Control) As IEnumerable(Of Control)
-        Return c.Controls.Cast(Of Control)().SelectMany(Function(x) {x}.Concat(AllControls(x)))
-    End Function
-
     <Fact>
     Public Sub QrTab_WritesTheTlv_AndDesReadsItBack()
         Using f As New Form1
@@ -131,12 +105,12 @@ Public Class QrToolsTests
             Using f As New Form1
                 Click(Ctl(Of Button)(f, "btGenerarQR"))
                 sizes.Add("form1.png", f.imgQR.Image.Size)
-                SaveThrough(Ctl(Of Button)(f, "Butsaveqr"), Path.Combine(dir, "form1.png"))
+                SaveThrough(Sub() Click(Ctl(Of Button)(f, "Butsaveqr")), Path.Combine(dir, "form1.png"))
             End Using
             Using x As New invoiceXML
                 x.imgQR.Image = x.generateQRImage("invoice QR")
                 sizes.Add("invoicexml.png", x.imgQR.Image.Size)
-                SaveThrough(Ctl(Of Button)(x, "Butsaveqr"), Path.Combine(dir, "invoicexml.png"))
+                SaveThrough(Sub() Click(Ctl(Of Button)(x, "Butsaveqr")), Path.Combine(dir, "invoicexml.png"))
             End Using
             For Each saved In sizes
                 Using picture As New Bitmap(Path.Combine(dir, saved.Key))

@@ -68,6 +68,44 @@ Public Module Ui
         t.Start()
     End Sub
 
+    ''' <summary>Closes any message box a failing step opens, so that the test fails instead of hanging.</summary>
+    Public Function CloseDialogs() As Timer
+        Dim t As New Timer With {.Interval = 500}
+        AddHandler t.Tick, Sub()
+                               For Each d In Application.OpenForms.Cast(Of Form)().Where(Function(o) o.Modal).ToList()
+                                   d.DialogResult = DialogResult.Cancel
+                               Next
+                           End Sub
+        t.Start()
+        Return t
+    End Function
+
+    ''' <summary>Runs act and answers the save dialog it opens with path, as a user who types the name and presses Save.</summary>
+    Public Sub SaveThrough(act As Action, path As String)
+        Dim t As New Timer With {.Interval = 100}
+        AddHandler t.Tick, Sub()
+                               For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                                   Dim name = AllControls(f).OfType(Of ComboBox)().FirstOrDefault(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown)
+                                   Dim save = AllControls(f).OfType(Of Button)().FirstOrDefault(Function(b) b.Text.Replace("&", "") = "Save")
+                                   If name IsNot Nothing AndAlso save IsNot Nothing Then
+                                       t.Stop()
+                                       name.Text = path
+                                       save.PerformClick()
+                                   End If
+                               Next
+                           End Sub
+        t.Start()
+        Try
+            act()
+        Finally
+            t.Dispose()
+        End Try
+    End Sub
+
+    Private Function AllControls(c As Control) As IEnumerable(Of Control)
+        Return c.Controls.Cast(Of Control)().SelectMany(Function(x) {x}.Concat(AllControls(x)))
+    End Function
+
     ''' <summary>The tag-length-value fields of a Base64 QR text.</summary>
     Public Function Tlv(qr As String) As Dictionary(Of Integer, Byte())
         Dim bytes = Convert.FromBase64String(qr)
