@@ -65,7 +65,6 @@ namespace Gateways
             });
 
             app.MapPost("/e-invoicing/{env}/compliance/invoices", (HttpRequest req) => Submit(req, "compliance", null));
-            app.MapPost("/e-invoicing/{env}/precompliance/invoices", (HttpRequest req) => Submit(req, "compliance", null));
             app.MapPost("/e-invoicing/{env}/invoices/reporting/single", (HttpRequest req) => Submit(req, "production", "reporting"));
             app.MapPost("/e-invoicing/{env}/invoices/clearance/single", (HttpRequest req) => Submit(req, "production", "clearance"));
         }
