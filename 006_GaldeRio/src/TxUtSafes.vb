@@ -188,10 +188,13 @@ Public Class TxUtSafes
                 End If
             End If
 
+            frm.Dispose()
             Cursor = Windows.Forms.Cursors.Default
             RaiseEvent AfterBrowsed(Me)
         Catch ex As Exception
-
+            Cursor = Windows.Forms.Cursors.Default
+            MessageBox.Show(ex.Message)
+            RaiseEvent AfterBrowsed(Me)
         End Try
 
     End Sub

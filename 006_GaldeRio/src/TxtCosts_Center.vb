@@ -125,6 +125,7 @@ Public Class TxtCosts_Center
             End If
             RaiseEvent AfterBrowsed(Me)
         End If
+        Serch.Dispose()
         Cursor = Cursors.Default
     End Sub
 

@@ -115,6 +115,7 @@ Public Class TxtDepartments_Inv
             End If
             RaiseEvent AfterBrowsed(Me)
         End If
+        Fr.Dispose()
         Me.Cursor = Cursors.Default
 
     End Sub

@@ -290,10 +290,9 @@ Public Class TxtEmpeloys
                         p_Acc_no_Assignment = Convert.ToString(row.Item("Acc_no_Assignment"))
                         p_Acc_no_Advances = Convert.ToString(row.Item("Acc_no_Advances"))
                         p_Acc_no_Covenant = Convert.ToString(row.Item("Acc_no_Covenant"))
-                        ' FP_ID and Shift_no are loaded only here. SetStudentName leaves them at
-                        ' their earlier values.
-                        P_FP_ID = Convert.ToInt32(row.Item("FP_ID"))
-                        _Shift_no = Convert.ToInt32(row.Item("Shift_no"))
+                        ' A null FP_ID or Shift_no reads as 0.
+                        P_FP_ID = Val(Convert.ToString(row.Item("FP_ID")))
+                        _Shift_no = Val(Convert.ToString(row.Item("Shift_no")))
                         ' CInt throws for an id outside the Int32 range, even though the id was
                         ' read with CLng.
                         Get_salary(CInt(MyBase.Tag))
@@ -302,12 +301,13 @@ Public Class TxtEmpeloys
 
                 End If
             End If
-            ' Reached only when nothing above throws. After a failure the wait cursor stays and
-            ' AfterBrowsed is not raised.
+            FrmSearch.Dispose()
             Cursor = Cursors.Default
             RaiseEvent AfterBrowsed(Me)
         Catch ex As Exception
-
+            Cursor = Cursors.Default
+            MessageBox.Show(ex.Message)
+            RaiseEvent AfterBrowsed(Me)
         End Try
     End Sub
 
@@ -329,6 +329,8 @@ Public Class TxtEmpeloys
                     p_Acc_no_Assignment = Convert.ToString(row.Item("Acc_no_Assignment"))
                     p_Acc_no_Advances = Convert.ToString(row.Item("Acc_no_Advances"))
                     p_Acc_no_Covenant = Convert.ToString(row.Item("Acc_no_Covenant"))
+                    P_FP_ID = Val(Convert.ToString(row.Item("FP_ID")))
+                    _Shift_no = Val(Convert.ToString(row.Item("Shift_no")))
                 Next
                 ' If no employee row matched, these still run with the current Tag, and the sums
                 ' below come back as zero.
@@ -348,7 +350,7 @@ Public Class TxtEmpeloys
     End Sub
     ''' <summary>
     ''' Errors from any line are skipped. MyBase.Tag avoids the shadowed setter, so no lookup runs;
-    ''' _Text is not cleared here.
+    ''' Text clears _Text, so the box is emptied.
     ''' </summary>
     Public Overrides Sub ResetText()
         On Error Resume Next
@@ -368,7 +370,7 @@ Public Class TxtEmpeloys
         Dim Objdb As New Conction_DB
         ' Aggregates without GROUP BY always return exactly one row, so Rows(0) exists, and ISNULL
         ' turns "no matching rows" into 0.
-        Dim Sql As String = "SELECT ISNULL(sum(Amount),0) Amount_Allowance,ISNULL( sum(e.salary_basic),0) salary_basic, ISNULL( sum(Amount)+sum(e.salary_basic),0) Total_salary FROM HR_Emp_Allowance ea,Employees e where ea.Emp_no=e.id and e.id=" & Emp_id & " "
+        Dim Sql As String = "SELECT ISNULL(sum(Amount),0) Amount_Allowance,ISNULL( max(e.salary_basic),0) salary_basic, ISNULL(sum(Amount),0)+ISNULL( max(e.salary_basic),0) Total_salary FROM Employees e left join HR_Emp_Allowance ea on ea.Emp_no=e.id where e.id=" & Emp_id & " "
         Dim dt_salry As New DataTable
         dt_salry = Objdb.Fill_DataTable_1(Sql)
         ' Implicit Object-to-Decimal conversions; a non-numeric column value throws here.

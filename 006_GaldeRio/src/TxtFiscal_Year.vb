@@ -113,6 +113,7 @@ Public Class TxtFiscal_Year
             End If
         End If
         p_customcondition = ""
+        FrmSer.Dispose()
         Me.Cursor = Cursors.Default
         RaiseEvent AfterBrowsed(Me)
     End Sub

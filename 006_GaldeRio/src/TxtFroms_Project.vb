@@ -107,6 +107,7 @@ Public Class TxtFroms_Project
 
 
         End If
+        frm.Dispose()
         Me.Cursor = Cursors.Default
         RaiseEvent AfterBrowsed(Me)
 

@@ -127,17 +127,17 @@ Public Property Is_Network As Boolean
                     MyBase.Tag = dr("Type_Id")
                     _Text = Convert.ToString(dr("Type_Name"))
                     TxtSearch.Text = _Text
-                    ' The text is converted back to Boolean by VB's implicit conversion, so only
-                    ' "True" or "False" is accepted; an empty or null column throws.
-                    _is_Cash = Convert.ToString(dr("is_Cash"))
-                    _Is_Credit = Convert.ToString(dr("Is_Credit"))
-                    _Is_Network = Convert.ToString(dr("Is_Network"))
+                    ' A null flag reads as False.
+                    _is_Cash = Not IsDBNull(dr("is_Cash")) AndAlso dr("is_Cash")
+                    _Is_Credit = Not IsDBNull(dr("Is_Credit")) AndAlso dr("Is_Credit")
+                    _Is_Network = Not IsDBNull(dr("Is_Network")) AndAlso dr("Is_Network")
                 Next
             End If
         End If
         ' The custom condition is cleared after every browse, so it applies to one search only and
         ' must be set again before the next click.
         p_customcondition = ""
+        Search_form.Dispose()
         Me.Cursor = Cursors.Default
         RaiseEvent AfterBrowsed(Me)
     End Sub
@@ -152,13 +152,18 @@ Public Property Is_Network As Boolean
                     MyBase.Tag = dr("Type_Id")
                     _Text = Convert.ToString(dr("Type_Name"))
                     TxtSearch.Text = _Text
-                    _is_Cash = Convert.ToString(dr("is_Cash"))
-                    _Is_Credit = Convert.ToString(dr("Is_Credit"))
-                    _Is_Network = Convert.ToString(dr("Is_Network"))
+                    _is_Cash = Not IsDBNull(dr("is_Cash")) AndAlso dr("is_Cash")
+                    _Is_Credit = Not IsDBNull(dr("Is_Credit")) AndAlso dr("Is_Credit")
+                    _Is_Network = Not IsDBNull(dr("Is_Network")) AndAlso dr("Is_Network")
                 Next
             End If
         Catch ex As Exception
-
+            ' A failed lookup keeps no name or flags of the type shown before.
+            _Text = ""
+            TxtSearch.Text = _Text
+            _is_Cash = False
+            _Is_Credit = False
+            _Is_Network = False
         End Try
     End Sub
 

@@ -134,12 +134,15 @@ Public Class TxtSendingParty
                     Next
                 End If
             End If
-            ' If anything above throws, the empty Catch skips this and AfterBrowsed.
+            Frm.Dispose()
             Me.Cursor = Cursors.Default
             '*********************************
             RaiseEvent AfterBrowsed(Me)
             '*********************************
         Catch ex As Exception
+            Me.Cursor = Cursors.Default
+            MessageBox.Show(ex.Message)
+            RaiseEvent AfterBrowsed(Me)
         End Try
     End Sub
 

@@ -111,6 +111,7 @@ Public Class TxtUActs
                 Next
             End If
         End If
+        Frm_Serch.Dispose()
         Me.Cursor = Cursors.Default
         RaiseEvent AfterBrowsed(Me)
     End Sub

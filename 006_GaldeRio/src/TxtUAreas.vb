@@ -47,10 +47,13 @@ Public Class TxtUAreas
                     Next
                 End If
             End If
+            frm.Dispose()
             Me.Cursor = Cursors.Default
             RaiseEvent AfterBrowsed(Me)
         Catch ex As Exception
-
+            Me.Cursor = Cursors.Default
+            MessageBox.Show(ex.Message)
+            RaiseEvent AfterBrowsed(Me)
         End Try
     End Sub
     Public Sub SetStudentName()

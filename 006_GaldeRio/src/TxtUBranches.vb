@@ -120,6 +120,7 @@ Public Class TxtUBranches
             End If
         End If
 
+        from_Search.Dispose()
         Me.Cursor = Cursors.Default
         RaiseEvent AfterBrowsed(Me)
 

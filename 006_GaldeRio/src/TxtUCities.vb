@@ -98,11 +98,14 @@ Public Property Custom_Conditions() As String
                 End If
 
             End If
+            serching.Dispose()
             Me.Cursor = Cursors.Default
 
             RaiseEvent AfterBrowsed(Me)
         Catch ex As Exception
-
+            Me.Cursor = Cursors.Default
+            MessageBox.Show(ex.Message)
+            RaiseEvent AfterBrowsed(Me)
         End Try
 
     End Sub

@@ -125,10 +125,13 @@ Public Class TxtUCountries
                     Next
                 End If
             End If
+            Frs.Dispose()
             Cursor = Cursors.Default
             RaiseEvent AfterBrowsed(Me)
         Catch ex As Exception
-
+            Cursor = Cursors.Default
+            MessageBox.Show(ex.Message)
+            RaiseEvent AfterBrowsed(Me)
         End Try
        
     End Sub

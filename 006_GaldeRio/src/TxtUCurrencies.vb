@@ -137,21 +137,25 @@ Public Class TxtUCurrencies
 
                 End If
             End If
+            Form_Search_Custemer.Dispose()
             Me.Cursor = Cursors.Default
             RaiseEvent AfterBrowsed(Me)
         Catch ex As Exception
+            Me.Cursor = Cursors.Default
+            MessageBox.Show(ex.Message)
+            RaiseEvent AfterBrowsed(Me)
         End Try
 
     End Sub
     Public Sub SetStudentName()
         Try
             Dim C As New Conction_DB
-            ' Convert.ToInt32 turns Nothing into 0, so an empty Tag clears the box. Text that is
-            ' not numeric throws, and the Catch leaves the box as it was.
-            If Convert.ToInt32(Tag) <= 0 Then
+            ' An empty Tag, or 0 or less, clears the box. Text that is not numeric throws, and the
+            ' Catch leaves the box as it was.
+            If String.IsNullOrWhiteSpace(Convert.ToString(Tag)) OrElse Convert.ToInt32(Tag) <= 0 Then
                 _Text = ""
-                ' This goes through the Tag setter and so runs this method again.
-                Tag = ""
+                ' MyBase.Tag skips the Tag setter, which would run this method again.
+                MyBase.Tag = ""
                 TxtSearch.Text = _Text
                 Exit Sub
             End If

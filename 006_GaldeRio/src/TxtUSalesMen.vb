@@ -130,11 +130,14 @@ Description(" ")>
                     Next
                 End If
             End If
+            frm.Dispose()
             Cursor = Cursors.Default
             RaiseEvent AfterBrowsed(Me)
 
         Catch ex As Exception
-
+            Cursor = Cursors.Default
+            MessageBox.Show(ex.Message)
+            RaiseEvent AfterBrowsed(Me)
         End Try
     End Sub
 

@@ -138,10 +138,13 @@ Public Class TxtUStocks
                     Next
                 End If
             End If
+            F.Dispose()
             Me.Cursor = Cursors.Default
             RaiseEvent AfterBrowsed(Me)
         Catch ex As Exception
-
+            Me.Cursor = Cursors.Default
+            MessageBox.Show(ex.Message)
+            RaiseEvent AfterBrowsed(Me)
         End Try
     End Sub
 
@@ -205,6 +208,9 @@ Public Class TxtUStocks
         MyBase.ResetText()
         Tag = ""
         Text = String.Empty
+        _Sub_no = String.Empty
+        _Acc_Code = String.Empty
+        _Acc_Parent = String.Empty
         TxtSearch.Text = _Text
     End Sub
     Private Sub TxtSearch_KeyDown(sender As Object, e As KeyEventArgs) Handles TxtSearch.KeyDown

@@ -115,17 +115,21 @@ Public Class TxtUgroups
                     Next
                 End If
             End If
+            SEarch.Dispose()
             Me.Cursor = Cursors.Default
             RaiseEvent AfterBrowsed(Me)
         Catch ex As Exception
+            Me.Cursor = Cursors.Default
+            MessageBox.Show(ex.Message)
+            RaiseEvent AfterBrowsed(Me)
         End Try
     End Sub
     Public Sub SetStudentName()
         Try
             Dim cls As New Conction_DB
-            If Convert.ToInt32(Me.Tag) <= 0 Then
+            If String.IsNullOrWhiteSpace(Convert.ToString(Me.Tag)) OrElse Convert.ToInt32(Me.Tag) <= 0 Then
                 Me._Text = ""
-                Me.Tag = ""
+                MyBase.Tag = ""
                 Me.TxtSearch.Text = Me._Text
                 Exit Sub
             End If

@@ -84,6 +84,7 @@ Public Class TxtUnits
                 End If
                 RaiseEvent AfterBrowsed(Me)
             End If
+            .Dispose()
         End With
         Me.Cursor = Cursors.Default
     End Sub

@@ -118,6 +118,7 @@ Public Class TxtVat_Types
         ' The custom condition applies to one browse only. Callers must set it again before each
         ' click.
         p_customcondition = ""
+        Serch_Frm.Dispose()
         Me.Cursor = Cursors.Default
         RaiseEvent AfterBrowsed(Me)
     End Sub

@@ -41,6 +41,7 @@ Public Class PickerData
         Row("Ops_Code", "Ops_Id,Ops_Name,Branch_no", 901, "نقطة 1", 901, 902, "نقطة 2", 902)
         Row("Currencies", "id,symbol,barcode", 901, "عصير", "6281000000011", 902, "بسكويت", "6281000000028")
         Row("Inv_Types", "Type_Id,Type_Name,is_Cash,Is_Credit,Is_Network", 901, "نقدي", True, False, False, 902, "شبكة", False, False, True)
+        Row("Inv_Types", "Type_Id,Type_Name", 903, "آجل")
         Row("T_Vat_Types", "ID_Vat,Des_Vat,Vat,Symbol", 901, "خاضع", 15D, "S", 902, "معفى", 0D, "E")
         Row("Fiscal_Year", "Fin_no,Fin_FromDate,Fin_ToDate,Is_Closed", 901, #1/1/2024#, #12/31/2024#, False, 902, #1/1/2025#, #12/31/2025#, True)
         Row("Employees", "id,name,Active,ISsalesMane,isMint_Technician,branch_no,Acc_no,Acc_no_Assignment,Acc_no_Advances,Acc_no_Covenant,FP_ID,Shift_no,salary_basic",
@@ -80,12 +81,15 @@ Public Module Picking
     ''' <summary>
     ''' Opens the picker's search (its button, or F1 in its box); once FrmSearch shows, types text
     ''' if given, notes the row count and chooses the row whose first cell is key, or cancels when
-    ''' key is Nothing. Returns the row count seen (-1: no dialog).
+    ''' key is Nothing; closes a message box instead. Returns the row count seen (-1: no dialog,
+    ''' -2: a message box).
     ''' </summary>
     Public Function Browse(ctl As Control, key As Object, Optional typed As String = Nothing, Optional viaF1 As Boolean = False) As Integer
         Dim rows = -1
         Dim t As New Timer With {.Interval = 50}
         AddHandler t.Tick, Sub()
+                               Dim m = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(x) x.GetType().Name = "MessageBoxForm")
+                               If m IsNot Nothing Then rows = -2 : t.Stop() : m.Close() : Return
                                Dim f = Application.OpenForms.OfType(Of FrmSearch)().FirstOrDefault(Function(x) x.Visible)
                                If f Is Nothing Then Return
                                t.Stop()

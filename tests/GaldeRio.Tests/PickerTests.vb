@@ -85,6 +85,27 @@ Public Class PickerTests
     End Sub
 
     <Fact>
+    Public Sub Blank_Tag_clears_groups_and_items()
+        For Each ctl As Object In New Control() {New TxtUgroups, New TxtUCurrencies}
+            ctl.Tag = 901
+            ctl.Tag = ""
+            Assert.Equal("", Box(ctl).Text)
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub A_failing_search_shows_the_error_restores_the_cursor_and_ends_the_browse()
+        Dim wrong As New List(Of String)
+        For Each ctl As Object In New Control() {New TxUtSafes, New TxtEmpeloys, New TxtUCities, New TxtUSalesMen, New TxtUAreas,
+                                                 New TxtUCountries, New TxtUStocks, New TxtUgroups, New TxtUCurrencies, New TxtSendingParty}
+            If TypeOf ctl Is TxtSendingParty Then ctl.SendingParty_Conditions = "no_such_column=1" Else ctl.Custom_Conditions = "no_such_column=1"
+            Dim seen = Watch(ctl)
+            If Browse(ctl, Nothing) <> -2 OrElse ctl.Cursor Is Cursors.WaitCursor OrElse seen.Count <> 2 Then wrong.Add(ctl.Name)
+        Next
+        Assert.Empty(wrong)
+    End Sub
+
+    <Fact>
     Public Sub Custom_conditions_narrow_the_list()
         Dim units As New TxtUnits
         Assert.True(Browse(units, Nothing) >= 2)
@@ -127,6 +148,8 @@ Public Class PickerTests
         Assert.Equal("51", stocks.Sub_no)
         Assert.Equal("90101", stocks.Acc_Code)
         Assert.Equal("901", stocks.Acc_Parent)
+        stocks.ResetText()
+        Assert.Equal({"", "", ""}, {stocks.Sub_no, stocks.Acc_Code, stocks.Acc_Parent})
         Dim bySub As New TxtUStocks With {.Sub_no = "51"}
         Assert.Equal(901, bySub.Tag)
         Assert.Equal("المستودع", bySub.Text)
@@ -144,6 +167,9 @@ Public Class PickerTests
         Assert.Equal(250D, emp.Amount_Allowance)
         Assert.Equal(1250D, emp.Total_salary)
         Assert.Equal(8D, emp.Count_Working_Hours)
+        emp.Tag = 902
+        Assert.Equal({8, 1}, {emp.FP_ID, emp.Shift_no})
+        Assert.Equal({900D, 900D}, {emp.Basic_Salary, emp.Total_salary})
         Dim sales As New TxtEmpeloys With {.Custom_Conditions = "id in (901,902)", .ISsalesMane = True}
         Assert.Equal(1, Browse(sales, 902))
         Assert.Equal("مندوب", sales.Text)
@@ -161,6 +187,9 @@ Public Class PickerTests
         Dim inv As New TxtInv_Types
         inv.Tag = 902
         Assert.Equal({False, False, True}, {inv.is_Cash, inv.Is_Credit, inv.Is_Network})
+        inv.Tag = 903
+        Assert.Equal("آجل", inv.Text)
+        Assert.Equal({False, False, False}, {inv.is_Cash, inv.Is_Credit, inv.Is_Network})
         Browse(inv, 901)
         Assert.Equal({True, False, False}, {inv.is_Cash, inv.Is_Credit, inv.Is_Network})
     End Sub
@@ -176,6 +205,9 @@ Public Class PickerTests
         Dim pos As New TxtU_POS With {.Branch_no = "902"}
         Assert.Equal(1, Browse(pos, 902))
         Assert.Equal("902", Convert.ToString(pos.Branch_no))
+        pos.Branch_no = "901,902"
+        Browse(pos, 902)
+        Assert.Equal("901,902", pos.Branch_no)
         Dim item As New TxtUCurrencies
         Browse(item, 902)
         Assert.Equal("6281000000028", item.Barcod)
