@@ -116,6 +116,7 @@ Public Class TxtU_POS
                 For Each dr As DataRow In dt.Rows
                     MyBase.Tag = dr!Ops_Id
                     _Text = dr!Ops_Name
+                    _Branch_no = dr!Branch_no
                     TxtSearch.Text = _Text
                 Next
             End If

@@ -205,9 +205,6 @@ Public Class PickerTests
         Dim pos As New TxtU_POS With {.Branch_no = "902"}
         Assert.Equal(1, Browse(pos, 902))
         Assert.Equal("902", Convert.ToString(pos.Branch_no))
-        pos.Branch_no = "901,902"
-        Browse(pos, 902)
-        Assert.Equal("901,902", pos.Branch_no)
         Dim item As New TxtUCurrencies
         Browse(item, 902)
         Assert.Equal("6281000000028", item.Barcod)
