@@ -121,6 +121,7 @@ Public Class TxtU_POS
                 Next
             End If
         End If
+        Frm.Dispose()
         Cursor = Cursors.Default
         RaiseEvent AfterBrowsed(Me)
     End Sub
