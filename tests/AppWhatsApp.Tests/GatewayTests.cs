@@ -2,7 +2,10 @@ using System;
 using System.Drawing;
 using System.IO;
 using System.Linq;
+using System.Net;
 using System.Reflection;
+using System.Text;
+using System.Threading.Tasks;
 using System.Windows.Forms;
 using App_WhatsApp;
 using Newtonsoft.Json.Linq;
@@ -32,7 +35,7 @@ namespace AppWhatsApp.Tests
         static JObject Sent(string message) => Outbox("whatsapp").Single(m => (string)m["message"] == message);
 
         /// Opens the link dialog; any message box it shows is closed and its text returned.
-        static string OpenDialog(string password, out Image qr)
+        static string OpenDialog(string password, out Image qr, string api = Api)
         {
             string shown = null;
             var timer = new Timer { Interval = 100 };
@@ -47,7 +50,7 @@ namespace AppWhatsApp.Tests
                     }
             };
             timer.Start();
-            using (var form = new FrmWhatsApp_Settings(Api, "C01", "demo", password, "555000111", "+966"))
+            using (var form = new FrmWhatsApp_Settings(api, "C01", "demo", password, "555000111", "+966"))
             {
                 form.Show();
                 Application.DoEvents();
@@ -71,6 +74,41 @@ namespace AppWhatsApp.Tests
         {
             Assert.Contains("Unknown account", OpenDialog("wrong", out Image qr));
             Assert.Null(qr);
+        }
+
+        [Fact]
+        public void Link_dialog_draws_a_code_sent_as_text_with_no_message_box()
+        {
+            // A gateway on this machine answers the code as text (qcode 1, no qr field); the dialog then
+            // fetches the code's image from the chart service, here reached through that server as proxy.
+            var gw = new HttpListener();
+            gw.Prefixes.Add("http://+:8391/");
+            gw.Start();
+            Task.Run(() =>
+            {
+                for (int i = 0; i < 2; i++)
+                {
+                    var c = gw.GetContext();
+                    var body = new MemoryStream();
+                    if (c.Request.RawUrl.Contains("/chart?"))
+                        new Bitmap(2, 2).Save(body, System.Drawing.Imaging.ImageFormat.Png);
+                    else
+                        new StreamWriter(body) { AutoFlush = true }.Write("{\"status\":true,\"message\":\"Scan\",\"qcode\":\"1\",\"data\":\"AB12,966555000111\"}");
+                    c.Response.OutputStream.Write(body.ToArray(), 0, (int)body.Length);
+                    c.Response.Close();
+                }
+            });
+            Environment.SetEnvironmentVariable("http_proxy", "http://127.0.0.1:8391");
+            try
+            {
+                Assert.Null(OpenDialog(Token, out Image qr, "http://127.0.0.1:8391/api"));
+                Assert.Equal(new Size(2, 2), qr.Size);
+            }
+            finally
+            {
+                Environment.SetEnvironmentVariable("http_proxy", null);
+                gw.Close();
+            }
         }
 
         [Fact]

@@ -93,7 +93,7 @@ namespace App_WhatsApp
                         PicQR.Image = GetQRCodeImage(imageUrl).Result;
                     }
 
-                    if (messages_Response.status == true && messages_Response.data.ToString().Contains("token")  && messages_Response.qcode == "2")
+                    else if (messages_Response.status == true && messages_Response.data.ToString().Contains("token")  && messages_Response.qcode == "2")
                     {
                         PicQR.Image = GetQRCodeImage2(messages_Response.data).Result;
  
@@ -156,13 +156,12 @@ namespace App_WhatsApp
             // Convert the Base64 string to a byte array
             byte[] imageData = Convert.FromBase64String(base64Data);
 
-            // Create an Image object from the byte array
-            using (MemoryStream ms = new MemoryStream(imageData))
-            {
-                Image image = Image.FromStream(ms);
+            // Create an Image object from the byte array; the stream stays open, as the image
+            // reads from it for as long as it lives
+            MemoryStream ms = new MemoryStream(imageData);
+            Image image = Image.FromStream(ms);
 
-                return image;
-            }
+            return image;
         }
 
         private string GenerateQRCodeUrl(string content, QRCodeSize size, QRErrorCorrection errorCorrection)
@@ -189,11 +188,10 @@ namespace App_WhatsApp
             HttpResponseMessage response =client.GetAsync(url).Result;
             if (response.IsSuccessStatusCode)
             {
-                using (Stream stream =response.Content.ReadAsStreamAsync().Result)
-                {
-                    Image image = Image.FromStream(stream);
-                    return image;
-                }
+                // The stream stays open: the image reads from it for as long as it lives.
+                Stream stream = response.Content.ReadAsStreamAsync().Result;
+                Image image = Image.FromStream(stream);
+                return image;
             }
             else
             {
@@ -208,11 +206,10 @@ namespace App_WhatsApp
 
                 if (response.IsSuccessStatusCode)
                 {
-                    using (Stream stream = response.Content.ReadAsStreamAsync().Result)
-                    {
-                        Image image = Image.FromStream(stream);
-                        return image;
-                    }
+                    // The stream stays open: the image reads from it for as long as it lives.
+                    Stream stream = response.Content.ReadAsStreamAsync().Result;
+                    Image image = Image.FromStream(stream);
+                    return image;
                 }
                 else
                 {

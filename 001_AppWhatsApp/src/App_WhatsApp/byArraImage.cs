@@ -14,10 +14,8 @@ namespace App_WhatsApp
         /// </summary>
         public Image byteArrayToImage(byte[] byteArrayIn)
         {
-            using (var ms = new MemoryStream(byteArrayIn))
-            {
-                return Image.FromStream(ms);
-            }
+            // The stream stays open: the image reads from it for as long as it lives.
+            return Image.FromStream(new MemoryStream(byteArrayIn));
         }
     }
 }
