@@ -74,7 +74,7 @@ namespace DLLSetting_Server
                     Create_Tables();
                 }
             }
-            catch (Exception ex)
+            finally
             {
                 connection.Close();
             }
@@ -91,7 +91,9 @@ namespace DLLSetting_Server
                 // This uses path from load_Loac_Con, which names DB_Name, so the database must
                 // already exist when this runs.
                 SqlConnection con = new SqlConnection(path);
-
+                // The pool keeps a failed login to the database from before it was created for a
+                // while, and would answer this open with that failure.
+                SqlConnection.ClearPool(con);
                 con.Open();
                 foreach (string commandString in commandStrings)
                 {

@@ -1,4 +1,5 @@
 using System;
+using System.Data.SqlClient;
 using System.IO;
 using System.Linq;
 using System.Reflection;
@@ -97,12 +98,26 @@ namespace DLLSettingServer.Tests
             doc.LoadXml(shipped);
             doc.DocumentElement["DB_Name"].InnerText = db;
             doc.Save(SettingsFile);
+            // A connection test first, as a user makes it, fails: the database is not there yet.
+            var server = new Local_Main_SqlServer();
+            server.ConnectionSqlServer();
+            Assert.Equal(4060, Assert.Throws<SqlException>(() => server.con.Open()).Number);
             Assert.Equal("", CloseWindows(() => new UpdateDB().DatabaseCreateed()));
             Scalar("insert into units(id, name) values (1, N'حبة')");
 
             Assert.Equal("Database already exists!|", CloseWindows(() => new UpdateDB().DatabaseCreateed()));
 
             Assert.Equal("حبة", Scalar("select name from units where id = 1"));
+        }
+
+        [Fact]
+        public void Create_with_a_wrong_password_reports_the_failure_to_the_caller()
+        {
+            var doc = new XmlDocument();
+            doc.LoadXml(shipped);
+            doc.DocumentElement["Passowrd"].InnerText += "x";
+            doc.Save(SettingsFile);
+            Assert.Equal(18456, Assert.Throws<SqlException>(() => new UpdateDB().DatabaseCreateed()).Number);
         }
     }
 }

@@ -161,6 +161,7 @@ namespace DLLSetting_Server.Frm
                 {
                     MessageBox.Show("خطاء في الاتصال");
                 }
+                server.con.Close();
 
             }
             catch (Exception)
