@@ -109,7 +109,8 @@ Public Class Conction_DB
             con1.Close()
             da1.Dispose()
         Catch ex As Exception
-
+            con1.Close()
+            Throw
         End Try
 
         Return DataTable1
@@ -201,7 +202,7 @@ Public Class Conction_DB
                 da.Fill(dt)
             End Using
         Catch ex As Exception
-
+            Throw
         End Try
 
         Return dt
@@ -225,7 +226,7 @@ Public Class Conction_DB
         Else
             If con1.State = ConnectionState.Open Then con1.Close()
             con1.Open()
-            cmd1 = New SqlCommand("select max(" & Cull & ") " & Cull & " from " & Table_Name & " " & Cond, con1)
+            cmd1 = New SqlCommand("select max(" & Cull & ") " & Cull & " from " & Table_Name & " where 1=1 " & Cond, con1)
             dr1 = cmd1.ExecuteReader
             If dr1.Read Then
                 If Convert.ToString(dr1(Cull)).Length > 0 Then maxValue = Convert.ToInt32(dr1(Cull))
@@ -240,7 +241,7 @@ Public Class Conction_DB
         If Not IsNothing(db_con) Then
             cmd1 = New SqlCommand("select min(" & Cull & ") " & Cull & " from " & Table_Name & " " & Cond, db_con, tr)
             dr1 = cmd1.ExecuteReader
-            If dr1.Read Then
+            If dr1.Read AndAlso Not IsDBNull(dr1(Cull)) Then
                 Min_ID = Convert.ToInt32(dr1(Cull))
             End If
         Else
@@ -248,7 +249,7 @@ Public Class Conction_DB
             con1.Open()
             cmd1 = New SqlCommand("select min(" & Cull & ") " & Cull & " from " & Table_Name & " " & Cond, con1)
             dr1 = cmd1.ExecuteReader
-            If dr1.Read Then
+            If dr1.Read AndAlso Not IsDBNull(dr1(Cull)) Then
                 Min_ID = Convert.ToInt32(dr1(Cull))
             End If
         End If
@@ -297,7 +298,7 @@ Public Class Conction_DB
         End If
         DataTable = New DataTable
         If Not IsNothing(db_con) Then
-            DataTable = Fill_DataTable("select count(  " & Cull & ") " & Cull & " from " & Table_Name & " where 1=1 " & condations, db_con)
+            DataTable = Fill_DataTable_Transction("select count(  " & Cull & ") " & Cull & " from " & Table_Name & " where 1=1 " & condations, db_con, tr)
 
         Else
             DataTable = Fill_DataTable_1("select count(  " & Cull & ") " & Cull & " from " & Table_Name & " where 1=1 " & condations)
@@ -314,7 +315,7 @@ Public Class Conction_DB
         End If
         DataTable = New DataTable
         If Not IsNothing(db_con) Then
-            DataTable = Fill_DataTable("select count(distinct " & Cull & ")   Cull   from " & Table_Name & " where 1=1 " & condations, db_con)
+            DataTable = Fill_DataTable_Transction("select count(distinct " & Cull & ")   Cull   from " & Table_Name & " where 1=1 " & condations, db_con, tr)
 
         Else
             DataTable = Fill_DataTable_1("select count(distinct " & Cull & ")   Cull   from " & Table_Name & " where 1=1 " & condations)
