@@ -115,7 +115,7 @@ Public Class ClsFunctions
     Public Shared Function Get_Currencies_By_item_id(item_id As String, Optional Unit_no As String = "") As DataRow
         Dim Str As String = String.Empty
         Try
-            If dt_Currencies_All.Rows.Count <= 0 Then
+            If dt_Currencies_All Is Nothing OrElse dt_Currencies_All.Rows.Count <= 0 Then
                 Get_Currencies_All()
             End If
 
@@ -150,10 +150,10 @@ Public Class ClsFunctions
         Dim ret As Boolean = False
         Dim Str As String = String.Empty
 
-        ' The last 6 characters hold the quantity, so barcod must be at least 6 characters long.
-        ' This Substring runs before the Try, so a shorter value throws to the caller.
-        Dim P_Barcod_Input As String = barcod.Substring(0, barcod.Length - 6)
         Try
+            ' The last 6 characters hold the quantity; a barcode shorter than 6 characters throws
+            ' here and is taken as a plain barcode below.
+            Dim P_Barcod_Input As String = barcod.Substring(0, barcod.Length - 6)
             ret = Convert.ToBoolean(Conction_DB.Get_Colum_One_Val(" is_mezan ", " VW_ALL_Items", "   barcode='" + P_Barcod_Input.Replace("'", "''") + "'"))
             If ret Then
                 ' Worked example: "2000010012505" gives item barcode "2000010" and tail "012505".
@@ -255,10 +255,10 @@ Public Class ClsFunctions
 
                 ' تحديث سعر الصنف في الوحدات الاخري
                 dt_Unis_Items = New DataTable
-                dt_Unis_Items = Conction_DB.Fill_DataTable("select perc from curr_units where curr=" & Sql_Text(Item_no))
+                dt_Unis_Items = Conction_DB.Fill_DataTable("select perc,unit from curr_units where curr=" & Sql_Text(Item_no))
                 For Each R1 As DataRow In dt_Unis_Items.Rows
                     Items_Counts = Convert.ToDecimal(R1.Item("perc"))
-                    Conction_DB.OprationDB("update curr_units set purch=" & P_purch_price * Items_Counts & ", sale=" & P_sale_price * Items_Counts & " where  curr=" + Sql_Text(Item_no), db_con, tr)
+                    Conction_DB.OprationDB("update curr_units set purch=" & P_purch_price * Items_Counts & ", sale=" & P_sale_price * Items_Counts & " where  curr=" + Sql_Text(Item_no) & " and unit=" & Convert.ToString(R1.Item(1)), db_con, tr)
                 Next
 
             End If
