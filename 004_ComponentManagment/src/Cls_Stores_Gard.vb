@@ -13,7 +13,7 @@ Public Class Cls_Stores_Gard
         End If
 
 
-        If P_Date.ToString.Length > 0 Then
+        If P_Date <> Nothing Then
             condetion &= " and v.date <= @date1  "
         End If
         dt_Stores_Balances = New DataTable
@@ -26,11 +26,12 @@ Public Class Cls_Stores_Gard
                             "where 1 = 1   " & condetion & "  group by v.currency_from,v.purch_price,v.sale_price)a,Currencies c " &
                             " where c.id=a.currency_from"
         adapt_Stores_Balances = New SqlDataAdapter(Sql_str, Conction_DB.con)
-        ' Same test as the condition above, so @safe is declared exactly when the SQL uses it.
+        ' Same tests as the conditions above, so @safe and @date1 are declared exactly when the SQL
+        ' uses them.
         If (Not IsNothing(Safe_no)) AndAlso Safe_no.Length > 0 Then
             adapt_Stores_Balances.SelectCommand.Parameters.Add("@safe", SqlDbType.NVarChar).Value = Safe_no
         End If
-        adapt_Stores_Balances.SelectCommand.Parameters.Add("@date1", SqlDbType.DateTime).Value = Convert.ToDateTime(P_Date.Year & "/" & P_Date.Month & "/" & P_Date.Day & " 12:59:59 ")
+        If P_Date <> Nothing Then adapt_Stores_Balances.SelectCommand.Parameters.Add("@date1", SqlDbType.DateTime).Value = Convert.ToDateTime(P_Date.Year & "/" & P_Date.Month & "/" & P_Date.Day & " 23:59:59 ")
         adapt_Stores_Balances.Fill(dt_Stores_Balances)
         Return dt_Stores_Balances
     End Function
