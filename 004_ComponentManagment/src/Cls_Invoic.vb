@@ -78,8 +78,8 @@ ByVal Branch_no, ByVal Dco_no, ByVal Doc_Code, ByVal Doc_Date, ByVal Safe_no,
             .Parameters("@Safe_no").Value = Convert.ToInt32(Safe_no)
             .Parameters("@Inv_Type").Value = Inv_Type
             .Parameters("@SubAcc_no").Value = Convert.ToInt32(SubAcc_no)
-            ' Unconverted arguments are sent as passed; pass DBNull.Value for NULL, since
-            ' SqlClient treats a parameter left at Nothing as not supplied.
+            ' Unconverted arguments are sent as passed; an omitted one (Nothing) is sent as NULL
+            ' below, since SqlClient treats a parameter left at Nothing as not supplied.
             .Parameters("@Push_Type").Value = Push_Type
             .Parameters("@Amount").Value = Convert.ToDecimal(Amount)
             .Parameters("@Acc_no_Cash").Value = Convert.ToInt32(Acc_no_Cash)
@@ -101,6 +101,9 @@ ByVal Branch_no, ByVal Dco_no, ByVal Doc_Code, ByVal Doc_Date, ByVal Safe_no,
             ' The user column always comes from MainClass.EmpNo at save time.
             .Parameters("@User_no").Value = MainClass.EmpNo
             .Parameters("@Frm_on").Value = Frm_on
+            For Each p As SqlParameter In .Parameters
+                If p.Value Is Nothing Then p.Value = DBNull.Value
+            Next
             ' No Try here: a failed insert throws to the caller, which owns tr and decides on
             ' rollback; True means at least one row was inserted.
             Dim i As Integer = .ExecuteNonQuery()
