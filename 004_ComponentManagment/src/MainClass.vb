@@ -734,7 +734,8 @@ Public Class MainClass
 
         Catch ex As Exception
             WriteLog("GetPermissionInfo", ex)
-            Return Nothing
+            ' A failed query gives no rights (every flag False), not the no-row case's full rights.
+            Return New PermissionInfo()
         End Try
     End Function
 
