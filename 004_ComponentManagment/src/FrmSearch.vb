@@ -101,7 +101,7 @@ Public Class FrmSearch
             End If
             ' ===== Anonymous function بتحطّها هنا =====
             Dim Escape As Func(Of String, String) =
-                Function(txt As String) txt.Replace("'", "''").Replace("[", "[[]").Replace("]", "[]]")
+                Function(txt As String) String.Concat(txt.Replace("'", "''").Select(Function(c) If(c = "["c OrElse c = "]"c, "[" & c & "]", CStr(c))))
 
             ' دعم أكثر من كلمة بصيغة: كلمة1 + كلمة2
             Dim Terms() As String = Key.Split(New Char() {"+"c}, StringSplitOptions.RemoveEmptyEntries)
@@ -246,9 +246,11 @@ Public Class FrmSearch
     Private Sub FrmSearch_KeyPress(sender As Object, e As KeyPressEventArgs) Handles Me.KeyPress
         If suppressTxtSearchLeave Then
             suppressTxtSearchLeave = False
-            ' KeyPreview sends the first key press here and it replaces the box text; the flag is
-            ' then cleared, so later keys are left alone.
+            ' KeyPreview sends the first key press here and it replaces the box text; the key is
+            ' then handled, so the box does not add it again, and the flag is cleared, so later
+            ' keys are left alone.
             Txt_search.Text = e.KeyChar
+            e.Handled = True
 
             Me.Activate()                                    ' نشط النافذة
             Me.ActiveControl = Me.Txt_search                  ' حدد عنصر التحكم النشط
