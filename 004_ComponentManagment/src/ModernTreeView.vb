@@ -118,6 +118,7 @@ Public Class ModernTreeView
         End If
 
         TextRenderer.DrawText(g, e.Node.Text, nodeFont, textRect, textColor, flags)
+        If isParent Then nodeFont.Dispose()
     End Sub
 
     Private Sub DrawModernArrow(ByVal g As Graphics, ByVal rect As Rectangle, ByVal isExpanded As Boolean,
