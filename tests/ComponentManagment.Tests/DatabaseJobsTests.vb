@@ -70,10 +70,24 @@ Public Class DatabaseJobsTests
         Assert.Equal(5L, CLng(Db.Max_Next_ID("id", "units", " ", con, tr)))
         Assert.Equal("d", Db.Get_Colum_One_Val("name", "units", "id=4", con, tr))
         Assert.Equal(5D, Db.Get_Colum_Sum("sum(id)", "units", "", con, tr))
+        Assert.Equal(2, Db.Get_Colum_Count("id", "units", "", con, tr))
+        Assert.Equal(2, Db.Get_Colum_Count_distinct("name", "units", "", con, tr))
         Assert.Equal(2, Db.Fill_DataTable_Transction("select * from units", con, tr).Rows.Count)
         tr.Rollback()
         con.Close()
         Assert.Equal(1, Db.Get_Colum_Count("id", "units"))
+    End Sub
+
+    <Fact>
+    Public Sub Conction_DB_Answers_Empty_Matches_And_Shows_Failed_Queries()
+        Exec("delete from units", "insert into units(id,name) values(2,N'b')", "insert into units(id,name) values(3,N'c')")
+        Assert.Equal(2, Db.Max_ID("id", "units", " and id<3"))
+        Assert.Equal(0, Db.Min_ID("id", "units", " where id>9"))
+        Assert.ThrowsAny(Of SqlException)(Function() Db.Fill_DataTable("select * from no_such_table"))
+        Using con As New SqlConnection(Db.Connction_String)
+            con.Open()
+            Assert.ThrowsAny(Of SqlException)(Function() Db.Fill_DataTable_Transction("select * from no_such_table", con))
+        End Using
     End Sub
 
     <Fact>
@@ -197,6 +211,17 @@ Public Class DatabaseJobsTests
             Assert.False(f.Controls("btnShow").Enabled)
             Assert.True(f.Controls("btnPrint").Enabled)
         End Using
+        Exec("drop table User_Permissions")
+        MainClass.RefreshPermissionCache()
+        Try
+            Using f As New Form With {.Name = "frmReport"}
+                f.Controls.Add(New Button With {.Name = "btnPrint"})
+                MainClass.ApplyPermissionToForm(f)
+                Assert.False(f.Controls("btnPrint").Enabled)
+            End Using
+        Finally
+            Call New UpdateDB().Create_Tables()
+        End Try
     End Sub
 
     <Fact>
@@ -212,6 +237,7 @@ Public Class DatabaseJobsTests
         Items()
         Assert.Equal(2, ClsFunctions.P_Currencies_All.Rows.Count)
         Assert.Equal("2", ClsFunctions.Get_Currencies_By_Barcode("2000012")("id_Unit").ToString())
+        ClsFunctions.P_Currencies_All = Nothing
         Assert.Equal("2000012", ClsFunctions.Get_Currencies_By_item_id("1", "2")("barcode").ToString())
         Assert.Null(ClsFunctions.Get_Currencies_By_Barcode("6281000000017"))
     End Sub
@@ -229,11 +255,14 @@ Public Class DatabaseJobsTests
         Assert.Equal("6281000000017", code)
         Assert.Equal(1D, count)
         Assert.False(ClsFunctions.IS_Barcode_Mezan("6281000000017"))
+        Assert.False(ClsFunctions.Barcode_Mezan("12345", code, count))
+        Assert.Equal("12345", code)
     End Sub
 
     <Fact>
     Public Sub Price_Update_Spreads_From_The_Base_Unit_Or_Another_Unit()
         Items()
+        Exec("insert into curr_units(curr,unit,perc,purch,sale,barcode) values(1,3,6,12,18,'2000013')")
         Assert.True(ClsFunctions.Update_New_Price_Items("1", "1", 10, 12))
         Assert.Equal(10D, ClsFunctions.Get_Prace_Purch_By_Id("1"))
         Assert.Equal(120D, Num("select purch from curr_units where curr=1 and unit=2"))
@@ -242,6 +271,7 @@ Public Class DatabaseJobsTests
         Assert.Equal(2D, ClsFunctions.Get_Prace_Purch_By_Id("1"))
         Assert.Equal(3D, Num("select sale_price from Currencies where id=1"))
         Assert.Equal(24D, Num("select purch from curr_units where curr=1 and unit=2"))
+        Assert.Equal(12D, Num("select purch from curr_units where curr=1 and unit=3"))
     End Sub
 
     <Fact>
@@ -284,6 +314,10 @@ Public Class DatabaseJobsTests
         Assert.Equal(7D, Convert.ToDecimal(t.Rows(0)("balanc")))
         Assert.Equal(14D, Convert.ToDecimal(t.Rows(0)("Sum_Cust")))
         Assert.Equal(10D, Convert.ToDecimal(Cls_Stores_Gard.Get_Stores_Balances("1", #1/11/2026#).Rows(0)("balanc")))
+        Exec("insert into Inv(IS_Buy,safe,date) values(0,1,'20260111 15:00')",
+             "insert into Inv_Sub(proc_id,currency_from,val) values((select max(proc_id) from Inv),1,1)")
+        Assert.Equal(9D, Convert.ToDecimal(Cls_Stores_Gard.Get_Stores_Balances("1", #1/11/2026#).Rows(0)("balanc")))
+        Assert.Equal(6D, Convert.ToDecimal(Cls_Stores_Gard.Get_Stores_Balances().Rows(0)("balanc")))
     End Sub
 
     <Fact>
@@ -298,6 +332,9 @@ Public Class DatabaseJobsTests
                                                "", "", "", Now, 1, 0, tr))
             If keep Then tr.Commit() Else tr.Rollback()
         Next
+        Dim t2 As SqlTransaction = con.BeginTransaction()
+        Assert.True(ClsInvoic.Save_Invoiec(1, 3, 16, #1/6/2026#, 2, 1, tr:=t2))
+        t2.Rollback()
         con.Close()
         MainClass.EmpNo = -1
         Assert.Equal(1, Db.Get_Colum_Count("id", "Invoic_H"))

@@ -72,6 +72,19 @@ Public Class SearchDialogTests
     End Sub
 
     <Fact>
+    Public Sub FrmSearch_First_Key_Typed_In_The_Box_Gives_One_Character()
+        Using f = NewSearch()
+            Dim text As String = Nothing
+            Dialogs.ShowWith(f, Sub()
+                                    Dim m = Message.Create(f.Txt_search.Handle, &H102, New IntPtr(AscW("n"c)), IntPtr.Zero)
+                                    GetType(Control).GetMethod("WndProc", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f.Txt_search, {m})
+                                    text = f.Txt_search.Text
+                                End Sub)
+            Assert.Equal("n", text)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub FrmSearch_Cancel_Returns_Zero()
         Using f = NewSearch()
             Dim r = Dialogs.ShowWith(f, Sub() DirectCast(Dialogs.Find(f, "ButCansel"), Button).PerformClick())
