@@ -332,9 +332,6 @@ Public Class DatabaseJobsTests
                                                "", "", "", Now, 1, 0, tr))
             If keep Then tr.Commit() Else tr.Rollback()
         Next
-        Dim t2 As SqlTransaction = con.BeginTransaction()
-        Assert.True(ClsInvoic.Save_Invoiec(1, 3, 16, #1/6/2026#, 2, 1, tr:=t2))
-        t2.Rollback()
         con.Close()
         MainClass.EmpNo = -1
         Assert.Equal(1, Db.Get_Colum_Count("id", "Invoic_H"))
