@@ -114,21 +114,21 @@ Public Class Cls_SyncData
                     Bkcon = New SqlConnection(MainconnStr)
 
 
-                    If Bkcon.State = ConnectionState.Closed Then
-                        Bkcon.Open()
-                    End If
-                    If Bkcon.State = ConnectionState.Open Then
-
-                        Bkcon.Close()
-
-                    End If
-                    ' This Open is outside the Try. A connection failure here leaves the function
-                    ' as an exception instead of returning False, and later servers are not tried.
-                    Bkcon.Open()
-                    ' One transaction per server covers all the tables below. A failure on any
-                    ' table rolls back that server only, and servers already done stay committed.
-                    tr = Bkcon.BeginTransaction
+                    ' The opens are inside the Try. A connection failure returns False with its
+                    ' message, like a failure on a table, and later servers are not tried.
                     Try
+                        If Bkcon.State = ConnectionState.Closed Then
+                            Bkcon.Open()
+                        End If
+                        If Bkcon.State = ConnectionState.Open Then
+
+                            Bkcon.Close()
+
+                        End If
+                        Bkcon.Open()
+                        ' One transaction per server covers all the tables below. A failure on any
+                        ' table rolls back that server only, and servers already done stay committed.
+                        tr = Bkcon.BeginTransaction
 
 
                         ' Source rows are read from P_con outside the transaction. The target is
@@ -680,8 +680,8 @@ Public Class Cls_SyncData
                         MessageBox.Show("تمت المزامنة بنجاح")
                     Catch ex As Exception
                         ' Returns False at once, so servers after the failing one are not synced
-                        ' in this call.
-                        tr.Rollback()
+                        ' in this call. A transaction that was never begun is not rolled back.
+                        If tr IsNot Nothing AndAlso tr.Connection IsNot Nothing Then tr.Rollback()
                         MessageBox.Show(ex.Message)
                         Return False
                     Finally
@@ -796,22 +796,26 @@ Public Class Cls_SyncData
             ' or 'd' (delete), as the branches below test.
             DT = Conction_DB.Fill_DataTable("Select * from Inv_Temp", Inv_Con)
             If DT.Rows.Count > 0 Then
-                If Bkcon1.State = ConnectionState.Closed Then
-                    Bkcon1.Open()
-                End If
-                If Inv_Con.State = ConnectionState.Closed Then
-                    Inv_Con.Open()
-                End If
-                If Bkcon.State = ConnectionState.Closed Then
-                    Bkcon.Open()
-                End If
-
-
-                ' A single transaction on Bkcon holds every write of this pass, including the
-                ' deletes for 'u' and 'd' rows.
-                tr = Bkcon.BeginTransaction
-                DTUnitCurr = New DataTable
+                ' The opens are inside the Try, so a main server that does not answer ends this
+                ' pass only, and its queue rows wait for the next one.
                 Try
+                    If Bkcon1.State = ConnectionState.Closed Then
+                        Bkcon1.Open()
+                    End If
+                    If Inv_Con.State = ConnectionState.Closed Then
+                        Inv_Con.Open()
+                    End If
+                    If Bkcon.State = ConnectionState.Closed Then
+                        Bkcon.Open()
+                    End If
+
+
+                    ' A single transaction on Bkcon holds every write of this pass, including the
+                    ' deletes for 'u' and 'd' rows.
+                    tr = Bkcon.BeginTransaction
+                    DTUnitCurr = New DataTable
+                    ' Rows that the network or branch check below skips stay in Inv_Temp.
+                    Dim Rows_Skipped As New List(Of DataRow)
                     For Each Ro As DataRow In DT.Rows
                         Application.DoEvents()
                         ' 'u' and 'd' rows need the target's proc_id, found through the
@@ -840,12 +844,12 @@ Public Class Cls_SyncData
                                 DT_DataBase = New DataTable
                                 DT_DataBase = Conction_DB.Fill_DataTable(Sql_Select_DataBase, Inv_Con)
                             Catch ex As Exception
+                                Throw
                             End Try
 
                             ' An empty result means the local invoice no longer exists, which is
                             ' the case a 'd' row expects, and deletes are applied only on this
-                            ' path. A failed read above is swallowed and also leaves the table
-                            ' empty.
+                            ' path. A failed read above ends the pass, which is rolled back.
                             If DT_DataBase.Rows.Count > 0 Then
 
                                 If Ro("UpdateProcess") = "i" Then
@@ -888,9 +892,11 @@ Public Class Cls_SyncData
                                             "where proc_id=@proc_id ",
                                        Bkcon, tr)
                                     ' For an update, the Inv_Sub lines stored under the mapped
-                                    ' proc_id are cleared first, so re-inserting the lines below
-                                    ' does not add to them.
-                                    Conction_DB.OprationDB("delete Restrictions_Sub where res_id=" & Max_proc_id & ";delete Restrictions where id=" & Max_proc_id & ";delete Inv_Sub where proc_id=" & Max_proc_id & ";  ", Bkcon, tr)
+                                    ' proc_id and the entry that invoice points to, in its branch,
+                                    ' are cleared first, so re-inserting them below does not add
+                                    ' to them.
+                                    Conction_DB.OprationDB("delete Restrictions_Sub where res_id in (select case when purch_rest_id>0 then purch_rest_id else sale_rest_id end from inv where proc_id=" & Max_proc_id & ") and branch in (select branch from inv where proc_id=" & Max_proc_id & ");" &
+                                        "delete Restrictions where id in (select case when purch_rest_id>0 then purch_rest_id else sale_rest_id end from inv where proc_id=" & Max_proc_id & ") and branch in (select branch from inv where proc_id=" & Max_proc_id & ");delete Inv_Sub where proc_id=" & Max_proc_id & ";  ", Bkcon, tr)
 
 
                                 End If
@@ -1045,7 +1051,9 @@ Public Class Cls_SyncData
                                     Else
                                         Res_id = DataBase_Ro("sale_rest_id")
                                     End If
-                                    Sql_Select_DataBase = "SELECT * FROM Restrictions where id=" & Convert.ToString(Res_id)
+                                    ' Entry ids are numbered per branch, so the entry is read in the
+                                    ' invoice's branch.
+                                    Sql_Select_DataBase = "SELECT * FROM Restrictions where id=" & Convert.ToString(Res_id) & " and branch=" & DataBase_Ro("branch")
                                     If Inv_Con.State = ConnectionState.Closed Then
                                         Inv_Con.Open()
                                     End If
@@ -1097,19 +1105,22 @@ Public Class Cls_SyncData
                                     ' An invoice holds its entry id in purch_rest_id when that is
                                     ' above 0, otherwise in sale_rest_id. The push step fills only
                                     ' one of the two and writes 0 in the other, which is what this
-                                    ' CASE depends on.
+                                    ' CASE depends on. Entry ids are numbered per branch, so only
+                                    ' the entry of the invoice's branch is deleted.
                                     Dim sql_restsub As String = "delete Restrictions_Sub   " &
                                     " where  res_id in (select (case when i.purch_rest_id>0   " &
                                     " then i.purch_rest_id   " &
                                     "else i.sale_rest_id end)   " &
                                     "from inv i  " &
-                                    "where i.proc_id=" & Max_proc_id & "  ) "
+                                    "where i.proc_id=" & Max_proc_id & "  ) " &
+                                    " and branch in (select branch from inv where proc_id=" & Max_proc_id & ") "
                                     Dim sql_rest As String = "delete Restrictions   " &
                                     " where  id In (Select (Case When i.purch_rest_id>0  " &
                                     " then i.purch_rest_id  " &
                                     " Else i.sale_rest_id end)  " &
                                     " from inv i " &
-                                    " where i.proc_id=" & Max_proc_id & "  ) "
+                                    " where i.proc_id=" & Max_proc_id & "  ) " &
+                                    " and branch in (select branch from inv where proc_id=" & Max_proc_id & ") "
                                     ' The four deletes run in this order because the first two
                                     ' find the entry ids through the inv row. If inv were deleted
                                     ' first, their subqueries would return nothing and the entries
@@ -1117,6 +1128,8 @@ Public Class Cls_SyncData
                                     Conction_DB.OprationDB(sql_restsub & ";" & sql_rest & ";delete Inv_Sub where proc_id=" & Max_proc_id & "; delete inv where proc_id=" & Max_proc_id & "  ;", Bkcon, tr)
                                 End If
                             End If
+                        Else
+                            Rows_Skipped.Add(Ro)
                         End If
                     Next
                     ' One commit covers every queued row of this pass. If an exception comes
@@ -1124,18 +1137,18 @@ Public Class Cls_SyncData
                     tr.Commit()
                     For Each Ro As DataRow In DT.Rows
 
-                        ' Every queue row read at the start of the pass is removed, including rows
+                        ' Every queue row read at the start of the pass is removed, except rows
                         ' the network or branch check skipped. Removal is by proc_id and is not
                         ' part of tr.
-                        Conction_DB.OprationDB("delete From Inv_Temp where proc_id=" & Ro("proc_id"))
+                        If Not Rows_Skipped.Contains(Ro) Then Conction_DB.OprationDB("delete From Inv_Temp where proc_id=" & Ro("proc_id"))
                     Next
                     NotifyIcon1.ShowBalloonTip(2000, "عملية المزامنة", "تمت عميلة مزامنة فواتير الى الرئيسي ", System.Windows.Forms.ToolTipIcon.Info)
 
                 Catch ex As Exception
                     ' The error is dropped and the loop goes on to its sleep. When the failure
                     ' comes before the commit, the queue rows stay and are read again on the next
-                    ' pass.
-                    tr.Rollback()
+                    ' pass. A transaction that was committed, or never begun, is not rolled back.
+                    If tr IsNot Nothing AndAlso tr.Connection IsNot Nothing Then tr.Rollback()
                 Finally
                     If Bkcon1.State = ConnectionState.Open Then
                         Bkcon1.Close()
@@ -1234,7 +1247,7 @@ Public Class Cls_SyncData
 
 
                 ' Rows with no Address are skipped. There is no ping here, and an unreachable
-                ' server fails at Open, which is outside the Try.
+                ' server fails at Open, inside the Try, so only this branch waits for the next pass.
                 If Convert.ToString(Branches("Address")).Length > 0 Then
 
                     Dim MainconnStr As String = "Server=" & Branches("Address").ToString & "\" & Branches("Server_Name").ToString & ";Database=" & Branches("DB_Name").ToString & ";Integrated Security=false;user id=" & Branches("User_Name").ToString & ";password=" & Branches("Password").ToString & ";"
@@ -1245,21 +1258,22 @@ Public Class Cls_SyncData
                     ' listed branch are never read and stay in Inv_Temp.
                     DT = Conction_DB.Fill_DataTable("select * from Inv_Temp where Branch_no=" & Branches("Branch_No"), Inv_Con)
                     If DT.Rows.Count > 0 Then
-                        If Bkcon.State = ConnectionState.Closed Then
-                            Bkcon.Open()
-                        End If
-                        If Inv_Con.State = ConnectionState.Closed Then
-                            Inv_Con.Open()
-                        End If
-                        If Bkcon1.State = ConnectionState.Closed Then
-                            Bkcon1.Open()
-                        End If
-
-                        ' This method sends its commands on Bkcon1. A failure rolls back this
-                        ' branch only; branches handled earlier in the pass stay committed.
-                        tr = Bkcon1.BeginTransaction
-                        DTUnitCurr = New DataTable
                         Try
+                            If Bkcon.State = ConnectionState.Closed Then
+                                Bkcon.Open()
+                            End If
+                            If Inv_Con.State = ConnectionState.Closed Then
+                                Inv_Con.Open()
+                            End If
+                            If Bkcon1.State = ConnectionState.Closed Then
+                                Bkcon1.Open()
+                            End If
+
+                            ' This method sends its commands on Bkcon1. A failure rolls back this
+                            ' branch only; branches handled earlier in the pass stay committed.
+                            tr = Bkcon1.BeginTransaction
+                            DTUnitCurr = New DataTable
+                            Dim Rows_Skipped As New List(Of DataRow)
                             For Each Ro As DataRow In DT.Rows
                                 If Not Ro("UpdateProcess") = "i" Then
                                     Max_proc_id = Conction_DB.Get_Colum_One_Val("max(Main_proc_id)", "Mains_proc_id", "proc_id=" & Ro("proc_id"))
@@ -1272,8 +1286,8 @@ Public Class Cls_SyncData
 
                                 If Check_Connect_DB.IsAvailable_NetWork() AndAlso Get_Colum_Count("id", "Branches", " IsMain=0 And id=" & MainClass.BranchNo, Inv_Con) > 0 Then
                                     ' This check is the same as in Syn_Inv: the local branch must
-                                    ' be listed with IsMain=0, otherwise the row is skipped but
-                                    ' still removed after the commit.
+                                    ' be listed with IsMain=0, otherwise the row is skipped and
+                                    ' stays in Inv_Temp.
                                     Sql_Select_DataBase = "SELECT * FROM Inv where proc_id=" & Ro("proc_id")
                                     DT_DataBase = New DataTable
                                     DT_DataBase = Conction_DB.Fill_DataTable(Sql_Select_DataBase, Inv_Con)
@@ -1320,7 +1334,8 @@ Public Class Cls_SyncData
                                                     "Pos_no=@Pos_no " & _
                                                     "where proc_id=@proc_id ", _
                                                Bkcon1, tr)
-                                            Conction_DB.OprationDB("delete Restrictions_Sub where res_id=" & Max_proc_id & ";delete Restrictions where id=" & Max_proc_id & ";delete Inv_Sub where proc_id=" & Max_proc_id & ";  ", Bkcon1, tr)
+                                            Conction_DB.OprationDB("delete Restrictions_Sub where res_id in (select case when purch_rest_id>0 then purch_rest_id else sale_rest_id end from inv where proc_id=" & Max_proc_id & ") and branch in (select branch from inv where proc_id=" & Max_proc_id & ");" & _
+                                                "delete Restrictions where id in (select case when purch_rest_id>0 then purch_rest_id else sale_rest_id end from inv where proc_id=" & Max_proc_id & ") and branch in (select branch from inv where proc_id=" & Max_proc_id & ");delete Inv_Sub where proc_id=" & Max_proc_id & ";  ", Bkcon1, tr)
 
                                         End If
                                         cmd_DataBase_Sub = New SqlClient.SqlCommand("INSERT INTO Inv_Sub (proc_id,proc_type,currency_from,unit,val,val1,exchange_price,expire_date,taxperc,taxval,discount,New_Sal_price,P_Tax2_Rate) " & _
@@ -1449,7 +1464,7 @@ Public Class Cls_SyncData
                                             Else
                                                 Res_id = DataBase_Ro("sale_rest_id")
                                             End If
-                                            Sql_Select_DataBase = "SELECT * FROM Restrictions where id=" & Convert.ToString(Res_id)
+                                            Sql_Select_DataBase = "SELECT * FROM Restrictions where id=" & Convert.ToString(Res_id) & " and branch=" & DataBase_Ro("branch")
                                             If Inv_Con.State = ConnectionState.Closed Then
                                                 Inv_Con.Open()
                                             End If
@@ -1493,31 +1508,38 @@ Public Class Cls_SyncData
                                             " then i.purch_rest_id   " & _
                                             "else i.sale_rest_id end)   " & _
                                             "from inv i  " & _
-                                            "where i.proc_id=" & Max_proc_id & "  ) "
+                                            "where i.proc_id=" & Max_proc_id & "  ) " & _
+                                            " and branch in (select branch from inv where proc_id=" & Max_proc_id & ") "
                                             Dim sql_rest As String = "delete Restrictions   " & _
                                             " where  id In (Select (Case When i.purch_rest_id>0  " & _
                                             " then i.purch_rest_id  " & _
                                             " Else i.sale_rest_id end)  " & _
                                             " from inv i " & _
-                                            " where i.proc_id=" & Max_proc_id & "  ) "
+                                            " where i.proc_id=" & Max_proc_id & "  ) " & _
+                                            " and branch in (select branch from inv where proc_id=" & Max_proc_id & ") "
                                             Conction_DB.OprationDB(sql_restsub & ";" & sql_rest & ";delete Inv_Sub where proc_id=" & Max_proc_id & "; delete inv where proc_id=" & Max_proc_id & "  ;", Bkcon1, tr)
                                         End If
                                     End If
+                                Else
+                                    Rows_Skipped.Add(Ro)
                                 End If
                             Next
                             tr.Commit()
-                            ' Removes only this branch's queue rows, and only after this branch's
-                            ' commit.
+                            ' Removes only this branch's queue rows that were pushed, and only
+                            ' after this branch's commit.
                             For Each Ro As DataRow In DT.Rows
 
-                                Conction_DB.OprationDB("delete From Inv_Temp where proc_id=" & Ro("proc_id"))
+                                If Not Rows_Skipped.Contains(Ro) Then Conction_DB.OprationDB("delete From Inv_Temp where proc_id=" & Ro("proc_id"))
                             Next
                         Catch ex As Exception
-                            tr.Rollback()
+                            If tr IsNot Nothing AndAlso tr.Connection IsNot Nothing Then tr.Rollback()
                         Finally
                             If Bkcon.State = ConnectionState.Open Then
                                 Bkcon.Close()
 
+                            End If
+                            If Bkcon1.State = ConnectionState.Open Then
+                                Bkcon1.Close()
                             End If
                         End Try
 

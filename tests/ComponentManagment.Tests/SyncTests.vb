@@ -45,7 +45,7 @@ Public Class SyncTests
                 Exec(Login & db, "delete from " & t)
             Next
         Next
-        Exec(Local, "insert into System_Initialization(Path_BackUp,Time_Syn_Data) values(@p0,1)", "")
+        Exec(Local, "insert into System_Initialization(Path_BackUp,Time_Syn_Data) values(@p0,0.05)", "")
         File.WriteAllText(BakFile, "Server=127.0.0.1\SQLEXPRESS;Database=" & MainDb & ";User ID=sa;Password=Callebex2026")
         Call New Encrypt().ah("Beakup_Connction")
     End Sub
@@ -80,7 +80,8 @@ Public Class SyncTests
         Return dt
     End Function
 
-    ''' <summary>A sale (Doc_No 1) of branch 2 with one line and its two-line entry; returns its proc_id.</summary>
+    ''' <summary>A sale (Doc_No 1) of branch 2 with one line and its two-line entry; returns its proc_id. Branch 3's
+    ''' entry 7 is here too, and its entry 1 on both targets, as entry ids are numbered per branch.</summary>
     Private Shared Function Add_Invoice() As Integer
         Exec(Local, "insert into Inv(proc_type,id,date,branch,tot_net,Doc_No,Doc_Code,Doc_Date,purch_rest_id,sale_rest_id) values(1,1,@p0,2,115.5,1,1,@p0,0,7)", New Date(2026, 12, 1))
         Dim p As Integer = CInt(Table(Local, "select max(proc_id) from Inv").Rows(0)(0))
@@ -88,6 +89,12 @@ Public Class SyncTests
         Exec(Local, "insert into Restrictions(id,date,doc_no,type,state,notes,branch) values(7,@p0,1,1,1,N'sale',2)", New Date(2026, 12, 1))
         Exec(Local, "insert into Restrictions_Sub(res_id,dept,credit,acc_no,notes,branch) values(7,115.5,0,101,N'cash',2)")
         Exec(Local, "insert into Restrictions_Sub(res_id,dept,credit,acc_no,notes,branch) values(7,0,115.5,401,N'sales',2)")
+        Exec(Local, "insert into Restrictions(id,date,doc_no,type,state,notes,branch) values(7,@p0,1,1,1,N'other',3)", New Date(2026, 12, 1))
+        Exec(Local, "insert into Restrictions_Sub(res_id,dept,credit,acc_no,notes,branch) values(7,9,0,101,N'other',3)")
+        For Each db In {MainDb, BranchDb}
+            Exec(Login & db, "insert into Restrictions(id,date,doc_no,type,state,notes,branch) values(1,@p0,1,1,1,N'other',3)", New Date(2026, 12, 1))
+            Exec(Login & db, "insert into Restrictions_Sub(res_id,dept,credit,acc_no,notes,branch) values(1,8,0,101,N'other',3)")
+        Next
         Return p
     End Function
 
@@ -111,7 +118,8 @@ Public Class SyncTests
         Return ok
     End Function
 
-    ''' <summary>The pushed invoice on the target: one Inv row, its line with decimals and expiry date, and its entry.</summary>
+    ''' <summary>The pushed invoice on the target: one Inv row, its line with decimals and expiry date, and its entry
+    ''' beside branch 3's entry.</summary>
     Private Shared Sub Assert_Invoice_On(ByVal db As String)
         Dim inv As DataTable = Table(Login & db, "select * from Inv")
         Assert.Equal(1, inv.Rows.Count)
@@ -122,10 +130,12 @@ Public Class SyncTests
         Assert.Equal(12.75, CDbl(subs.Rows(0)("exchange_price")))
         Assert.Equal(4.78, CDbl(subs.Rows(0)("taxval")))
         Assert.Equal(New Date(2027, 3, 31), CDate(subs.Rows(0)("expire_date")))
-        Dim lines As DataTable = Table(Login & db, "select * from Restrictions_Sub where res_id=@p0 order by acc_no", inv.Rows(0)("sale_rest_id"))
+        Dim lines As DataTable = Table(Login & db, "select * from Restrictions_Sub where res_id=@p0 and branch=2 order by acc_no", inv.Rows(0)("sale_rest_id"))
         Assert.Equal(2, lines.Rows.Count)
         Assert.Equal(115.5, CDbl(lines.Rows(0)("dept")))
         Assert.Equal(115.5, CDbl(lines.Rows(1)("credit")))
+        Assert.Equal(2, Table(Login & db, "select * from Restrictions").Rows.Count)
+        Assert.Equal({8.0}, Table(Login & db, "select dept from Restrictions_Sub where branch=3").Rows.Cast(Of DataRow)().Select(Function(r) CDbl(r(0))).ToArray())
     End Sub
 
     <Fact>
@@ -166,13 +176,44 @@ Public Class SyncTests
         Assert.True(Run_Until(Sub() Cls_SyncData.Syn_Inv(), Function() Table(Local, "select * from Inv_Temp").Rows.Count = 0, 60))
         Assert_Invoice_On(MainDb)
         Assert.Equal(CInt(Table(Login & MainDb, "select proc_id from Inv").Rows(0)(0)), CInt(Table(Local, "select Main_proc_id from Mains_proc_id where proc_id=@p0", p).Rows(0)(0)))
+        Exec(Local, "delete from Inv")
+        Exec(Local, "insert into Inv_Temp(proc_id,UpdateProcess,Branch_no) values(@p0,'d',2)", p)
+        Assert.True(Run_Until(Sub() Cls_SyncData.Syn_Inv(), Function() Table(Local, "select * from Inv_Temp").Rows.Count = 0, 60))
+        Assert.Equal(0, Table(Login & MainDb, "select * from Inv").Rows.Count)
+        Assert.Equal({"3"}, Table(Login & MainDb, "select branch from Restrictions_Sub").Rows.Cast(Of DataRow)().Select(Function(r) CStr(r(0))).ToArray())
     End Sub
 
-    ''' <summary>The loop waits five minutes before its first pass, so this test takes that long.</summary>
+    <Fact>
+    Public Sub Syn_Inv_Keeps_The_Queue_Rows_That_The_Branch_Check_Skips_For_The_Next_Pass()
+        MainClass.BranchNo = 2
+        Exec(Local, "insert into Inv_Temp(proc_id,UpdateProcess,Branch_no) values(@p0,'i',2)", Add_Invoice())
+        Dim sync As New Cls_SyncData()
+        ' Once the first pass has counted the missing Branches row, the row is added for the next pass.
+        Cls_SyncData.dt_Count = New DataTable
+        Dim pushed As Func(Of Boolean) = Function()
+                                             If Cls_SyncData.dt_Count.Rows.Count > 0 AndAlso Table(Local, "select * from Branches").Rows.Count = 0 Then Exec(Local, "insert into Branches(id,name,IsMain) values(2,N'Branch',0)")
+                                             Return Table(Login & MainDb, "select * from Inv").Rows.Count = 1
+                                         End Function
+        Assert.True(Run_Until(Sub() Cls_SyncData.Syn_Inv(), pushed, 30))
+    End Sub
+
+    <Fact>
+    Public Sub Syn_Besac_Data_Answers_False_With_The_Error_When_A_Server_Answers_Ping_But_Not_Sql()
+        Exec(Local, "insert into Branches_Addresses(Branch_No,Address,Server_Name,User_Name,Password,DB_Name) values(2,'127.0.0.3','SQLEXPRESS','sa','Callebex2026',@p0)", BranchDb)
+        Dim sync As New Cls_SyncData()
+        Using d As New Dialogs
+            Assert.False(Cls_SyncData.Syn_Besac_Data())
+            Assert.Single(d.Texts)
+        End Using
+    End Sub
+
+    ''' <summary>The loop waits five minutes before its first pass, so this test takes that long. The branch's first
+    ''' address does not answer; its failure must not end the loop before the second.</summary>
     <Fact>
     Public Sub Syn_Inv_To_Branches_Pushes_The_Branch_Queue_And_An_Unmapped_Delete_Does_Not_Stop_It()
         Exec(Local, "insert into Branches(id,name,IsMain) values(1,N'Main',1)")
         Exec(Local, "insert into Branches(id,name,IsMain) values(2,N'Branch',0)")
+        Exec(Local, "insert into Branches_Addresses(Branch_No,Address,Server_Name,User_Name,Password,DB_Name) values(2,'127.0.0.2','SQLEXPRESS','sa','Callebex2026',@p0)", BranchDb)
         Exec(Local, "insert into Branches_Addresses(Branch_No,Address,Server_Name,User_Name,Password,DB_Name) values(2,'127.0.0.1','SQLEXPRESS','sa','Callebex2026',@p0)", BranchDb)
         MainClass.BranchNo = 2
         Dim p As Integer = Add_Invoice()
