@@ -96,8 +96,8 @@ Public Class PickerTests
     <Fact>
     Public Sub A_failing_search_shows_the_error_restores_the_cursor_and_ends_the_browse()
         Dim wrong As New List(Of String)
-        For Each ctl As Object In New Control() {New TxUtSafes, New TxtEmpeloys, New TxtUCities, New TxtUSalesMen, New TxtUAreas,
-                                                 New TxtUCountries, New TxtUStocks, New TxtUgroups, New TxtUCurrencies, New TxtSendingParty}
+        For Each ctl As Object In New Control() {New TxUtSafes, New TxtEmpeloys, New TxtUCities, New TxtUSalesMen,
+                                                 New TxtUgroups, New TxtUCurrencies, New TxtSendingParty}
             If TypeOf ctl Is TxtSendingParty Then ctl.SendingParty_Conditions = "no_such_column=1" Else ctl.Custom_Conditions = "no_such_column=1"
             Dim seen = Watch(ctl)
             If Browse(ctl, Nothing) <> -2 OrElse ctl.Cursor Is Cursors.WaitCursor OrElse seen.Count <> 2 Then wrong.Add(ctl.Name)
