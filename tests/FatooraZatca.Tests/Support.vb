@@ -1,5 +1,9 @@
 Imports System.Reflection
 
+' The tests share the program's folders, default forms and files named by the second, so they run
+' as one collection, in one order.
+<Assembly: CollectionBehavior(CollectionBehavior.CollectionPerAssembly)>
+
 ''' <summary>
 ''' A secp256k1 key and a self-signed certificate for it, made once with the openssl command.
 ''' </summary>
