@@ -139,7 +139,9 @@ Public Class TxtCosts_Center
             End If
 
         Catch ex As Exception
-
+            ' A failed lookup keeps no name of the cost center shown before.
+            _Text = ""
+            Me.TxtSearch.Text = _Text
         End Try
 
     End Sub

@@ -127,7 +127,9 @@ Public Class TxtFiscal_Year
                 Me.TxtSearch.Text = _Text
             End If
         Catch ex As Exception
-
+            ' A failed lookup keeps no name of the year shown before.
+            _Text = ""
+            Me.TxtSearch.Text = _Text
         End Try
     End Sub
 
