@@ -52,8 +52,7 @@ namespace App_WhatsApp
             try
             {
 
-                string whatsappconn = _State_Key + _Mobile_Number;
-                string MobileNumber = whatsappconn.Split('+')[1];
+                string MobileNumber = (_State_Key + _Mobile_Number).Split('+')[1];
 
                 var client = new HttpClient();
                 ServicePointManager.Expect100Continue = true;
@@ -69,15 +68,11 @@ namespace App_WhatsApp
 
                 using (var response = client.SendAsync(httpRequestMessage).Result)
                 {
-                    Task<string> respJson = response.Content.ReadAsStringAsync();
                     QRCod.Messages_response messages_Response;
 
-                    var respJson2 = respJson.Result;
+                    var respJson = response.Content.ReadAsStringAsync().Result.Replace("\"", "'").Replace("\n", " ");
 
-                    var respJson3 = respJson2.Replace("\"", "'");
-                    var respJson4 = respJson3.Replace("\n", " ");
-
-                    messages_Response =JsonConvert.DeserializeObject<QRCod.Messages_response>(respJson4);
+                    messages_Response =JsonConvert.DeserializeObject<QRCod.Messages_response>(respJson);
 
                     response.EnsureSuccessStatusCode();
 
@@ -93,7 +88,7 @@ namespace App_WhatsApp
                         PicQR.Image = GetQRCodeImage(imageUrl).Result;
                     }
 
-                    else if (messages_Response.status == true && messages_Response.data.ToString().Contains("token")  && messages_Response.qcode == "2")
+                    else if (messages_Response.status == true && messages_Response.data.Contains("token")  && messages_Response.qcode == "2")
                     {
                         PicQR.Image = GetQRCodeImage2(messages_Response.data).Result;
  
@@ -135,9 +130,9 @@ namespace App_WhatsApp
                 }
 
             }
-            catch (Exception X)
+            catch (Exception ex)
             {
-                MessageBox.Show(X.Message.ToString());
+                MessageBox.Show(ex.Message);
 
             }
         }
@@ -159,9 +154,7 @@ namespace App_WhatsApp
             // Create an Image object from the byte array; the stream stays open, as the image
             // reads from it for as long as it lives
             MemoryStream ms = new MemoryStream(imageData);
-            Image image = Image.FromStream(ms);
-
-            return image;
+            return Image.FromStream(ms);
         }
 
         private string GenerateQRCodeUrl(string content, QRCodeSize size, QRErrorCorrection errorCorrection)
@@ -190,8 +183,7 @@ namespace App_WhatsApp
             {
                 // The stream stays open: the image reads from it for as long as it lives.
                 Stream stream = response.Content.ReadAsStreamAsync().Result;
-                Image image = Image.FromStream(stream);
-                return image;
+                return Image.FromStream(stream);
             }
             else
             {
@@ -208,8 +200,7 @@ namespace App_WhatsApp
                 {
                     // The stream stays open: the image reads from it for as long as it lives.
                     Stream stream = response.Content.ReadAsStreamAsync().Result;
-                    Image image = Image.FromStream(stream);
-                    return image;
+                    return Image.FromStream(stream);
                 }
                 else
                 {
