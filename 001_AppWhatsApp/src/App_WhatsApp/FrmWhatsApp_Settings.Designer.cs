@@ -34,7 +34,7 @@ namespace App_WhatsApp
             this.ButQR.TabIndex = 10;
             this.ButQR.Text = "QR";
             this.ButQR.UseVisualStyleBackColor = false;
-            this.ButQR.Click += new System.EventHandler(this.ButQR_ClickAsync);
+            this.ButQR.Click += new System.EventHandler(this.ButQR_Click);
             // 
             // PicQR
             // 
@@ -76,7 +76,7 @@ namespace App_WhatsApp
             this.butClose.TabIndex = 11;
             this.butClose.Text = "خروج";
             this.butClose.UseVisualStyleBackColor = false;
-            this.butClose.Click += new System.EventHandler(this.button1_Click);
+            this.butClose.Click += new System.EventHandler(this.butClose_Click);
             // 
             // FrmWhatsApp_Settings
             // 

@@ -211,7 +211,7 @@ namespace App_WhatsApp
 
 
 
-        private void ButQR_ClickAsync(object sender, EventArgs e)
+        private void ButQR_Click(object sender, EventArgs e)
         {
             QR();
         }
@@ -222,7 +222,7 @@ namespace App_WhatsApp
 
         }
 
-        private void button1_Click(object sender, EventArgs e)
+        private void butClose_Click(object sender, EventArgs e)
         {
             Close();
         }
