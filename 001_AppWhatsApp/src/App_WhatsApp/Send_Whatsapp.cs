@@ -119,10 +119,10 @@ namespace App_WhatsApp
                 }
                 else
                 {
-                    Uri theUri2 = new Uri(API);
+                    Uri theUri = new Uri(API);
                     using (var handler = new HttpClientHandler { UseDefaultCredentials = true })
                     using (var httpClient = new HttpClient(handler, true))
-                    using (var httpRequestMessage = new HttpRequestMessage(HttpMethod.Post, theUri2))
+                    using (var httpRequestMessage = new HttpRequestMessage(HttpMethod.Post, theUri))
                     using (var multipartFormDataContent = new MultipartFormDataContent())
                     {
                         multipartFormDataContent.Add(new StringContent(No_State_Mobile_Number), "phones");
@@ -154,7 +154,7 @@ namespace App_WhatsApp
                     }
                 }
             }
-            catch (Exception ex)
+            catch (Exception)
             {
                 return false;
             }
@@ -192,7 +192,7 @@ namespace App_WhatsApp
                 streamWriter.Write(json);
             }
 
-            var httpResponse = (HttpWebResponse)httpWebRequest.GetResponse();
+            var httpResponse = httpWebRequest.GetResponse();
             using (var streamReader = new StreamReader(httpResponse.GetResponseStream()))
             {
                 var result = JsonConvert.DeserializeObject(streamReader.ReadToEnd());
@@ -223,10 +223,10 @@ namespace App_WhatsApp
         public bool _Send_SMS()
         {
             // Each value is escaped, so characters such as '&' or spaces cannot break the query.
-            Uri theUri2 = new Uri("https://sms.gateway.example/api/sendsms?username="+ Uri.EscapeDataString(User_Name ?? "") + "&pass="+ Uri.EscapeDataString(Password ?? "") + "&massage="+ Uri.EscapeDataString(Message ?? "")+"&number="+Uri.EscapeDataString(Recipient ?? ""));
+            Uri theUri = new Uri("https://sms.gateway.example/api/sendsms?username="+ Uri.EscapeDataString(User_Name ?? "") + "&pass="+ Uri.EscapeDataString(Password ?? "") + "&massage="+ Uri.EscapeDataString(Message ?? "")+"&number="+Uri.EscapeDataString(Recipient ?? ""));
             using (var handler = new HttpClientHandler { UseDefaultCredentials = true })
             using (var httpClient = new HttpClient(handler, true))
-            using (var httpRequestMessage = new HttpRequestMessage(HttpMethod.Get, theUri2))
+            using (var httpRequestMessage = new HttpRequestMessage(HttpMethod.Get, theUri))
             using (var multipartFormDataContent = new MultipartFormDataContent())
             {
 
