@@ -15,7 +15,7 @@ using ZXing;
 namespace AppWhatsApp.Tests
 {
     /// <summary>
-    /// 001's jobs against the messaging-gateway stand-in (stubs/Gateways, started by .ci/run), with the
+    /// 001's classes against the messaging-gateway stand-in (stubs/Gateways, started by .ci/run), with the
     /// account C01 / demo of its accounts.json. What the stand-in received is read from its outbox.
     /// </summary>
     public class GatewayTests

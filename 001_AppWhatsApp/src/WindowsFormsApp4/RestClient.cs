@@ -5,9 +5,6 @@ using System.Windows.Forms;
 
 namespace WindowsFormsApp4
 {
-    /// <summary>
-    /// Keeps the constructor argument v exactly as passed in.
-    /// </summary>
     class RestClient
     {
         private string v;
