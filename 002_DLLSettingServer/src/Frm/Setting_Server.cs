@@ -43,7 +43,7 @@ namespace DLLSetting_Server.Frm
         void load_Loac_Con()
         {
             XmlDocument doc = new XmlDocument();
-            XmlNodeList userID = null;
+            XmlNodeList nodes = null;
             // FileMode.Open throws if LocalSqlPath.xml is missing, and nothing here catches it, so
             // the exception leaves the Load handler. ReadWrite sharing lets the file be read while
             // another handle has it open.
@@ -53,32 +53,32 @@ namespace DLLSetting_Server.Frm
             }
             // The root element must be SharedSV. If it is not, the indexer yields null and
             // ChildNodes throws.
-            userID = doc.SelectNodes("/SharedSV")[0].ChildNodes;
+            nodes = doc.SelectNodes("/SharedSV")[0].ChildNodes;
 
             // Fields are matched by element name, so their order in the file does not matter.
             // Unknown elements are ignored. A missing element leaves the designer default in
             // place, such as "SELRALIX.mdf" for Txtlocaldb. If an element appears twice, the last
             // one wins. "Passowrd" must match the file's spelling exactly.
-            for (int x = 0; x < userID.Count; x++)
+            for (int x = 0; x < nodes.Count; x++)
             {
-                if (userID[x].Name == "PC_Name")
-                    Txt_PC_Name_Local.Text = userID[x].InnerText;
+                if (nodes[x].Name == "PC_Name")
+                    Txt_PC_Name_Local.Text = nodes[x].InnerText;
 
-                else if (userID[x].Name == "Server_Name")
-                    Txt_Server_Name_Local.Text = userID[x].InnerText;
+                else if (nodes[x].Name == "Server_Name")
+                    Txt_Server_Name_Local.Text = nodes[x].InnerText;
 
-                else if (userID[x].Name == "DB_Name")
-                    Txt_DB_Name_Local.Text = userID[x].InnerText;
+                else if (nodes[x].Name == "DB_Name")
+                    Txt_DB_Name_Local.Text = nodes[x].InnerText;
 
-                else if (userID[x].Name == "User_Name")
-                    Txt_User_Name_Local.Text = userID[x].InnerText;
+                else if (nodes[x].Name == "User_Name")
+                    Txt_User_Name_Local.Text = nodes[x].InnerText;
 
-                else if (userID[x].Name == "Passowrd")
-                    Txt_Passowrd_Local.Text = userID[x].InnerText;
-                else if (userID[x].Name == "islocaldb")
-                    chk_islocaldb.Checked = Convert.ToBoolean(Convert.ToInt32(userID[x].InnerText));
-                else if (userID[x].Name == "localdb")
-                    Txtlocaldb.Text = userID[x].InnerText;
+                else if (nodes[x].Name == "Passowrd")
+                    Txt_Passowrd_Local.Text = nodes[x].InnerText;
+                else if (nodes[x].Name == "islocaldb")
+                    chk_islocaldb.Checked = Convert.ToBoolean(Convert.ToInt32(nodes[x].InnerText));
+                else if (nodes[x].Name == "localdb")
+                    Txtlocaldb.Text = nodes[x].InnerText;
             }
 
 
@@ -92,38 +92,38 @@ namespace DLLSetting_Server.Frm
             {
                 Cursor = Cursors.WaitCursor;
                 XmlDocument doc = new XmlDocument();
-                XmlNodeList userID = null;
+                XmlNodeList nodes = null;
                 // The using block releases the read handle before doc.Save rewrites the same path.
                 using (FileStream filestream = new FileStream("LocalSqlPath.xml", FileMode.Open, FileAccess.Read, FileShare.ReadWrite))
                 {
                     doc.Load(filestream);
                 }
-                userID = doc.SelectNodes("/SharedSV")[0].ChildNodes;
+                nodes = doc.SelectNodes("/SharedSV")[0].ChildNodes;
 
                 // Only elements already in the file are overwritten; none are added, so a field
                 // without an element is dropped. islocaldb is written as "1" or "0" so that load
                 // can parse it back as an integer.
-                for (int x = 0; x < userID.Count; x++)
+                for (int x = 0; x < nodes.Count; x++)
                 {
-                    if (userID[x].Name == "PC_Name")
-                        userID[x].InnerText = Txt_PC_Name_Local.Text;
+                    if (nodes[x].Name == "PC_Name")
+                        nodes[x].InnerText = Txt_PC_Name_Local.Text;
 
-                    else if (userID[x].Name == "Server_Name")
-                        userID[x].InnerText = Txt_Server_Name_Local.Text;
+                    else if (nodes[x].Name == "Server_Name")
+                        nodes[x].InnerText = Txt_Server_Name_Local.Text;
 
-                    else if (userID[x].Name == "DB_Name")
-                        userID[x].InnerText = Txt_DB_Name_Local.Text;
+                    else if (nodes[x].Name == "DB_Name")
+                        nodes[x].InnerText = Txt_DB_Name_Local.Text;
 
-                    else if (userID[x].Name == "User_Name")
-                        userID[x].InnerText = Txt_User_Name_Local.Text;
+                    else if (nodes[x].Name == "User_Name")
+                        nodes[x].InnerText = Txt_User_Name_Local.Text;
 
-                    else if (userID[x].Name == "Passowrd")
-                        userID[x].InnerText = Txt_Passowrd_Local.Text;
+                    else if (nodes[x].Name == "Passowrd")
+                        nodes[x].InnerText = Txt_Passowrd_Local.Text;
 
-                    else if (userID[x].Name == "islocaldb")
-                        userID[x].InnerText = Convert.ToString(Convert.ToInt32(chk_islocaldb.Checked));
-                    else if (userID[x].Name == "localdb")
-                        userID[x].InnerText = Txtlocaldb.Text;
+                    else if (nodes[x].Name == "islocaldb")
+                        nodes[x].InnerText = Convert.ToString(Convert.ToInt32(chk_islocaldb.Checked));
+                    else if (nodes[x].Name == "localdb")
+                        nodes[x].InnerText = Txtlocaldb.Text;
                 }
 
                 doc.Save("LocalSqlPath.xml");
@@ -189,33 +189,33 @@ namespace DLLSetting_Server.Frm
             {
                 Cursor = Cursors.WaitCursor;
                 XmlDocument doc = new XmlDocument();
-                XmlNodeList userID = null;
+                XmlNodeList nodes = null;
                 using (FileStream filestream = new FileStream("LocalSqlPath.xml", FileMode.Open, FileAccess.Read, FileShare.ReadWrite))
                 {
                     doc.Load(filestream);
                 }
-                userID = doc.SelectNodes("/SharedSV")[0].ChildNodes;
+                nodes = doc.SelectNodes("/SharedSV")[0].ChildNodes;
 
-                for (int x = 0; x < userID.Count; x++)
+                for (int x = 0; x < nodes.Count; x++)
                 {
-                    if (userID[x].Name == "PC_Name")
-                        userID[x].InnerText = Txt_PC_Name_Local.Text;
+                    if (nodes[x].Name == "PC_Name")
+                        nodes[x].InnerText = Txt_PC_Name_Local.Text;
 
-                    else if (userID[x].Name == "Server_Name")
-                        userID[x].InnerText = Txt_Server_Name_Local.Text;
+                    else if (nodes[x].Name == "Server_Name")
+                        nodes[x].InnerText = Txt_Server_Name_Local.Text;
 
-                    else if (userID[x].Name == "DB_Name")
-                        userID[x].InnerText = Txt_DB_Name_Local.Text;
+                    else if (nodes[x].Name == "DB_Name")
+                        nodes[x].InnerText = Txt_DB_Name_Local.Text;
 
-                    else if (userID[x].Name == "User_Name")
-                        userID[x].InnerText = Txt_User_Name_Local.Text;
+                    else if (nodes[x].Name == "User_Name")
+                        nodes[x].InnerText = Txt_User_Name_Local.Text;
 
-                    else if (userID[x].Name == "Passowrd")
-                        userID[x].InnerText = Txt_Passowrd_Local.Text;
-                    else if (userID[x].Name == "islocaldb")
-                        userID[x].InnerText = Convert.ToString(Convert.ToInt32(chk_islocaldb.Checked));
-                    else if (userID[x].Name == "localdb")
-                        userID[x].InnerText = Txtlocaldb.Text;
+                    else if (nodes[x].Name == "Passowrd")
+                        nodes[x].InnerText = Txt_Passowrd_Local.Text;
+                    else if (nodes[x].Name == "islocaldb")
+                        nodes[x].InnerText = Convert.ToString(Convert.ToInt32(chk_islocaldb.Checked));
+                    else if (nodes[x].Name == "localdb")
+                        nodes[x].InnerText = Txtlocaldb.Text;
                 }
 
                 // The file is written before UpdateDB runs, so the new values stay saved even if
