@@ -138,16 +138,16 @@ namespace SqlServer
 
         // ---- statements ----
 
-        void Statement(TSqlStatement st, string sc)
+        void Statement(TSqlStatement st, string sql)
         {
-            string Rw(TSqlFragment f) => Rewriter.Rw(f, sc);
+            string Rw(TSqlFragment f) => Rewriter.Rw(f, sql);
             switch (st)
             {
                 case SelectStatement s: Result(Rw(s), Unnamed(s)); break;
                 case InsertStatement: NonQuery(Rw(st), 0xC3); break;
                 case UpdateStatement: NonQuery(Rw(st), 0xC5); break;
                 case DeleteStatement: NonQuery(Rw(st), 0xC4); break;
-                case CreateTableStatement ct: CreateTable(ct, sc); break;
+                case CreateTableStatement ct: CreateTable(ct, sql); break;
                 case ViewStatementBody v:
                     {
                         var name = Rewriter.Quote(v.SchemaObjectName.BaseIdentifier.Value);
@@ -160,13 +160,13 @@ namespace SqlServer
                     {
                         var name = p.ProcedureReference.Name.BaseIdentifier.Value;
                         if (p is CreateProcedureStatement && Proc(name) != null) throw new SqlError(2714, "There is already an object named '" + name + "' in the database.");
-                        Exec("INSERT OR REPLACE INTO __procs VALUES(@n, @d)", ("@n", name), ("@d", Rewriter.Text(p, sc)));
+                        Exec("INSERT OR REPLACE INTO __procs VALUES(@n, @d)", ("@n", name), ("@d", Rewriter.Text(p, sql)));
                         Done(0);
                         break;
                     }
                 case IfStatement i:
-                    if (Equals(Eval("CASE WHEN " + Rw(i.Predicate) + " THEN 1 ELSE 0 END"), 1L)) Statement(i.ThenStatement, sc);
-                    else if (i.ElseStatement != null) Statement(i.ElseStatement, sc);
+                    if (Equals(Eval("CASE WHEN " + Rw(i.Predicate) + " THEN 1 ELSE 0 END"), 1L)) Statement(i.ThenStatement, sql);
+                    else if (i.ElseStatement != null) Statement(i.ElseStatement, sql);
                     break;
                 case CreateDatabaseStatement cd:
                     {
@@ -180,9 +180,9 @@ namespace SqlServer
                 case AlterDatabaseStatement: Done(0); break;
                 case BackupDatabaseStatement bk:
                     {
-                        var name = bk.DatabaseName.Identifier?.Value ?? Convert.ToString(Eval(bk.DatabaseName.ValueExpression, sc));
+                        var name = bk.DatabaseName.Identifier?.Value ?? Convert.ToString(Eval(bk.DatabaseName.ValueExpression, sql));
                         var found = Engine.Find(name) ?? throw new SqlError(911, "Database '" + name + "' does not exist. Make sure that the name is entered correctly.");
-                        var path = Convert.ToString(Eval(bk.Devices[0].PhysicalDevice, sc)).Replace('\\', '/');
+                        var path = Convert.ToString(Eval(bk.Devices[0].PhysicalDevice, sql)).Replace('\\', '/');
                         try
                         {
                             if (File.Exists(path)) File.Delete(path);
@@ -209,11 +209,11 @@ namespace SqlServer
 
         static readonly string[] Texts = { "char", "varchar", "nchar", "nvarchar", "text", "ntext", "sysname", "uniqueidentifier" };
 
-        string ColumnDef(ColumnDefinition c, string sc, out bool identity)
+        string ColumnDef(ColumnDefinition c, string sql, out bool identity)
         {
             identity = c.IdentityOptions != null;
             var sb = new StringBuilder(Rewriter.Quote(c.ColumnIdentifier.Value) + " ");
-            var type = System.Text.RegularExpressions.Regex.Replace(Rewriter.Text(c.DataType, sc).Replace("[", "").Replace("]", ""), @"\(\s*max\s*\)", "", System.Text.RegularExpressions.RegexOptions.IgnoreCase);
+            var type = System.Text.RegularExpressions.Regex.Replace(Rewriter.Text(c.DataType, sql).Replace("[", "").Replace("]", ""), @"\(\s*max\s*\)", "", System.Text.RegularExpressions.RegexOptions.IgnoreCase);
             sb.Append(type);
             if (IsDateType(c)) sb.Append(" TEXT");
             if (Texts.Any(x => type.StartsWith(x, StringComparison.OrdinalIgnoreCase) && (type.Length == x.Length || !char.IsLetter(type[x.Length]))))
@@ -240,7 +240,7 @@ namespace SqlServer
                     " WHEN " + when + " BEGIN UPDATE " + t + " SET " + c + " = tsql_convert('" + (IsBit(cd) ? "bit" : "datetime") + "', NEW." + c + ") WHERE rowid = NEW.rowid; END";
         }
 
-        void CreateTable(CreateTableStatement ct, string sc)
+        void CreateTable(CreateTableStatement ct, string sql)
         {
             var name = ct.SchemaObjectName.BaseIdentifier.Value;
             var defs = ct.Definition;
@@ -251,7 +251,7 @@ namespace SqlServer
             var parts = new List<string>(); var triggers = new List<string>();
             foreach (var c in defs.ColumnDefinitions)
             {
-                var def = ColumnDef(c, sc, out bool identity);
+                var def = ColumnDef(c, sql, out bool identity);
                 var col = c.ColumnIdentifier.Value;
                 if (identity && pk.Count == 1 && pk[0].Equals(col, StringComparison.OrdinalIgnoreCase))
                 {
@@ -327,7 +327,7 @@ namespace SqlServer
             return cmd.ExecuteNonQuery();
         }
 
-        object Eval(ScalarExpression e, string sc) => Eval(Rewriter.Rw(e, sc));
+        object Eval(ScalarExpression e, string sql) => Eval(Rewriter.Rw(e, sql));
 
         object Eval(string expr)
         {
