@@ -59,7 +59,7 @@ namespace SqlServer
             Exec(con, sb.ToString());
         }
 
-        static object N(object o) => o is DBNull ? null : o;
+        static object NullIfDBNull(object o) => o is DBNull ? null : o;
 
         public static bool IsDate(string s) => Regex.IsMatch(s, @"^\d{4}-\d\d-\d\d( \d\d:\d\d(:\d\d(\.\d+)?)?)?$");
 
@@ -83,7 +83,7 @@ namespace SqlServer
         /// <summary>T-SQL's + : strings concatenate, numbers add.</summary>
         static object Add(object a, object b)
         {
-            a = N(a); b = N(b);
+            a = NullIfDBNull(a); b = NullIfDBNull(b);
             if (a == null || b == null) return null;
             if (a is string sa && b is string sb) return sa + sb;
             if (a is string && IsDate((string)a) && IsNumber(b, out var days)) return ToDate(a).Value.AddDays(days).ToString(DateFormat, Inv);
@@ -111,7 +111,7 @@ namespace SqlServer
         /// <summary>CONVERT(type, value[, style]) and CAST(value AS type).</summary>
         static object Convert(string type, object v, object style)
         {
-            v = N(v);
+            v = NullIfDBNull(v);
             if (v == null) return null;
             var m = Regex.Match(type.ToLowerInvariant(), @"^(\w+)\s*(?:\(\s*(\w+)\s*(?:,\s*(\d+))?\))?");
             string t = m.Groups[1].Value, len = m.Groups[2].Value;
