@@ -6,7 +6,7 @@ Partial Public Class invoiceXML
     ''' <summary>
     ''' Builds the whole invoice XML on each click. Header fragments come from InvoiceConfig.ini
     ''' keys "1" to "175", one block per grid row from keys "176" to "215", and the closing fragment
-    ''' from key "216". The output order is set by the concatenation at 316 and 311, not by the key
+    ''' from key "216". The output order is set by the XML02 and fatora_line joins, not by the key
     ''' numbers. The result goes to FATORA and is written to a new file under Xml_File\Smulation.
     ''' </summary>
     Public Sub Button7_Click(sender As Object, e As EventArgs) Handles Button7.Click
@@ -17,7 +17,7 @@ Partial Public Class invoiceXML
                 Exit Sub
             End If
 
-            ' This removes the new-row placeholder. Without it, RowCount at 247 would include the
+            ' This removes the new-row placeholder. Without it, RowCount below would include the
             ' blank entry row and its cells would be read as an invoice line.
             Databarcood.AllowUserToAddRows = False
             Try
@@ -55,8 +55,8 @@ Partial Public Class invoiceXML
             End Try
 
 
-            ' Every fragment is trimmed before use, and each is joined to the next with vbCrLf at
-            ' 316. Spacing inside a template is therefore lost only at its two ends.
+            ' Every fragment is trimmed before use, and each is joined to the next with vbCrLf in
+            ' XML02. Spacing inside a template is therefore lost only at its two ends.
             Dim P1 As String = GetSettingItem("InvoiceConfig/InvoiceConfig.ini", "1").Trim
 
             Dim P2 As String = GetSettingItem("InvoiceConfig/InvoiceConfig.ini", "2").Trim
@@ -71,7 +71,7 @@ Partial Public Class invoiceXML
             Dim P5 As String = "<cbc:UUID>" & newUuid & "</cbc:UUID>"
 
 
-            ' The leading spaces in these literals are removed by Trim at 316.
+            ' The leading spaces in these literals are removed by Trim when XML02 is joined.
             Dim P6 As String = " <cbc:IssueDate>" & DateAndTime.Now.ToString("yyyy-MM-dd") & "</cbc:IssueDate>"
             Dim P7 As String = " <cbc:IssueTime>" & DateAndTime.Now.ToString("HH:mm:ss") & "</cbc:IssueTime>"
             ' This first value is always replaced by one of the two branches below.
@@ -273,7 +273,7 @@ Partial Public Class invoiceXML
 
             Dim P97 As String = GetSettingItem("InvoiceConfig/InvoiceConfig.ini", "175").Trim
 
-            ' The grid is already set this way at 19. Only the rows kept by the cleanup loop are
+            ' The grid is already set this way above. Only the rows kept by the cleanup loop are
             ' read below.
             Databarcood.AllowUserToAddRows = False
             ' fatora_line is shared, not local. Clearing it stops the previous click's lines from
