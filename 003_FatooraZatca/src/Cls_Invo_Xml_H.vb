@@ -613,7 +613,7 @@ Public Class Cls_Invo_Xml_H
 
                     cacItem = GetSettingItem("InvoiceConfig/InvoiceConfig.ini", "189").Trim
 
-                    cbcName = GetSettingItem("InvoiceConfig/InvoiceConfig.ini", "190").Trim & EscapeXmlText(System.Convert.ToString(invoiceItem.ItemName)) & GetSettingItem("InvoiceConfig/InvoiceConfig.ini", "191").Trim
+                    cbcName = GetSettingItem("InvoiceConfig/InvoiceConfig.ini", "190").Trim & EscapeXmlText(invoiceItem.ItemName) & GetSettingItem("InvoiceConfig/InvoiceConfig.ini", "191").Trim
 
                     cacClassifiedTaxCategory = GetSettingItem("InvoiceConfig/InvoiceConfig.ini", "192").Trim
 
@@ -637,7 +637,7 @@ Public Class Cls_Invo_Xml_H
 
                     ' The unit price is written with the Decimal's default formatting, not
                     ' rounded: 3.333 stays "3.333" and 12.5 stays "12.5".
-                    cbcPriceAmountcurrencyIDSAR = GetSettingItem("InvoiceConfig/InvoiceConfig.ini", "204").Trim & System.Convert.ToDecimal(invoiceItem.UnitPrice) & GetSettingItem("InvoiceConfig/InvoiceConfig.ini", "205").Trim
+                    cbcPriceAmountcurrencyIDSAR = GetSettingItem("InvoiceConfig/InvoiceConfig.ini", "204").Trim & invoiceItem.UnitPrice & GetSettingItem("InvoiceConfig/InvoiceConfig.ini", "205").Trim
                     ' The discount fragment is built only for a positive per-line discount. It is
                     ' reset to "" otherwise, because the variable lives outside the loop and would
                     ' carry the previous line's discount forward.
@@ -843,7 +843,7 @@ Public Class Cls_Invo_Xml_H
         ' Create_XmlString processes groups in S, E, Z, O order. With S lines present, the element
         ' carries the S group's tax only. With S taxing 15.00 and Z taxing 0, the element reads
         ' 15.00. With only Z and O lines, it carries the Z group's total.
-        If is_cbcTaxAmountcurrencyIDSAR = False And System.Convert.ToString(cbcTaxAmountcurrencyIDSAR).Length = 0 Then
+        If is_cbcTaxAmountcurrencyIDSAR = False And cbcTaxAmountcurrencyIDSAR.Length = 0 Then
 
             cbcTaxAmountcurrencyIDSAR = GetSettingItem("InvoiceConfig/InvoiceConfig.ini", "139").Trim & System.Convert.ToString(totalTax_Item).Trim & GetSettingItem("InvoiceConfig/InvoiceConfig.ini", "140").Trim
             is_cbcTaxAmountcurrencyIDSAR = True
@@ -900,8 +900,7 @@ Public Class Cls_Invo_Xml_H
                 While (sr.Peek() <> -1)
                     line = sr.ReadLine()
                     If (line.ToLower().StartsWith(identifier.ToLower() + "=")) Then
-                        Dim settingValue As String = line.Substring(identifier.Length + 1)
-                        Return settingValue
+                        Return line.Substring(identifier.Length + 1)
                     End If
                 End While
             End Using
@@ -1035,8 +1034,7 @@ Public Class Cls_Invo_Xml_H
             End If
             ' ResultedValue is the signed XML text. If it is Nothing, Length throws and the catch
             ' returns False.
-            Dim SignRespoce As ResponseDTO = Signing.SignDocument(Patchuser.Trim, CertificateContent.Trim, PrivateKey.Trim)
-            P_SignDocument = SignRespoce.ResultedValue
+            P_SignDocument = Signing.SignDocument(Patchuser.Trim, CertificateContent.Trim, PrivateKey.Trim).ResultedValue
             If P_SignDocument.Length() > 10 Then
                 Dim stringvalue As String = P_SignDocument.Trim
                 If String.IsNullOrWhiteSpace(path) Then
@@ -1129,8 +1127,6 @@ Public Class Cls_Invo_Xml_H
     ''' or False on any exception inside the Try.
     ''' </summary>
     Public Function Reporting_API_V2(pathInvoice As String, P_InvoiceType_no As Boolean, P_CSID_Authorization_End As String, P_v2 As String) As Boolean
-        Dim lang As String = "en"
-        Dim version As String = "V2"
         Dim unencodedInvoice As String = ""
         Dim encodedInvoice As String = ""
         Dim invoiceUuid As String = ""
@@ -1139,7 +1135,6 @@ Public Class Cls_Invo_Xml_H
         ' producing False.
         P_HASH = Get_Hash(pathInvoice).Trim
         Authorization = "Basic " & P_CSID_Authorization_End.Trim
-        Dim noOfWarmingErr As Integer = 1
         Try
             unencodedInvoice = ""
             Dim lineString As String
@@ -1155,10 +1150,8 @@ Public Class Cls_Invo_Xml_H
             End Using
             encodedInvoice = Cls_Encodeing.Decode_to_Base64_format(unencodedInvoice).Trim
             Dim xmlSubmission As XmlDocument
-            Dim xmlSubmissionNodes As XmlNodeList
             xmlSubmission = New XmlDocument()
             xmlSubmission.Load(pathInvoice)
-            xmlSubmissionNodes = xmlSubmission?.ChildNodes
             ' Only the direct children of the Invoice element are searched, so its own cbc:UUID is
             ' found. The cbc:UUID inside AdditionalDocumentReference is nested one level deeper
             ' and is never matched.

@@ -51,9 +51,7 @@ Partial Public Class Form1
         Dim qrCode As QRCode = New QRCode(qrData)
 
         ' 20 pixels per module, so the bitmap grows with the length of the text.
-        Dim bitMap As Bitmap = qrCode.GetGraphic(20)
-
-        Return bitMap
+        Return qrCode.GetGraphic(20)
 
     End Function
 
@@ -223,9 +221,7 @@ Partial Public Class Form1
             ' the exception message.
             httpResponse = CType(httpRequest.GetResponse(), HttpWebResponse)
             Dim SR As New StreamReader(httpResponse.GetResponseStream())
-            Dim ResponseSTR As String = SR.ReadToEnd
-
-            TextBox1.Text = ResponseSTR
+            TextBox1.Text = SR.ReadToEnd
         Catch ex As Exception
             TextBox1.Text = "Error !!  66666= " & ex.Message
         End Try

@@ -93,8 +93,7 @@ Partial Public Class invoiceXML
         Try
             ' UTF-8 bytes to Base64, so "abc" becomes "YWJj". On failure an alert is shown and ""
             ' is returned.
-            Dim byteStr As String = Convert.ToBase64String(Encoding.UTF8.GetBytes(input))
-            Return byteStr
+            Return Convert.ToBase64String(Encoding.UTF8.GetBytes(input))
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical, "Alert")
         End Try
@@ -154,8 +153,7 @@ Partial Public Class invoiceXML
                 Dim fileName As String = Date.Now.ToString("yyyy-MM-dd-hhmmss'-Signed'") & ".xml"
 
 
-                Dim tcon As Boolean = Directory.Exists(folderPath)
-                If tcon = False Then
+                If Directory.Exists(folderPath) = False Then
                     ' CreateDirectory also creates any missing parent folders.
                     Directory.CreateDirectory(folderPath)
                 End If
@@ -211,9 +209,7 @@ Partial Public Class invoiceXML
         ' 15 pixels per module.
         Dim qrData As QRCodeData = qrGenerator.CreateQrCode(text, QRCodeGenerator.ECCLevel.L)
         Dim qrCodeObj As QRCode = New QRCode(qrData)
-        Dim qrBitmap As Bitmap = qrCodeObj.GetGraphic(15)
-
-        Return qrBitmap
+        Return qrCodeObj.GetGraphic(15)
     End Function
 
     Private Sub Button2_Click(sender As Object, e As EventArgs) Handles Button2.Click
