@@ -588,17 +588,16 @@ Public Class Cls_Invo_Xml_H
 
             End If
 
-            ' This local counter hides the class field. Line IDs start at 1 and advance only for
-            ' lines with a non-blank ItemName, so IDs stay consecutive when blank rows are
-            ' skipped.
-            Dim counter As Integer = 1
+            ' Line IDs start at 1 and advance only for lines with a non-blank ItemName, so IDs
+            ' stay consecutive when blank rows are skipped.
+            Dim lineId As Integer = 1
             Dim cacAllowanceChargeDONEIsDIS As String = String.Empty
             For Each invoiceItem In P_Cls_Invo_Xml_D
                 ' ItemName must not be Nothing. Trim would throw, and the catch abandons the whole
                 ' document.
                 If invoiceItem.ItemName.Trim() <> String.Empty Then
                     cacInvoiceLine = GetSettingItem("InvoiceConfig/InvoiceConfig.ini", "176").Trim
-                    cbcIDNEWN = GetSettingItem("InvoiceConfig/InvoiceConfig.ini", "177").Trim & System.Convert.ToString(counter) & GetSettingItem("InvoiceConfig/InvoiceConfig.ini", "178").Trim
+                    cbcIDNEWN = GetSettingItem("InvoiceConfig/InvoiceConfig.ini", "177").Trim & System.Convert.ToString(lineId) & GetSettingItem("InvoiceConfig/InvoiceConfig.ini", "178").Trim
 
                     cbcInvoicedQuantityunitCodePCE = GetSettingItem("InvoiceConfig/InvoiceConfig.ini", "179").Trim & System.Convert.ToString(invoiceItem.Quantity) & GetSettingItem("InvoiceConfig/InvoiceConfig.ini", "180").Trim
                     cbcLineExtensionAmountcurrencyIDSARNEW = GetSettingItem("InvoiceConfig/InvoiceConfig.ini", "181").Trim & RoundToTwoDecimalPlaces(invoiceItem.TaxableAmount, 2).ToString("0.00") & GetSettingItem("InvoiceConfig/InvoiceConfig.ini", "182").Trim
@@ -660,7 +659,7 @@ Public Class Cls_Invo_Xml_H
 
                     cacInvoiceLinenew = GetSettingItem("InvoiceConfig/InvoiceConfig.ini", "215").Trim
 
-                    counter += 1
+                    lineId += 1
 
                     ' fatora_line here is the class field, cleared at the start of each call.
                     fatora_line &= cacInvoiceLine.Trim & vbNewLine _
@@ -799,7 +798,7 @@ Public Class Cls_Invo_Xml_H
     ''' matters.
     ''' </summary>
     Public Function Get_TaxSubtotal(ByVal P_Cls_Invo_Xml_D As List(Of Cls_Invo_Xml_D)) As String
-        Dim fatora_line As String = String.Empty
+        Dim taxSubtotal As String = String.Empty
         Dim totalTax_Item As Decimal = 0
         Dim TaxableAmount_Item As Decimal = 0
         Dim TaxAmount_Item As Decimal = 0
@@ -869,7 +868,7 @@ Public Class Cls_Invo_Xml_H
         cacTaxCategorySS = GetSettingItem("InvoiceConfig/InvoiceConfig.ini", "155").Trim
         cacTaxSubtotalS = GetSettingItem("InvoiceConfig/InvoiceConfig.ini", "156").Trim
 
-        fatora_line = cbcTaxAmountcurrencyIDSAR & vbNewLine _
+        taxSubtotal = cbcTaxAmountcurrencyIDSAR & vbNewLine _
             & cacTaxSubtotal.Trim & vbNewLine _
                        & TaxableAmountcurrencyIDSAR.Trim & vbNewLine _
                        & TaxAmountcurrencyIDSAR.Trim & vbNewLine _
@@ -883,7 +882,7 @@ Public Class Cls_Invo_Xml_H
                        & cacTaxSchemeSS.Trim & vbNewLine _
                        & cacTaxCategorySS.Trim & vbNewLine _
                        & cacTaxSubtotalS.Trim & vbNewLine
-        Return fatora_line
+        Return taxSubtotal
     End Function
 
     ''' <summary>
@@ -1108,16 +1107,16 @@ Public Class Cls_Invo_Xml_H
     ''' </summary>
     Public Function generateQRImage(ByVal text As String) As Bitmap
 
-        Dim qrcg As QRCoder.QRCodeGenerator
-        Dim qrcd As QRCoder.QRCodeData
-        Dim qrc As QRCoder.QRCode
-        Dim qrsz As Integer = 20
+        Dim qrGenerator As QRCoder.QRCodeGenerator
+        Dim qrData As QRCoder.QRCodeData
+        Dim qrCode As QRCoder.QRCode
+        Dim pixelsPerModule As Integer = 20
 
-        qrcg = New QRCoder.QRCodeGenerator
-        qrcd = qrcg.CreateQrCode(text, QRCoder.QRCodeGenerator.ECCLevel.Q)
-        qrc = New QRCoder.QRCode(qrcd)
+        qrGenerator = New QRCoder.QRCodeGenerator
+        qrData = qrGenerator.CreateQrCode(text, QRCoder.QRCodeGenerator.ECCLevel.Q)
+        qrCode = New QRCoder.QRCode(qrData)
 
-        Return qrc.GetGraphic(qrsz)
+        Return qrCode.GetGraphic(pixelsPerModule)
 
 
     End Function

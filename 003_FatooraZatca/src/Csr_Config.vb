@@ -12,13 +12,13 @@ Public Class Csr_Config
     Private path As String = "64\csr_config.txt"
 
     Public Sub WriteFile(ByVal Type_con As Integer)
-        Dim certa As String = ""
+        Dim templateName As String = ""
         ' Only 3 (core) requests the production template name; any other value, including unknown
         ' ones, gets the pre-production name.
         If Type_con = 3 Then
-            certa = "ASN1:PRINTABLESTRING:ZATCA-Code-Signing"
+            templateName = "ASN1:PRINTABLESTRING:ZATCA-Code-Signing"
         Else
-            certa = "ASN1:PRINTABLESTRING:PREZATCA-Code-Signing"
+            templateName = "ASN1:PRINTABLESTRING:PREZATCA-Code-Signing"
         End If
         Dim serialNumber As String = ""
         Dim searcher As ManagementObjectSearcher
@@ -61,7 +61,7 @@ CN=" & Comp_Name.Trim() & "
 basicConstraints = CA:FALSE
 keyUsage = digitalSignature, nonRepudiation, keyEncipherment
 [req_ext]
-certificateTemplateName = " & certa & "
+certificateTemplateName = " & templateName & "
 subjectAltName = dirName:alt_names
 [alt_names]
 SN=1-Info|2-Info|3-" & serialNumber.Trim() & "

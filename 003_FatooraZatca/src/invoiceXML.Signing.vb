@@ -36,7 +36,7 @@ Partial Public Class invoiceXML
         ' Add any initialization after the InitializeComponent() call.
         Try
 
-            Dim roundednumbrt As String = "item 1"
+            Dim itemName As String = "item 1"
 
             Dim originalValue As Decimal = 22
             Dim originalValue2 As Decimal = 44
@@ -49,7 +49,7 @@ Partial Public Class invoiceXML
 
             ' Adds one sample row with every number formatted to two decimals, so 22 becomes
             ' "22.00".
-            Databarcood.Rows.Add(roundednumbrt, originalValue.ToString("0.00"), originalValue2.ToString("0.00"), originalValue3.ToString("0.00"), originalValue4.ToString("0.00"), originalValue5.ToString("0.00"), originalValue6.ToString("0.00"), originalValue7.ToString("0.00"))
+            Databarcood.Rows.Add(itemName, originalValue.ToString("0.00"), originalValue2.ToString("0.00"), originalValue3.ToString("0.00"), originalValue4.ToString("0.00"), originalValue5.ToString("0.00"), originalValue6.ToString("0.00"), originalValue7.ToString("0.00"))
 
             TextActualDeliveryDate.Text = Now.ToString("yyyy-MM-dd")
             TextBLatestDeliveryDate.Text = Now.ToString("yyyy-MM-dd")
@@ -187,9 +187,9 @@ Partial Public Class invoiceXML
 
     Private Sub Button5_Click(sender As Object, e As EventArgs) Handles Button5.Click
         Try
-            Dim Ziped As String = "NWZlY2ViNjZmZmM4NmYzOGQ5NTI3ODZjNmQ2OTZjNzljMmRiYzIzOWRkNGU5MWI0NjcyOWQ3M2EyN2ZiNTdlOQ=="
+            Dim previousInvoiceHash As String = "NWZlY2ViNjZmZmM4NmYzOGQ5NTI3ODZjNmQ2OTZjNzljMmRiYzIzOWRkNGU5MWI0NjcyOWQ3M2EyN2ZiNTdlOQ=="
 
-            TextBox1.Text = EInvoicII.ValidateEInvoice(Patchuser.Text.Trim, certificateContent.Text.Trim, Ziped).ErrorMessage
+            TextBox1.Text = EInvoicII.ValidateEInvoice(Patchuser.Text.Trim, certificateContent.Text.Trim, previousInvoiceHash).ErrorMessage
         Catch ex As Exception
             MsgBox(ex.Message)
 
