@@ -54,8 +54,8 @@ Partial Public Class Form1
     Friend WithEvents Label29 As Label
 
     ''' <summary>
-    ''' This field is Public, so code outside the form can read and set it. As a Boolean field
-    ''' it starts as False until something assigns it.
+    ''' True when the gateway accepted the last invoice sent by ButtV2_Click or Button5_Click;
+    ''' Cls_Invo_Xml_H.Reporting_API_V2 reads it.
     ''' </summary>
     Public ok_s As Boolean
 

@@ -33,9 +33,6 @@ Partial Public Class invoiceXML
     Public sFilePath As String
     Public XML02 As String
     Public cbcTaxAmountcurrencyIDSARNEW As String
-    ''' <summary>
-    ''' The Double fields start at 0 and the String fields start as Nothing until they are set.
-    ''' </summary>
     Public ValueTax As Double
     Public ValueTaxandTotal As Double
     Public cbcRoundingAmountcurrencyIDSAR As String
@@ -43,18 +40,11 @@ Partial Public Class invoiceXML
     'Form overrides dispose to clean up the component list.
     <System.Diagnostics.DebuggerNonUserCode()> _
     Protected Overrides Sub Dispose(ByVal disposing As Boolean)
-        ' The Finally block makes the base Dispose run even if disposing the component container
-        ' throws.
         Try
-            ' Managed components are only released when disposing is True, meaning Dispose was
-            ' called explicitly. components stays Nothing when no designer component was added to
-            ' it.
             If disposing AndAlso components IsNot Nothing Then
                 components.Dispose()
             End If
         Finally
-            ' The base Form disposal releases the window handle and the child controls in
-            ' Controls. Skipping this call would leave them alive.
             MyBase.Dispose(disposing)
         End Try
     End Sub
