@@ -38,18 +38,18 @@ Partial Public Class invoiceXML
 
             Dim itemName As String = "item 1"
 
-            Dim originalValue As Decimal = 22
-            Dim originalValue2 As Decimal = 44
-            Dim originalValue3 As Decimal = 966
-            Dim originalValue4 As Decimal = 2
-            Dim originalValue5 As Decimal = 15
-            Dim originalValue6 As Decimal = 144.90D
-            Dim originalValue7 As Decimal = 1108.90D
+            Dim unitPrice As Decimal = 22
+            Dim quantity As Decimal = 44
+            Dim taxableAmount As Decimal = 966
+            Dim discount As Decimal = 2
+            Dim taxRate As Decimal = 15
+            Dim taxAmount As Decimal = 144.90D
+            Dim totalWithTax As Decimal = 1108.90D
 
 
             ' Adds one sample row with every number formatted to two decimals, so 22 becomes
             ' "22.00".
-            Databarcood.Rows.Add(itemName, originalValue.ToString("0.00"), originalValue2.ToString("0.00"), originalValue3.ToString("0.00"), originalValue4.ToString("0.00"), originalValue5.ToString("0.00"), originalValue6.ToString("0.00"), originalValue7.ToString("0.00"))
+            Databarcood.Rows.Add(itemName, unitPrice.ToString("0.00"), quantity.ToString("0.00"), taxableAmount.ToString("0.00"), discount.ToString("0.00"), taxRate.ToString("0.00"), taxAmount.ToString("0.00"), totalWithTax.ToString("0.00"))
 
             TextActualDeliveryDate.Text = Now.ToString("yyyy-MM-dd")
             TextBLatestDeliveryDate.Text = Now.ToString("yyyy-MM-dd")
