@@ -588,17 +588,16 @@ Public Class Cls_Invo_Xml_H
 
             End If
 
-            ' This local counter hides the class field. Line IDs start at 1 and advance only for
-            ' lines with a non-blank ItemName, so IDs stay consecutive when blank rows are
-            ' skipped.
-            Dim counter As Integer = 1
+            ' Line IDs start at 1 and advance only for lines with a non-blank ItemName, so IDs
+            ' stay consecutive when blank rows are skipped.
+            Dim lineId As Integer = 1
             Dim cacAllowanceChargeDONEIsDIS As String = String.Empty
             For Each invoiceItem In P_Cls_Invo_Xml_D
                 ' ItemName must not be Nothing. Trim would throw, and the catch abandons the whole
                 ' document.
                 If invoiceItem.ItemName.Trim() <> String.Empty Then
                     cacInvoiceLine = GetSettingItem("InvoiceConfig/InvoiceConfig.ini", "176").Trim
-                    cbcIDNEWN = GetSettingItem("InvoiceConfig/InvoiceConfig.ini", "177").Trim & System.Convert.ToString(counter) & GetSettingItem("InvoiceConfig/InvoiceConfig.ini", "178").Trim
+                    cbcIDNEWN = GetSettingItem("InvoiceConfig/InvoiceConfig.ini", "177").Trim & System.Convert.ToString(lineId) & GetSettingItem("InvoiceConfig/InvoiceConfig.ini", "178").Trim
 
                     cbcInvoicedQuantityunitCodePCE = GetSettingItem("InvoiceConfig/InvoiceConfig.ini", "179").Trim & System.Convert.ToString(invoiceItem.Quantity) & GetSettingItem("InvoiceConfig/InvoiceConfig.ini", "180").Trim
                     cbcLineExtensionAmountcurrencyIDSARNEW = GetSettingItem("InvoiceConfig/InvoiceConfig.ini", "181").Trim & RoundToTwoDecimalPlaces(invoiceItem.TaxableAmount, 2).ToString("0.00") & GetSettingItem("InvoiceConfig/InvoiceConfig.ini", "182").Trim
@@ -613,7 +612,7 @@ Public Class Cls_Invo_Xml_H
 
                     cacItem = GetSettingItem("InvoiceConfig/InvoiceConfig.ini", "189").Trim
 
-                    cbcName = GetSettingItem("InvoiceConfig/InvoiceConfig.ini", "190").Trim & EscapeXmlText(System.Convert.ToString(invoiceItem.ItemName)) & GetSettingItem("InvoiceConfig/InvoiceConfig.ini", "191").Trim
+                    cbcName = GetSettingItem("InvoiceConfig/InvoiceConfig.ini", "190").Trim & EscapeXmlText(invoiceItem.ItemName) & GetSettingItem("InvoiceConfig/InvoiceConfig.ini", "191").Trim
 
                     cacClassifiedTaxCategory = GetSettingItem("InvoiceConfig/InvoiceConfig.ini", "192").Trim
 
@@ -637,7 +636,7 @@ Public Class Cls_Invo_Xml_H
 
                     ' The unit price is written with the Decimal's default formatting, not
                     ' rounded: 3.333 stays "3.333" and 12.5 stays "12.5".
-                    cbcPriceAmountcurrencyIDSAR = GetSettingItem("InvoiceConfig/InvoiceConfig.ini", "204").Trim & System.Convert.ToDecimal(invoiceItem.UnitPrice) & GetSettingItem("InvoiceConfig/InvoiceConfig.ini", "205").Trim
+                    cbcPriceAmountcurrencyIDSAR = GetSettingItem("InvoiceConfig/InvoiceConfig.ini", "204").Trim & invoiceItem.UnitPrice & GetSettingItem("InvoiceConfig/InvoiceConfig.ini", "205").Trim
                     ' The discount fragment is built only for a positive per-line discount. It is
                     ' reset to "" otherwise, because the variable lives outside the loop and would
                     ' carry the previous line's discount forward.
@@ -660,7 +659,7 @@ Public Class Cls_Invo_Xml_H
 
                     cacInvoiceLinenew = GetSettingItem("InvoiceConfig/InvoiceConfig.ini", "215").Trim
 
-                    counter += 1
+                    lineId += 1
 
                     ' fatora_line here is the class field, cleared at the start of each call.
                     fatora_line &= cacInvoiceLine.Trim & vbNewLine _
@@ -799,7 +798,7 @@ Public Class Cls_Invo_Xml_H
     ''' matters.
     ''' </summary>
     Public Function Get_TaxSubtotal(ByVal P_Cls_Invo_Xml_D As List(Of Cls_Invo_Xml_D)) As String
-        Dim fatora_line As String = String.Empty
+        Dim taxSubtotal As String = String.Empty
         Dim totalTax_Item As Decimal = 0
         Dim TaxableAmount_Item As Decimal = 0
         Dim TaxAmount_Item As Decimal = 0
@@ -843,7 +842,7 @@ Public Class Cls_Invo_Xml_H
         ' Create_XmlString processes groups in S, E, Z, O order. With S lines present, the element
         ' carries the S group's tax only. With S taxing 15.00 and Z taxing 0, the element reads
         ' 15.00. With only Z and O lines, it carries the Z group's total.
-        If is_cbcTaxAmountcurrencyIDSAR = False And System.Convert.ToString(cbcTaxAmountcurrencyIDSAR).Length = 0 Then
+        If is_cbcTaxAmountcurrencyIDSAR = False And cbcTaxAmountcurrencyIDSAR.Length = 0 Then
 
             cbcTaxAmountcurrencyIDSAR = GetSettingItem("InvoiceConfig/InvoiceConfig.ini", "139").Trim & System.Convert.ToString(totalTax_Item).Trim & GetSettingItem("InvoiceConfig/InvoiceConfig.ini", "140").Trim
             is_cbcTaxAmountcurrencyIDSAR = True
@@ -869,7 +868,7 @@ Public Class Cls_Invo_Xml_H
         cacTaxCategorySS = GetSettingItem("InvoiceConfig/InvoiceConfig.ini", "155").Trim
         cacTaxSubtotalS = GetSettingItem("InvoiceConfig/InvoiceConfig.ini", "156").Trim
 
-        fatora_line = cbcTaxAmountcurrencyIDSAR & vbNewLine _
+        taxSubtotal = cbcTaxAmountcurrencyIDSAR & vbNewLine _
             & cacTaxSubtotal.Trim & vbNewLine _
                        & TaxableAmountcurrencyIDSAR.Trim & vbNewLine _
                        & TaxAmountcurrencyIDSAR.Trim & vbNewLine _
@@ -883,7 +882,7 @@ Public Class Cls_Invo_Xml_H
                        & cacTaxSchemeSS.Trim & vbNewLine _
                        & cacTaxCategorySS.Trim & vbNewLine _
                        & cacTaxSubtotalS.Trim & vbNewLine
-        Return fatora_line
+        Return taxSubtotal
     End Function
 
     ''' <summary>
@@ -900,8 +899,7 @@ Public Class Cls_Invo_Xml_H
                 While (sr.Peek() <> -1)
                     line = sr.ReadLine()
                     If (line.ToLower().StartsWith(identifier.ToLower() + "=")) Then
-                        Dim settingValue As String = line.Substring(identifier.Length + 1)
-                        Return settingValue
+                        Return line.Substring(identifier.Length + 1)
                     End If
                 End While
             End Using
@@ -1035,8 +1033,7 @@ Public Class Cls_Invo_Xml_H
             End If
             ' ResultedValue is the signed XML text. If it is Nothing, Length throws and the catch
             ' returns False.
-            Dim SignRespoce As ResponseDTO = Signing.SignDocument(Patchuser.Trim, CertificateContent.Trim, PrivateKey.Trim)
-            P_SignDocument = SignRespoce.ResultedValue
+            P_SignDocument = Signing.SignDocument(Patchuser.Trim, CertificateContent.Trim, PrivateKey.Trim).ResultedValue
             If P_SignDocument.Length() > 10 Then
                 Dim stringvalue As String = P_SignDocument.Trim
                 If String.IsNullOrWhiteSpace(path) Then
@@ -1110,16 +1107,16 @@ Public Class Cls_Invo_Xml_H
     ''' </summary>
     Public Function generateQRImage(ByVal text As String) As Bitmap
 
-        Dim qrcg As QRCoder.QRCodeGenerator
-        Dim qrcd As QRCoder.QRCodeData
-        Dim qrc As QRCoder.QRCode
-        Dim qrsz As Integer = 20
+        Dim qrGenerator As QRCoder.QRCodeGenerator
+        Dim qrData As QRCoder.QRCodeData
+        Dim qrCode As QRCoder.QRCode
+        Dim pixelsPerModule As Integer = 20
 
-        qrcg = New QRCoder.QRCodeGenerator
-        qrcd = qrcg.CreateQrCode(text, QRCoder.QRCodeGenerator.ECCLevel.Q)
-        qrc = New QRCoder.QRCode(qrcd)
+        qrGenerator = New QRCoder.QRCodeGenerator
+        qrData = qrGenerator.CreateQrCode(text, QRCoder.QRCodeGenerator.ECCLevel.Q)
+        qrCode = New QRCoder.QRCode(qrData)
 
-        Return qrc.GetGraphic(qrsz)
+        Return qrCode.GetGraphic(pixelsPerModule)
 
 
     End Function
@@ -1129,8 +1126,6 @@ Public Class Cls_Invo_Xml_H
     ''' or False on any exception inside the Try.
     ''' </summary>
     Public Function Reporting_API_V2(pathInvoice As String, P_InvoiceType_no As Boolean, P_CSID_Authorization_End As String, P_v2 As String) As Boolean
-        Dim lang As String = "en"
-        Dim version As String = "V2"
         Dim unencodedInvoice As String = ""
         Dim encodedInvoice As String = ""
         Dim invoiceUuid As String = ""
@@ -1139,7 +1134,6 @@ Public Class Cls_Invo_Xml_H
         ' producing False.
         P_HASH = Get_Hash(pathInvoice).Trim
         Authorization = "Basic " & P_CSID_Authorization_End.Trim
-        Dim noOfWarmingErr As Integer = 1
         Try
             unencodedInvoice = ""
             Dim lineString As String
@@ -1155,10 +1149,8 @@ Public Class Cls_Invo_Xml_H
             End Using
             encodedInvoice = Cls_Encodeing.Decode_to_Base64_format(unencodedInvoice).Trim
             Dim xmlSubmission As XmlDocument
-            Dim xmlSubmissionNodes As XmlNodeList
             xmlSubmission = New XmlDocument()
             xmlSubmission.Load(pathInvoice)
-            xmlSubmissionNodes = xmlSubmission?.ChildNodes
             ' Only the direct children of the Invoice element are searched, so its own cbc:UUID is
             ' found. The cbc:UUID inside AdditionalDocumentReference is nested one level deeper
             ' and is never matched.

@@ -36,20 +36,20 @@ Partial Public Class invoiceXML
         ' Add any initialization after the InitializeComponent() call.
         Try
 
-            Dim roundednumbrt As String = "item 1"
+            Dim itemName As String = "item 1"
 
-            Dim originalValue As Decimal = 22
-            Dim originalValue2 As Decimal = 44
-            Dim originalValue3 As Decimal = 966
-            Dim originalValue4 As Decimal = 2
-            Dim originalValue5 As Decimal = 15
-            Dim originalValue6 As Decimal = 144.90D
-            Dim originalValue7 As Decimal = 1108.90D
+            Dim unitPrice As Decimal = 22
+            Dim quantity As Decimal = 44
+            Dim taxableAmount As Decimal = 966
+            Dim discount As Decimal = 2
+            Dim taxRate As Decimal = 15
+            Dim taxAmount As Decimal = 144.90D
+            Dim totalWithTax As Decimal = 1108.90D
 
 
             ' Adds one sample row with every number formatted to two decimals, so 22 becomes
             ' "22.00".
-            Databarcood.Rows.Add(roundednumbrt, originalValue.ToString("0.00"), originalValue2.ToString("0.00"), originalValue3.ToString("0.00"), originalValue4.ToString("0.00"), originalValue5.ToString("0.00"), originalValue6.ToString("0.00"), originalValue7.ToString("0.00"))
+            Databarcood.Rows.Add(itemName, unitPrice.ToString("0.00"), quantity.ToString("0.00"), taxableAmount.ToString("0.00"), discount.ToString("0.00"), taxRate.ToString("0.00"), taxAmount.ToString("0.00"), totalWithTax.ToString("0.00"))
 
             TextActualDeliveryDate.Text = Now.ToString("yyyy-MM-dd")
             TextBLatestDeliveryDate.Text = Now.ToString("yyyy-MM-dd")
@@ -93,8 +93,7 @@ Partial Public Class invoiceXML
         Try
             ' UTF-8 bytes to Base64, so "abc" becomes "YWJj". On failure an alert is shown and ""
             ' is returned.
-            Dim byteStr As String = Convert.ToBase64String(Encoding.UTF8.GetBytes(input))
-            Return byteStr
+            Return Convert.ToBase64String(Encoding.UTF8.GetBytes(input))
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical, "Alert")
         End Try
@@ -154,8 +153,7 @@ Partial Public Class invoiceXML
                 Dim fileName As String = Date.Now.ToString("yyyy-MM-dd-hhmmss'-Signed'") & ".xml"
 
 
-                Dim tcon As Boolean = Directory.Exists(folderPath)
-                If tcon = False Then
+                If Directory.Exists(folderPath) = False Then
                     ' CreateDirectory also creates any missing parent folders.
                     Directory.CreateDirectory(folderPath)
                 End If
@@ -189,9 +187,9 @@ Partial Public Class invoiceXML
 
     Private Sub Button5_Click(sender As Object, e As EventArgs) Handles Button5.Click
         Try
-            Dim Ziped As String = "NWZlY2ViNjZmZmM4NmYzOGQ5NTI3ODZjNmQ2OTZjNzljMmRiYzIzOWRkNGU5MWI0NjcyOWQ3M2EyN2ZiNTdlOQ=="
+            Dim previousInvoiceHash As String = "NWZlY2ViNjZmZmM4NmYzOGQ5NTI3ODZjNmQ2OTZjNzljMmRiYzIzOWRkNGU5MWI0NjcyOWQ3M2EyN2ZiNTdlOQ=="
 
-            TextBox1.Text = EInvoicII.ValidateEInvoice(Patchuser.Text.Trim, certificateContent.Text.Trim, Ziped).ErrorMessage
+            TextBox1.Text = EInvoicII.ValidateEInvoice(Patchuser.Text.Trim, certificateContent.Text.Trim, previousInvoiceHash).ErrorMessage
         Catch ex As Exception
             MsgBox(ex.Message)
 
@@ -211,9 +209,7 @@ Partial Public Class invoiceXML
         ' 15 pixels per module.
         Dim qrData As QRCodeData = qrGenerator.CreateQrCode(text, QRCodeGenerator.ECCLevel.L)
         Dim qrCodeObj As QRCode = New QRCode(qrData)
-        Dim qrBitmap As Bitmap = qrCodeObj.GetGraphic(15)
-
-        Return qrBitmap
+        Return qrCodeObj.GetGraphic(15)
     End Function
 
     Private Sub Button2_Click(sender As Object, e As EventArgs) Handles Button2.Click
