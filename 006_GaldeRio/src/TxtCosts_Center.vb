@@ -110,8 +110,7 @@ Public Class TxtCosts_Center
             Serch.search = "serch"
             Serch.ShowDialog()
 
-            Dim Search_Cood As Object = Convert.ToString(Serch.Search_Cood)
-            If Is_ValueHave(Search_Cood) Then
+            If Is_ValueHave(Serch.Search_Cood) Then
 
                 dt = New DataTable
                 dt = Get_Data.Fill_DataTable_1("select Cost_id,Cost_Name from Costs_Center where Cost_id=" & Serch.Search_Cood)

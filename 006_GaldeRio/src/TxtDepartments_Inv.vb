@@ -98,7 +98,7 @@ Public Class TxtDepartments_Inv
 
             Fr.search = "serch"
             Fr.ShowDialog()
-            If Is_ValueHave(Convert.ToString(Fr.Search_Cood)) = True Then
+            If Is_ValueHave(Fr.Search_Cood) = True Then
 
                 dt = New DataTable
                 dt = cn.Fill_DataTable_1("select Dept_id,Dept_Name from Departments_inv where Dept_id=" + Fr.Search_Cood)

@@ -275,8 +275,7 @@ Public Class TxtEmpeloys
                 FrmSearch.Cell_Probrty(2, "serch", "serch", "GWserch", False, DataGridViewAutoSizeColumnMode.Fill)
                 FrmSearch.search = "serch"
                 FrmSearch.ShowDialog()
-                Dim X As Object = Convert.ToString(FrmSearch.Search_Cood)
-                If Functions.Is_ValueHave(X) Then
+                If Functions.Is_ValueHave(FrmSearch.Search_Cood) Then
                     dt = New DataTable
                     dt = Objdb.Fill_DataTable_1("select c.*  from Employees c where c.id=" & CLng(FrmSearch.Search_Cood))
                     For Each row As DataRow In dt.Rows

@@ -100,9 +100,7 @@ Public Class TxtFiscal_Year
 
             FrmSer.search = "Convert(Fin_no, 'System.String')"
             FrmSer.ShowDialog()
-            Dim val As Object
-            val = Convert.ToString(FrmSer.Search_Cood)
-            If Functions.Is_ValueHave(val) Then
+            If Functions.Is_ValueHave(FrmSer.Search_Cood) Then
                 dt = New DataTable
                 dt = Con.Fill_DataTable_1("select Fin_no,CONVERT(varchar, [Fin_FromDate]) +'_'+  CONVERT(varchar, [Fin_ToDate])  Years_name from Fiscal_Year where Fin_no=" & FrmSer.Search_Cood)
                 For Each r As DataRow In dt.Rows

@@ -88,8 +88,7 @@ Public Class TxtFroms_Project
             frm.Cell_Probrty(3, "serch", "serch", "GWserch", False, DataGridViewAutoSizeColumnMode.Fill)
             frm.search = "serch"
             frm.ShowDialog()
-            Dim Search_Cood As Object = Convert.ToString(frm.Search_Cood)
-            If Functions.Is_ValueHave(Search_Cood) Then
+            If Functions.Is_ValueHave(frm.Search_Cood) Then
                 Dim row As Data.DataRow = dt_frm.AsEnumerable().FirstOrDefault(Function(r) r.Field(Of String)("From_EName") = frm.Search_Cood)
 
                 If row IsNot Nothing Then

@@ -118,7 +118,7 @@ Public Property Is_Network As Boolean
             Search_form.Cell_Probrty(2, "serch", "serch", "GWserch", False, DataGridViewAutoSizeColumnMode.Fill)
             Search_form.search = "serch"   'search by text
             Search_form.ShowDialog()
-            If Functions.Is_ValueHave(Convert.ToString(Search_form.Search_Cood)) Then
+            If Functions.Is_ValueHave(Search_form.Search_Cood) Then
                 dt = New DataTable
                 dt = Con.Fill_DataTable_1("select * from Inv_Types where Type_Id=" & ToSqlNumber(Search_form.Search_Cood))
                 For Each dr As DataRow In dt.Rows

@@ -119,8 +119,7 @@ Public Class TxtSendingParty
                 Frm.Cell_Probrty(3, "serch", "serch", "GWserch", False, DataGridViewAutoSizeColumnMode.Fill)
                 Frm.search = "serch"
                 Frm.ShowDialog()
-                Dim Search As Object = Convert.ToString(Frm.Search_Cood)
-                If Functions.Is_ValueHave(Search) Then
+                If Functions.Is_ValueHave(Frm.Search_Cood) Then
                     dt = New DataTable
                     Cmd = "select *  from SendingParty  c where c.id=" & Frm.Search_Cood & "  "
                     dt = Conn.Fill_DataTable_1(Cmd)

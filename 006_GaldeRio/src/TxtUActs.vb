@@ -98,8 +98,7 @@ Public Class TxtUActs
             Frm_Serch.Cell_Probrty(2, "serch", "serch", "GWserch", False, DataGridViewAutoSizeColumnMode.Fill)
             Frm_Serch.search = "serch"
             Frm_Serch.ShowDialog()
-            Dim Val As Object = Convert.ToString(Frm_Serch.Search_Cood)
-            If Functions.Is_ValueHave(Val) = True Then
+            If Functions.Is_ValueHave(Frm_Serch.Search_Cood) = True Then
                 dt = New DataTable
                 dt = Con.Fill_DataTable_1("select id,name from  Acts where id=" & Frm_Serch.Search_Cood)
                 For Each r As DataRow In dt.Rows

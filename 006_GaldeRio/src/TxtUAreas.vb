@@ -36,8 +36,7 @@ Public Class TxtUAreas
                 frm.Cell_Probrty(2, "serch", "serch", "GWserch", False, DataGridViewAutoSizeColumnMode.Fill)
                 frm.search = "serch"
                 frm.ShowDialog()
-                Dim ss As Object = Convert.ToString(frm.Search_Cood)
-                If Is_ValueHave(ss) Then
+                If Is_ValueHave(frm.Search_Cood) Then
                     dt = New DataTable
                     dt = conn_Bank.Fill_DataTable_1("select id,name from  Areas where id=" & frm.Search_Cood)
                     For Each row As DataRow In dt.Rows

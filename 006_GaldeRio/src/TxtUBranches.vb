@@ -104,7 +104,7 @@ Public Class TxtUBranches
             from_Search.ShowDialog()
 
             ' A closed dialog with no value keeps the previous Tag and text.
-            If Component_Managment.Functions.Is_ValueHave(Convert.ToString(from_Search.Search_Cood)) Then
+            If Component_Managment.Functions.Is_ValueHave(from_Search.Search_Cood) Then
 
                 dt = New DataTable
 

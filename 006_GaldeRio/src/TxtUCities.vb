@@ -87,7 +87,7 @@ Public Property Custom_Conditions() As String
                 serching.search = "serch"
                 serching.ShowDialog()
 
-                If Functions.Is_ValueHave(Convert.ToString(serching.Search_Cood)) Then
+                If Functions.Is_ValueHave(serching.Search_Cood) Then
                     dt = New DataTable
                     dt = cls.Fill_DataTable_1("select id,name from  Cities where id=" & serching.Search_Cood)
                     For Each r As DataRow In dt.Rows

@@ -111,8 +111,7 @@ Public Class TxtUCountries
                 Frs.Cell_Probrty(2, "serch", "serch", "GWserch", False, DataGridViewAutoSizeColumnMode.Fill)
                 Frs.search = "serch"
                 Frs.ShowDialog()
-                Dim S As Object = Convert.ToString(Frs.Search_Cood)
-                If Is_ValueHave(S) Then
+                If Is_ValueHave(Frs.Search_Cood) Then
                     dt = New DataTable
                     dt = DB.Fill_DataTable_1("select id,name from  Countries where id=" & Frs.Search_Cood)
                     ' If several rows come back, the last one sets the id and the name.

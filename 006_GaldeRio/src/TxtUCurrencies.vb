@@ -122,7 +122,7 @@ Public Class TxtUCurrencies
                 Form_Search_Custemer.Width = 1000
                 Form_Search_Custemer.ShowDialog()
 
-                If Functions.Is_ValueHave(Convert.ToString(Form_Search_Custemer.Search_Cood)) Then
+                If Functions.Is_ValueHave(Form_Search_Custemer.Search_Cood) Then
                     dt = New DataTable
                     ' CLng(Val(...)) puts only a number into the query.
                     dt = C.Fill_DataTable_1("select item_id id,item_name as symbol,barcode from items where item_id=" & CLng(Val(Form_Search_Custemer.Search_Cood)))

@@ -119,7 +119,7 @@ Description(" ")>
                 frm.search = "serch"
                 frm.ShowDialog()
 
-                If Functions.Is_ValueHave(Convert.ToString(frm.Search_Cood)) Then
+                If Functions.Is_ValueHave(frm.Search_Cood) Then
                     dt = New DataTable()
                     dt = conn.Fill_DataTable_1("select c.id ,c.name  from salesmen c where c.id=" & frm.Search_Cood)
                     For Each dRow As DataRow In dt.Rows

@@ -125,8 +125,7 @@ Public Class TxtUStocks
 
                 F.search = "serch"
                 F.ShowDialog()
-                Dim IS_CodeSelected As Object = Convert.ToString(F.Search_Cood)
-                If Functions.Is_ValueHave(IS_CodeSelected) Then
+                If Functions.Is_ValueHave(F.Search_Cood) Then
                     dt = New DataTable
                     dt = conn.Fill_DataTable_1("select sub_no,id,name from Stocks s,Stock_Emps se where se.stock_id=s.id and emp_id=" & MainClass.EmpNo & " and s.sub_no=" & F.Search_Cood)
                     For Each dr As DataRow In dt.Rows
@@ -169,9 +168,9 @@ Public Class TxtUStocks
     Public Sub SetStudentName_BySub_no()
         Try
             Dim d As New Conction_DB
-            If Not String.IsNullOrWhiteSpace(Convert.ToString(_Sub_no)) Then
+            If Not String.IsNullOrWhiteSpace(_Sub_no) Then
                 dt = New DataTable
-                dt = d.Fill_DataTable_1("select sub_no,id,name from Stocks s,Stock_Emps se where se.stock_id=s.id and emp_id=" & MainClass.EmpNo & " and  s.Sub_no in(" + Convert.ToString(_Sub_no) + ")")
+                dt = d.Fill_DataTable_1("select sub_no,id,name from Stocks s,Stock_Emps se where se.stock_id=s.id and emp_id=" & MainClass.EmpNo & " and  s.Sub_no in(" + _Sub_no + ")")
                 For Each dr As DataRow In dt.Rows
                     MyBase.Tag = dr("id")
                     _Text = Convert.ToString(dr("name"))

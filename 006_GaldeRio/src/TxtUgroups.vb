@@ -102,8 +102,7 @@ Public Class TxtUgroups
 
                 SEarch.search = "serch"
                 SEarch.ShowDialog()
-                Dim sz As Object = Convert.ToString(SEarch.Search_Cood)
-                If Functions.Is_ValueHave(sz) = True Then
+                If Functions.Is_ValueHave(SEarch.Search_Cood) = True Then
                     dt = New DataTable
                     dt = cls.Fill_DataTable_1("select id,name from groups where id=" & SEarch.Search_Cood)
                     For Each row As DataRow In dt.Rows

@@ -72,8 +72,7 @@ Public Class TxtUnits
                 .Cell_Probrty(2, "serch", "serch", "GWserch", False, DataGridViewAutoSizeColumnMode.Fill)
                 .search = "serch"
                 .ShowDialog()
-                Dim val As Object = Convert.ToString(.Search_Cood)
-                If Functions.Is_ValueHave(val) Then
+                If Functions.Is_ValueHave(.Search_Cood) Then
                     dt = New DataTable
                     dt = db.Fill_DataTable_1("select id,name from units where id=" & .Search_Cood)
                     For Each r As DataRow In dt.Rows

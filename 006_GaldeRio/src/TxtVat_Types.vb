@@ -107,7 +107,7 @@ Public Class TxtVat_Types
             Serch_Frm.ShowDialog()
             ' Closing the dialog without a choice leaves the previous Tag, name, rate and symbol
             ' unchanged.
-            If Functions.Is_ValueHave(Convert.ToString(Serch_Frm.Search_Cood)) Then
+            If Functions.Is_ValueHave(Serch_Frm.Search_Cood) Then
                 MyBase.Tag = Serch_Frm.Curent_Row.Cells("GWID_Vat").Value
                 Me.Text = Convert.ToString(Serch_Frm.Curent_Row.Cells("GWDes_Vat").Value)
                 Me.Vat = CDec(Convert.ToString(Serch_Frm.Curent_Row.Cells("GWVat").Value))
