@@ -97,7 +97,6 @@ Public Property Is_Network As Boolean
         RaiseEvent BeforeBrowsed(Me)
         Dim Search_form As New FrmSearch
         Search_form.bs = New BindingSource
-        Dim Where_condition As String = ""
         Dim str1 As String = ""
         ' The serch column joins the id and the name so one text filter can match either; it is
         ' hidden at column 2.
@@ -107,7 +106,6 @@ Public Property Is_Network As Boolean
                 str1 &= "  And " & p_customcondition & " "
             End If
         End If
-        str1 = str1 & " " & Where_condition
         Search_form.bs.DataSource = Con.Fill_DataTable_1(str1)
         Search_form.DGV_Serch.DataSource = Search_form.bs
         ' With no rows the dialog is not shown and nothing changes, but AfterBrowsed is still

@@ -82,7 +82,6 @@ Public Class TxtVat_Types
         RaiseEvent BeforeBrowsed(Me)
         Dim Serch_Frm As New FrmSearch
         Serch_Frm.bs = New BindingSource
-        Dim Condition As String = ""
         ' The serch column joins ID, name, rate and symbol into one string, so the search form can
         ' filter on a single column. "where 1=1" lets each condition be added with a leading
         ' "And".
@@ -92,7 +91,6 @@ Public Class TxtVat_Types
                 Custom_Command &= "  And " & p_customcondition & " "
             End If
         End If
-        Custom_Command &= " " & Condition
         Serch_Frm.bs.DataSource = ConnectionFactoryDB.Fill_DataTable_1(Custom_Command)
         Serch_Frm.DGV_Serch.DataSource = Serch_Frm.bs
         ' When the query returns no rows, the dialog is not shown and the current selection stays,
