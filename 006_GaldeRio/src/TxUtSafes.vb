@@ -125,7 +125,7 @@ Public Class TxUtSafes
 
     Public Sub BtnSearch_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnSearch.Click
         Try
-            Dim Con__1 As New Conction_DB
+            Dim Con As New Conction_DB
             ''====================================
             Cursor = Windows.Forms.Cursors.WaitCursor
             ''====================================
@@ -157,7 +157,7 @@ Public Class TxUtSafes
             If P_Branch_no <> 0 Then
                 sqlstr = sqlstr & " And  branch in( " & P_Branch_no & ") "
             End If
-            frm.bs.DataSource = Con__1.Fill_DataTable_1(sqlstr)
+            frm.bs.DataSource = Con.Fill_DataTable_1(sqlstr)
             frm.DGV_Serch.DataSource = frm.bs
 
             ' The dialog opens only when at least one safe matched. Otherwise nothing changes, but
@@ -175,7 +175,7 @@ Public Class TxUtSafes
                     dt = New DataTable
                     ' Repeats the employee and status filters, so the code must still belong to
                     ' this employee. If no row comes back, Tag and Text keep their old values.
-                    dt = Con__1.Fill_DataTable_1("select id,name from Safes,Safe_Emps where Safes.id=Safe_Emps.safe_id and emp_id=" & MainClass.EmpNo & " and  status<>2 and id=" & frm.Search_Cood)
+                    dt = Con.Fill_DataTable_1("select id,name from Safes,Safe_Emps where Safes.id=Safe_Emps.safe_id and emp_id=" & MainClass.EmpNo & " and  status<>2 and id=" & frm.Search_Cood)
                     For Each row1 As DataRow In dt.Rows
                         ' Writes MyBase.Tag directly to skip the shadowed setter, which would
                         ' query the name a second time.
@@ -200,10 +200,10 @@ Public Class TxUtSafes
     End Sub
     Public Sub SetStudentName()
         Try
-            Dim Con__1 As New Conction_DB
+            Dim Con As New Conction_DB
 
             If Not String.IsNullOrWhiteSpace(Convert.ToString(Tag)) Then
-                _Text = Con__1.Get_Colum_One_Val("name", "Safes", " id in(" & Convert.ToString(Tag) & ") ", Nothing, Nothing)
+                _Text = Con.Get_Colum_One_Val("name", "Safes", " id in(" & Convert.ToString(Tag) & ") ", Nothing, Nothing)
                 TxtSearch.Text = _Text
             End If
         Catch ex As Exception

@@ -122,11 +122,11 @@ Public Class TxtDepartments_Inv
     Sub SetStudentName()
         ' Any lookup error is swallowed, and the box keeps its previous text.
         Try
-            Dim C3 As New Component_Managment.Conction_DB
+            Dim cn As New Component_Managment.Conction_DB
             If (Not String.IsNullOrWhiteSpace(Convert.ToString(Tag))) Then
                 ' Tag goes inside "in(...)", so a comma list such as "3,5" is accepted, but only
                 ' one name is returned.
-                _Text = C3.Get_Colum_One_Val("Dept_Name", "Departments_inv", " Dept_id in(" + Convert.ToString(Tag) + ")", Nothing, Nothing)
+                _Text = cn.Get_Colum_One_Val("Dept_Name", "Departments_inv", " Dept_id in(" + Convert.ToString(Tag) + ")", Nothing, Nothing)
                 TxtSearch.Text = _Text
             End If
 

@@ -383,9 +383,9 @@ Public Class TxtEmpeloys
         ' Adds up Count_Working_Hours over every period assigned to the employee. Like the salary
         ' query, it always returns one row.
         Dim Sql As String = " select ISNULL(sum(p.Count_Working_Hours),0)  Count_Working_Hours from HR_Emp_Periods he,HR_Periods p where he.Emp_id=" & Emp_id & " and he.Periods_no=p.Periods_no "
-        Dim dt_salry As New DataTable
-        dt_salry = Objdb.Fill_DataTable_1(Sql)
-        P_Count_Working_Hours = dt_salry.Rows(0).Item("Count_Working_Hours")
+        Dim dt_hours As New DataTable
+        dt_hours = Objdb.Fill_DataTable_1(Sql)
+        P_Count_Working_Hours = dt_hours.Rows(0).Item("Count_Working_Hours")
 
     End Sub
 End Class

@@ -17,7 +17,7 @@ Public Class TxtUAreas
 
     Private Sub BtnSearch_Click(sender As Object, e As EventArgs) Handles BtnSearch.Click
         Try
-            Dim conn_Bank As New Conction_DB
+            Dim conn As New Conction_DB
             Me.Cursor = Cursors.WaitCursor
             RaiseEvent BeforeBrowsed(Me)
             Dim frm As New FrmSearch
@@ -28,7 +28,7 @@ Public Class TxtUAreas
                 Str = Str & " And " & p_customcondition & " "
             Else
             End If
-            frm.bs.DataSource = conn_Bank.Fill_DataTable_1(Str)
+            frm.bs.DataSource = conn.Fill_DataTable_1(Str)
             frm.DGV_Serch.DataSource = frm.bs
             If (frm.DGV_Serch.Rows.Count > 0) Then
                 frm.Cell_Probrty(0, "الرقم", "id", "GWid", True, DataGridViewAutoSizeColumnMode.Fill)
@@ -38,7 +38,7 @@ Public Class TxtUAreas
                 frm.ShowDialog()
                 If Is_ValueHave(frm.Search_Cood) Then
                     dt = New DataTable
-                    dt = conn_Bank.Fill_DataTable_1("select id,name from  Areas where id=" & frm.Search_Cood)
+                    dt = conn.Fill_DataTable_1("select id,name from  Areas where id=" & frm.Search_Cood)
                     For Each row As DataRow In dt.Rows
                         MyBase.Tag = row("id")
                         _Text = Convert.ToString(row("name"))

@@ -98,8 +98,8 @@ Public Class TxtUCurrencies
             Dim C = New Conction_DB
             Me.Cursor = Cursors.WaitCursor
             RaiseEvent BeforeBrowsed(Me)
-            Dim Form_Search_Custemer = New FrmSearch
-            Form_Search_Custemer.bs = New BindingSource
+            Dim Form_Search_Item = New FrmSearch
+            Form_Search_Item.bs = New BindingSource
             ' Joins id, name and barcode into one hidden column, so one filter text matches any of
             ' the three. Under SQL Server's default null handling, a NULL name or barcode makes
             ' the whole value NULL.
@@ -109,23 +109,23 @@ Public Class TxtUCurrencies
             ' Custom_Conditions is placed into the WHERE clause as written, so it must be valid
             ' SQL against items.
             If Not String.IsNullOrWhiteSpace(p_customcondition) Then Str = Str & " And " & p_customcondition & " "
-            Form_Search_Custemer.bs.DataSource = C.Fill_DataTable_1(Str)
-            Form_Search_Custemer.DGV_Serch.DataSource = Form_Search_Custemer.bs
+            Form_Search_Item.bs.DataSource = C.Fill_DataTable_1(Str)
+            Form_Search_Item.DGV_Serch.DataSource = Form_Search_Item.bs
 
             ' With no rows the dialog never opens, yet AfterBrowsed is still raised below.
-            If Form_Search_Custemer.DGV_Serch.Rows.Count > 0 Then
-                Form_Search_Custemer.Cell_Probrty(0, "رقم الصنف", "id", "GWid", True, DataGridViewAutoSizeColumnMode.Fill)
-                Form_Search_Custemer.Cell_Probrty(1, "اسم الصنف", "symbol", "GWsymbol", True, DataGridViewAutoSizeColumnMode.Fill)
-                Form_Search_Custemer.Cell_Probrty(2, "باركود الصنف", "barcode", "GWBarcode", True, DataGridViewAutoSizeColumnMode.Fill)
-                Form_Search_Custemer.Cell_Probrty(3, "serch", "serch", "GWserch", False, DataGridViewAutoSizeColumnMode.Fill)
-                Form_Search_Custemer.search = "serch"
-                Form_Search_Custemer.Width = 1000
-                Form_Search_Custemer.ShowDialog()
+            If Form_Search_Item.DGV_Serch.Rows.Count > 0 Then
+                Form_Search_Item.Cell_Probrty(0, "رقم الصنف", "id", "GWid", True, DataGridViewAutoSizeColumnMode.Fill)
+                Form_Search_Item.Cell_Probrty(1, "اسم الصنف", "symbol", "GWsymbol", True, DataGridViewAutoSizeColumnMode.Fill)
+                Form_Search_Item.Cell_Probrty(2, "باركود الصنف", "barcode", "GWBarcode", True, DataGridViewAutoSizeColumnMode.Fill)
+                Form_Search_Item.Cell_Probrty(3, "serch", "serch", "GWserch", False, DataGridViewAutoSizeColumnMode.Fill)
+                Form_Search_Item.search = "serch"
+                Form_Search_Item.Width = 1000
+                Form_Search_Item.ShowDialog()
 
-                If Functions.Is_ValueHave(Form_Search_Custemer.Search_Cood) Then
+                If Functions.Is_ValueHave(Form_Search_Item.Search_Cood) Then
                     dt = New DataTable
                     ' CLng(Val(...)) puts only a number into the query.
-                    dt = C.Fill_DataTable_1("select item_id id,item_name as symbol,barcode from items where item_id=" & CLng(Val(Form_Search_Custemer.Search_Cood)))
+                    dt = C.Fill_DataTable_1("select item_id id,item_name as symbol,barcode from items where item_id=" & CLng(Val(Form_Search_Item.Search_Cood)))
                     For Each Dr As DataRow In dt.Rows
                         ' Writing MyBase.Tag skips the Tag setter, so picking an item does not run
                         ' a second name lookup; name and barcode come from this row.
@@ -137,7 +137,7 @@ Public Class TxtUCurrencies
 
                 End If
             End If
-            Form_Search_Custemer.Dispose()
+            Form_Search_Item.Dispose()
             Me.Cursor = Cursors.Default
             RaiseEvent AfterBrowsed(Me)
         Catch ex As Exception

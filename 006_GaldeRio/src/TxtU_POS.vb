@@ -90,8 +90,8 @@ Public Class TxtU_POS
         RaiseEvent BeforeBrowsed(Me)
         Dim Frm As New FrmSearch
         Frm.bs = New BindingSource
-        Dim frmserch As String = "(convert(nvarchar,o.Ops_Id) + o.Ops_Name+convert(nvarchar,o.Branch_no) + b.name ) serch"
-        Dim Sqlstr As String = "select o.Ops_Id,o.Ops_Name,o.Branch_no,b.name," & frmserch & " from Ops_Code o,Branches b where o.Branch_no=b.id "
+        Dim SerchColumn As String = "(convert(nvarchar,o.Ops_Id) + o.Ops_Name+convert(nvarchar,o.Branch_no) + b.name ) serch"
+        Dim Sqlstr As String = "select o.Ops_Id,o.Ops_Name,o.Branch_no,b.name," & SerchColumn & " from Ops_Code o,Branches b where o.Branch_no=b.id "
         If Not String.IsNullOrWhiteSpace(p_customcondition) Then Sqlstr += " And " + p_customcondition + " "
         If _Branch_no.Length > 0 Then Sqlstr += " And o.Branch_no in( " + _Branch_no + ") "
 
