@@ -7,7 +7,7 @@ namespace net.sf.saxon.trans
 
 	public partial class PackageLoaderHE : java.lang.Object, IPackageLoader
 	{
-		private sealed partial class uz : ExpressionLoader
+		private sealed partial class ComponentWrapperLoader : ExpressionLoader
 		{
 			/// <summary>
 			/// Returns the one shared loader rather than a new object. C# runs the static field
@@ -23,7 +23,7 @@ namespace net.sf.saxon.trans
 			/// Built once per process when the class is first touched. The loader holds no per-call
 			/// state, so one instance can serve every package that is read.
 			/// </summary>
-			private static uz inst = new uz();
+			private static ComponentWrapperLoader inst = new ComponentWrapperLoader();
 
 			/// <summary>
 			/// HideFromJava keeps this member out of the Java-facing view of the class under IKVM,
@@ -44,13 +44,13 @@ namespace net.sf.saxon.trans
 		/// apart from its single instance, so handing it to many readers at once cannot mix their
 		/// data.
 		/// </summary>
-		private sealed class va : ExpressionLoader
+		private sealed class ArrayBlockLoader : ExpressionLoader
 		{
 			/// <summary>
 			/// Internal so that code outside the enclosing class cannot build extra copies. Inside
 			/// the class, getInstance is the only place the shown code hands one out.
 			/// </summary>
-			internal va()
+			internal ArrayBlockLoader()
 			{
 			}
 
@@ -63,7 +63,7 @@ namespace net.sf.saxon.trans
 			/// The same single-instance pattern repeats for every loader below: a private static
 			/// field filled at type initialization and returned by getInstance.
 			/// </summary>
-			private static va inst = new va();
+			private static ArrayBlockLoader inst = new ArrayBlockLoader();
 
 			[HideFromJava]
 			public Expression loadFrom(PackageLoaderHE packageLoaderHE, NodeInfo nodeInfo)
@@ -74,9 +74,9 @@ namespace net.sf.saxon.trans
 			}
 		}
 
-		private sealed class vb : ExpressionLoader
+		private sealed class ArrayLookupLoader : ExpressionLoader
 		{
-			internal vb()
+			internal ArrayLookupLoader()
 			{
 			}
 
@@ -85,7 +85,7 @@ namespace net.sf.saxon.trans
 				return inst;
 			}
 
-			private static vb inst = new vb();
+			private static ArrayLookupLoader inst = new ArrayLookupLoader();
 
 			[HideFromJava]
 			public Expression loadFrom(PackageLoaderHE packageLoaderHE, NodeInfo nodeInfo)
@@ -94,9 +94,9 @@ namespace net.sf.saxon.trans
 			}
 		}
 
-		private sealed class vd : ExpressionLoader
+		private sealed class BackwardsCompatibleInstanceOfLoader : ExpressionLoader
 		{
-			internal vd()
+			internal BackwardsCompatibleInstanceOfLoader()
 			{
 			}
 
@@ -105,7 +105,7 @@ namespace net.sf.saxon.trans
 				return inst;
 			}
 
-			private static vd inst = new vd();
+			private static BackwardsCompatibleInstanceOfLoader inst = new BackwardsCompatibleInstanceOfLoader();
 
 			[HideFromJava]
 			public Expression loadFrom(PackageLoaderHE packageLoaderHE, NodeInfo nodeInfo)
@@ -116,9 +116,9 @@ namespace net.sf.saxon.trans
 			}
 		}
 
-		private sealed class ve : ExpressionLoader
+		private sealed class BlockLoader : ExpressionLoader
 		{
-			internal ve()
+			internal BlockLoader()
 			{
 			}
 
@@ -127,7 +127,7 @@ namespace net.sf.saxon.trans
 				return inst;
 			}
 
-			private static ve inst = new ve();
+			private static BlockLoader inst = new BlockLoader();
 
 			[HideFromJava]
 			public Expression loadFrom(PackageLoaderHE packageLoaderHE, NodeInfo nodeInfo)
@@ -136,9 +136,9 @@ namespace net.sf.saxon.trans
 			}
 		}
 
-		private sealed class vf : ExpressionLoader
+		private sealed class BreakInstrLoader : ExpressionLoader
 		{
-			internal vf()
+			internal BreakInstrLoader()
 			{
 			}
 
@@ -147,7 +147,7 @@ namespace net.sf.saxon.trans
 				return inst;
 			}
 
-			private static vf inst = new vf();
+			private static BreakInstrLoader inst = new BreakInstrLoader();
 
 			[HideFromJava]
 			public Expression loadFrom(PackageLoaderHE packageLoaderHE, NodeInfo nodeInfo)
@@ -156,9 +156,9 @@ namespace net.sf.saxon.trans
 			}
 		}
 
-		private sealed class vg : ExpressionLoader
+		private sealed class CheckingSupplierInstrLoader : ExpressionLoader
 		{
-			internal vg()
+			internal CheckingSupplierInstrLoader()
 			{
 			}
 
@@ -167,7 +167,7 @@ namespace net.sf.saxon.trans
 				return inst;
 			}
 
-			private static vg inst = new vg();
+			private static CheckingSupplierInstrLoader inst = new CheckingSupplierInstrLoader();
 
 			[HideFromJava]
 			public Expression loadFrom(PackageLoaderHE packageLoaderHE, NodeInfo nodeInfo)
@@ -178,9 +178,9 @@ namespace net.sf.saxon.trans
 			}
 		}
 
-		private sealed class vh : ExpressionLoader
+		private sealed class ArraySuppliersLoader : ExpressionLoader
 		{
-			internal vh()
+			internal ArraySuppliersLoader()
 			{
 			}
 
@@ -189,7 +189,7 @@ namespace net.sf.saxon.trans
 				return inst;
 			}
 
-			private static vh inst = new vh();
+			private static ArraySuppliersLoader inst = new ArraySuppliersLoader();
 
 			[HideFromJava]
 			public Expression loadFrom(PackageLoaderHE packageLoaderHE, NodeInfo nodeInfo)
@@ -198,9 +198,9 @@ namespace net.sf.saxon.trans
 			}
 		}
 
-		private sealed class vi : ExpressionLoader
+		private sealed class CastableExpressionLoader : ExpressionLoader
 		{
-			internal vi()
+			internal CastableExpressionLoader()
 			{
 			}
 
@@ -209,7 +209,7 @@ namespace net.sf.saxon.trans
 				return inst;
 			}
 
-			private static vi inst = new vi();
+			private static CastableExpressionLoader inst = new CastableExpressionLoader();
 
 			[HideFromJava]
 			public Expression loadFrom(PackageLoaderHE packageLoaderHE, NodeInfo nodeInfo)
@@ -218,9 +218,9 @@ namespace net.sf.saxon.trans
 			}
 		}
 
-		private sealed class vj : ExpressionLoader
+		private sealed class CopyLoader : ExpressionLoader
 		{
-			internal vj()
+			internal CopyLoader()
 			{
 			}
 
@@ -229,7 +229,7 @@ namespace net.sf.saxon.trans
 				return inst;
 			}
 
-			private static vj inst = new vj();
+			private static CopyLoader inst = new CopyLoader();
 
 			[HideFromJava]
 			public Expression loadFrom(PackageLoaderHE packageLoaderHE, NodeInfo nodeInfo)
@@ -238,9 +238,9 @@ namespace net.sf.saxon.trans
 			}
 		}
 
-		private sealed class vk : ExpressionLoader
+		private sealed class CopyOfLoader : ExpressionLoader
 		{
-			internal vk()
+			internal CopyOfLoader()
 			{
 			}
 
@@ -249,7 +249,7 @@ namespace net.sf.saxon.trans
 				return inst;
 			}
 
-			private static vk inst = new vk();
+			private static CopyOfLoader inst = new CopyOfLoader();
 
 			[HideFromJava]
 			public Expression loadFrom(PackageLoaderHE packageLoaderHE, NodeInfo nodeInfo)
@@ -258,9 +258,9 @@ namespace net.sf.saxon.trans
 			}
 		}
 
-		private sealed class vl : ExpressionLoader
+		private sealed class LastFunctionLoader : ExpressionLoader
 		{
-			internal vl()
+			internal LastFunctionLoader()
 			{
 			}
 
@@ -269,7 +269,7 @@ namespace net.sf.saxon.trans
 				return inst;
 			}
 
-			private static vl inst = new vl();
+			private static LastFunctionLoader inst = new LastFunctionLoader();
 
 			[HideFromJava]
 			public Expression loadFrom(PackageLoaderHE packageLoaderHE, NodeInfo nodeInfo)
@@ -278,9 +278,9 @@ namespace net.sf.saxon.trans
 			}
 		}
 
-		private sealed class vo : ExpressionLoader
+		private sealed class ChooseLoader : ExpressionLoader
 		{
-			internal vo()
+			internal ChooseLoader()
 			{
 			}
 
@@ -289,7 +289,7 @@ namespace net.sf.saxon.trans
 				return inst;
 			}
 
-			private static vo inst = new vo();
+			private static ChooseLoader inst = new ChooseLoader();
 
 			[HideFromJava]
 			public Expression loadFrom(PackageLoaderHE packageLoaderHE, NodeInfo nodeInfo)
@@ -298,9 +298,9 @@ namespace net.sf.saxon.trans
 			}
 		}
 
-		private sealed class vp : ExpressionLoader
+		private sealed class CommentLoader : ExpressionLoader
 		{
-			internal vp()
+			internal CommentLoader()
 			{
 			}
 
@@ -309,7 +309,7 @@ namespace net.sf.saxon.trans
 				return inst;
 			}
 
-			private static vp inst = new vp();
+			private static CommentLoader inst = new CommentLoader();
 
 			[HideFromJava]
 			public Expression loadFrom(PackageLoaderHE packageLoaderHE, NodeInfo nodeInfo)
@@ -318,9 +318,9 @@ namespace net.sf.saxon.trans
 			}
 		}
 
-		private sealed class vq : ExpressionLoader
+		private sealed class ContinuationInstrLoader : ExpressionLoader
 		{
-			internal vq()
+			internal ContinuationInstrLoader()
 			{
 			}
 
@@ -329,7 +329,7 @@ namespace net.sf.saxon.trans
 				return inst;
 			}
 
-			private static vq inst = new vq();
+			private static ContinuationInstrLoader inst = new ContinuationInstrLoader();
 
 			[HideFromJava]
 			public Expression loadFrom(PackageLoaderHE packageLoaderHE, NodeInfo nodeInfo)
@@ -338,9 +338,9 @@ namespace net.sf.saxon.trans
 			}
 		}
 
-		private sealed class vs : ExpressionLoader
+		private sealed class ConditionalInstructionLoader : ExpressionLoader
 		{
-			internal vs()
+			internal ConditionalInstructionLoader()
 			{
 			}
 
@@ -349,7 +349,7 @@ namespace net.sf.saxon.trans
 				return inst;
 			}
 
-			private static vs inst = new vs();
+			private static ConditionalInstructionLoader inst = new ConditionalInstructionLoader();
 
 			[HideFromJava]
 			public Expression loadFrom(PackageLoaderHE packageLoaderHE, NodeInfo nodeInfo)
@@ -360,9 +360,9 @@ namespace net.sf.saxon.trans
 			}
 		}
 
-		private sealed class vt : ExpressionLoader
+		private sealed class ComparisonLoader : ExpressionLoader
 		{
-			internal vt()
+			internal ComparisonLoader()
 			{
 			}
 
@@ -371,7 +371,7 @@ namespace net.sf.saxon.trans
 				return inst;
 			}
 
-			private static vt inst = new vt();
+			private static ComparisonLoader inst = new ComparisonLoader();
 
 			[HideFromJava]
 			public Expression loadFrom(PackageLoaderHE packageLoaderHE, NodeInfo nodeInfo)
@@ -380,9 +380,9 @@ namespace net.sf.saxon.trans
 			}
 		}
 
-		private sealed class vu : ExpressionLoader
+		private sealed class ConditionalBlockLoader : ExpressionLoader
 		{
-			internal vu()
+			internal ConditionalBlockLoader()
 			{
 			}
 
@@ -391,7 +391,7 @@ namespace net.sf.saxon.trans
 				return inst;
 			}
 
-			private static vu inst = new vu();
+			private static ConditionalBlockLoader inst = new ConditionalBlockLoader();
 
 			[HideFromJava]
 			public Expression loadFrom(PackageLoaderHE packageLoaderHE, NodeInfo nodeInfo)
@@ -400,9 +400,9 @@ namespace net.sf.saxon.trans
 			}
 		}
 
-		private sealed class vv : ExpressionLoader
+		private sealed class ConvertUntypedLoader : ExpressionLoader
 		{
-			internal vv()
+			internal ConvertUntypedLoader()
 			{
 			}
 
@@ -411,7 +411,7 @@ namespace net.sf.saxon.trans
 				return inst;
 			}
 
-			private static vv inst = new vv();
+			private static ConvertUntypedLoader inst = new ConvertUntypedLoader();
 
 			[HideFromJava]
 			public Expression loadFrom(PackageLoaderHE packageLoaderHE, NodeInfo nodeInfo)
@@ -420,9 +420,9 @@ namespace net.sf.saxon.trans
 			}
 		}
 
-		private sealed class vw : ExpressionLoader
+		private sealed class CountFunctionLoader : ExpressionLoader
 		{
-			internal vw()
+			internal CountFunctionLoader()
 			{
 			}
 
@@ -431,7 +431,7 @@ namespace net.sf.saxon.trans
 				return inst;
 			}
 
-			private static vw inst = new vw();
+			private static CountFunctionLoader inst = new CountFunctionLoader();
 
 			[HideFromJava]
 			public Expression loadFrom(PackageLoaderHE packageLoaderHE, NodeInfo nodeInfo)
@@ -440,9 +440,9 @@ namespace net.sf.saxon.trans
 			}
 		}
 
-		private sealed class vx : ExpressionLoader
+		private sealed class ConstantFunctionLoader : ExpressionLoader
 		{
-			internal vx()
+			internal ConstantFunctionLoader()
 			{
 			}
 
@@ -451,7 +451,7 @@ namespace net.sf.saxon.trans
 				return inst;
 			}
 
-			private static vx inst = new vx();
+			private static ConstantFunctionLoader inst = new ConstantFunctionLoader();
 
 			[HideFromJava]
 			public Expression loadFrom(PackageLoaderHE packageLoaderHE, NodeInfo nodeInfo)
@@ -460,9 +460,9 @@ namespace net.sf.saxon.trans
 			}
 		}
 
-		private sealed class vy : ExpressionLoader
+		private sealed class CopierLoader : ExpressionLoader
 		{
-			internal vy()
+			internal CopierLoader()
 			{
 			}
 
@@ -471,7 +471,7 @@ namespace net.sf.saxon.trans
 				return inst;
 			}
 
-			private static vy inst = new vy();
+			private static CopierLoader inst = new CopierLoader();
 
 			[HideFromJava]
 			public Expression loadFrom(PackageLoaderHE packageLoaderHE, NodeInfo nodeInfo)
@@ -480,9 +480,9 @@ namespace net.sf.saxon.trans
 			}
 		}
 
-		private sealed class vz : ExpressionLoader
+		private sealed class ContextItemFunctionLoader : ExpressionLoader
 		{
-			internal vz()
+			internal ContextItemFunctionLoader()
 			{
 			}
 
@@ -491,7 +491,7 @@ namespace net.sf.saxon.trans
 				return inst;
 			}
 
-			private static vz inst = new vz();
+			private static ContextItemFunctionLoader inst = new ContextItemFunctionLoader();
 
 			[HideFromJava]
 			public Expression loadFrom(PackageLoaderHE packageLoaderHE, NodeInfo nodeInfo)
@@ -500,9 +500,9 @@ namespace net.sf.saxon.trans
 			}
 		}
 
-		private sealed class wa : ExpressionLoader
+		private sealed class DeepCopyLoader : ExpressionLoader
 		{
-			internal wa()
+			internal DeepCopyLoader()
 			{
 			}
 
@@ -511,7 +511,7 @@ namespace net.sf.saxon.trans
 				return inst;
 			}
 
-			private static wa inst = new wa();
+			private static DeepCopyLoader inst = new DeepCopyLoader();
 
 			[HideFromJava]
 			public Expression loadFrom(PackageLoaderHE packageLoaderHE, NodeInfo nodeInfo)
@@ -520,9 +520,9 @@ namespace net.sf.saxon.trans
 			}
 		}
 
-		private sealed class wb : ExpressionLoader
+		private sealed class DocumentConstructorLoader : ExpressionLoader
 		{
-			internal wb()
+			internal DocumentConstructorLoader()
 			{
 			}
 
@@ -531,7 +531,7 @@ namespace net.sf.saxon.trans
 				return inst;
 			}
 
-			private static wb inst = new wb();
+			private static DocumentConstructorLoader inst = new DocumentConstructorLoader();
 
 			[HideFromJava]
 			public Expression loadFrom(PackageLoaderHE packageLoaderHE, NodeInfo nodeInfo)
@@ -540,9 +540,9 @@ namespace net.sf.saxon.trans
 			}
 		}
 
-		private sealed class wc : ExpressionLoader
+		private sealed class ArrayConstructorLoader : ExpressionLoader
 		{
-			internal wc()
+			internal ArrayConstructorLoader()
 			{
 			}
 
@@ -551,7 +551,7 @@ namespace net.sf.saxon.trans
 				return inst;
 			}
 
-			private static wc inst = new wc();
+			private static ArrayConstructorLoader inst = new ArrayConstructorLoader();
 
 			[HideFromJava]
 			public Expression loadFrom(PackageLoaderHE packageLoaderHE, NodeInfo nodeInfo)
@@ -560,9 +560,9 @@ namespace net.sf.saxon.trans
 			}
 		}
 
-		private sealed class wd : ExpressionLoader
+		private sealed class DiscardLoader : ExpressionLoader
 		{
-			internal wd()
+			internal DiscardLoader()
 			{
 			}
 
@@ -571,7 +571,7 @@ namespace net.sf.saxon.trans
 				return inst;
 			}
 
-			private static wd inst = new wd();
+			private static DiscardLoader inst = new DiscardLoader();
 
 			[HideFromJava]
 			public Expression loadFrom(PackageLoaderHE packageLoaderHE, NodeInfo nodeInfo)
@@ -580,9 +580,9 @@ namespace net.sf.saxon.trans
 			}
 		}
 
-		private sealed class we : ExpressionLoader
+		private sealed class DistinctOrderedFunctionLoader : ExpressionLoader
 		{
-			internal we()
+			internal DistinctOrderedFunctionLoader()
 			{
 			}
 
@@ -591,7 +591,7 @@ namespace net.sf.saxon.trans
 				return inst;
 			}
 
-			private static we inst = new we();
+			private static DistinctOrderedFunctionLoader inst = new DistinctOrderedFunctionLoader();
 
 			[HideFromJava]
 			public Expression loadFrom(PackageLoaderHE packageLoaderHE, NodeInfo nodeInfo)
@@ -600,9 +600,9 @@ namespace net.sf.saxon.trans
 			}
 		}
 
-		private sealed class wf : ExpressionLoader
+		private sealed class DocumentInstrLoader : ExpressionLoader
 		{
-			internal wf()
+			internal DocumentInstrLoader()
 			{
 			}
 
@@ -611,7 +611,7 @@ namespace net.sf.saxon.trans
 				return inst;
 			}
 
-			private static wf inst = new wf();
+			private static DocumentInstrLoader inst = new DocumentInstrLoader();
 
 			[HideFromJava]
 			public Expression loadFrom(PackageLoaderHE packageLoaderHE, NodeInfo nodeInfo)
@@ -620,9 +620,9 @@ namespace net.sf.saxon.trans
 			}
 		}
 
-		private sealed class wg : ExpressionLoader
+		private sealed class DocumentSorterLoader : ExpressionLoader
 		{
-			internal wg()
+			internal DocumentSorterLoader()
 			{
 			}
 
@@ -631,7 +631,7 @@ namespace net.sf.saxon.trans
 				return inst;
 			}
 
-			private static wg inst = new wg();
+			private static DocumentSorterLoader inst = new DocumentSorterLoader();
 
 			[HideFromJava]
 			public Expression loadFrom(PackageLoaderHE packageLoaderHE, NodeInfo nodeInfo)
@@ -640,9 +640,9 @@ namespace net.sf.saxon.trans
 			}
 		}
 
-		private sealed class wh : ExpressionLoader
+		private sealed class ElementCreatorLoader : ExpressionLoader
 		{
-			internal wh()
+			internal ElementCreatorLoader()
 			{
 			}
 
@@ -651,7 +651,7 @@ namespace net.sf.saxon.trans
 				return inst;
 			}
 
-			private static wh inst = new wh();
+			private static ElementCreatorLoader inst = new ElementCreatorLoader();
 
 			[HideFromJava]
 			public Expression loadFrom(PackageLoaderHE packageLoaderHE, NodeInfo nodeInfo)
@@ -660,9 +660,9 @@ namespace net.sf.saxon.trans
 			}
 		}
 
-		private sealed class wi : ExpressionLoader
+		private sealed class ExistsLoader : ExpressionLoader
 		{
-			internal wi()
+			internal ExistsLoader()
 			{
 			}
 
@@ -671,7 +671,7 @@ namespace net.sf.saxon.trans
 				return inst;
 			}
 
-			private static wi inst = new wi();
+			private static ExistsLoader inst = new ExistsLoader();
 
 			[HideFromJava]
 			public Expression loadFrom(PackageLoaderHE packageLoaderHE, NodeInfo nodeInfo)
@@ -680,9 +680,9 @@ namespace net.sf.saxon.trans
 			}
 		}
 
-		private sealed class wj : ExpressionLoader
+		private sealed class XPath31FunctionsEmptyLoader : ExpressionLoader
 		{
-			internal wj()
+			internal XPath31FunctionsEmptyLoader()
 			{
 			}
 
@@ -691,7 +691,7 @@ namespace net.sf.saxon.trans
 				return inst;
 			}
 
-			private static wj inst = new wj();
+			private static XPath31FunctionsEmptyLoader inst = new XPath31FunctionsEmptyLoader();
 
 			[HideFromJava]
 			public Expression loadFrom(PackageLoaderHE packageLoaderHE, NodeInfo nodeInfo)
@@ -703,9 +703,9 @@ namespace net.sf.saxon.trans
 			}
 		}
 
-		private sealed class wk : ExpressionLoader
+		private sealed class XPath31FunctionsExistsLoader : ExpressionLoader
 		{
-			internal wk()
+			internal XPath31FunctionsExistsLoader()
 			{
 			}
 
@@ -714,7 +714,7 @@ namespace net.sf.saxon.trans
 				return inst;
 			}
 
-			private static wk inst = new wk();
+			private static XPath31FunctionsExistsLoader inst = new XPath31FunctionsExistsLoader();
 
 			[HideFromJava]
 			public Expression loadFrom(PackageLoaderHE packageLoaderHE, NodeInfo nodeInfo)
@@ -725,9 +725,9 @@ namespace net.sf.saxon.trans
 			}
 		}
 
-		private sealed class wl : ExpressionLoader
+		private sealed class ForEachLoader : ExpressionLoader
 		{
-			internal wl()
+			internal ForEachLoader()
 			{
 			}
 
@@ -736,7 +736,7 @@ namespace net.sf.saxon.trans
 				return inst;
 			}
 
-			private static wl inst = new wl();
+			private static ForEachLoader inst = new ForEachLoader();
 
 			[HideFromJava]
 			public Expression loadFrom(PackageLoaderHE packageLoaderHE, NodeInfo nodeInfo)
@@ -745,9 +745,9 @@ namespace net.sf.saxon.trans
 			}
 		}
 
-		private sealed class wm : ExpressionLoader
+		private sealed class ForEachGroupLoader : ExpressionLoader
 		{
-			internal wm()
+			internal ForEachGroupLoader()
 			{
 			}
 
@@ -756,7 +756,7 @@ namespace net.sf.saxon.trans
 				return inst;
 			}
 
-			private static wm inst = new wm();
+			private static ForEachGroupLoader inst = new ForEachGroupLoader();
 
 			[HideFromJava]
 			public Expression loadFrom(PackageLoaderHE packageLoaderHE, NodeInfo nodeInfo)
@@ -765,9 +765,9 @@ namespace net.sf.saxon.trans
 			}
 		}
 
-		private sealed class wn : ExpressionLoader
+		private sealed class ForLoopFunctionLoader : ExpressionLoader
 		{
-			internal wn()
+			internal ForLoopFunctionLoader()
 			{
 			}
 
@@ -776,7 +776,7 @@ namespace net.sf.saxon.trans
 				return inst;
 			}
 
-			private static wn inst = new wn();
+			private static ForLoopFunctionLoader inst = new ForLoopFunctionLoader();
 
 			[HideFromJava]
 			public Expression loadFrom(PackageLoaderHE packageLoaderHE, NodeInfo nodeInfo)
@@ -785,9 +785,9 @@ namespace net.sf.saxon.trans
 			}
 		}
 
-		private sealed class wo : ExpressionLoader
+		private sealed class ForEachThreadLoader : ExpressionLoader
 		{
-			internal wo()
+			internal ForEachThreadLoader()
 			{
 			}
 
@@ -796,7 +796,7 @@ namespace net.sf.saxon.trans
 				return inst;
 			}
 
-			private static wo inst = new wo();
+			private static ForEachThreadLoader inst = new ForEachThreadLoader();
 
 			[HideFromJava]
 			public Expression loadFrom(PackageLoaderHE packageLoaderHE, NodeInfo nodeInfo)
@@ -805,9 +805,9 @@ namespace net.sf.saxon.trans
 			}
 		}
 
-		private sealed class wp : ExpressionLoader
+		private sealed class FormatDateLoader : ExpressionLoader
 		{
-			internal wp()
+			internal FormatDateLoader()
 			{
 			}
 
@@ -816,7 +816,7 @@ namespace net.sf.saxon.trans
 				return inst;
 			}
 
-			private static wp inst = new wp();
+			private static FormatDateLoader inst = new FormatDateLoader();
 
 			[HideFromJava]
 			public Expression loadFrom(PackageLoaderHE packageLoaderHE, NodeInfo nodeInfo)
@@ -825,9 +825,9 @@ namespace net.sf.saxon.trans
 			}
 		}
 
-		private sealed class wq : ExpressionLoader
+		private sealed class FormatDecimalLoader : ExpressionLoader
 		{
-			internal wq()
+			internal FormatDecimalLoader()
 			{
 			}
 
@@ -836,7 +836,7 @@ namespace net.sf.saxon.trans
 				return inst;
 			}
 
-			private static wq inst = new wq();
+			private static FormatDecimalLoader inst = new FormatDecimalLoader();
 
 			[HideFromJava]
 			public Expression loadFrom(PackageLoaderHE packageLoaderHE, NodeInfo nodeInfo)
@@ -845,9 +845,9 @@ namespace net.sf.saxon.trans
 			}
 		}
 
-		private sealed class wr : ExpressionLoader
+		private sealed class FormatIntegerLoader : ExpressionLoader
 		{
-			internal wr()
+			internal FormatIntegerLoader()
 			{
 			}
 
@@ -856,7 +856,7 @@ namespace net.sf.saxon.trans
 				return inst;
 			}
 
-			private static wr inst = new wr();
+			private static FormatIntegerLoader inst = new FormatIntegerLoader();
 
 			[HideFromJava]
 			public Expression loadFrom(PackageLoaderHE packageLoaderHE, NodeInfo nodeInfo)
@@ -865,9 +865,9 @@ namespace net.sf.saxon.trans
 			}
 		}
 
-		private sealed class ws : ExpressionLoader
+		private sealed class FormatNumberLoader : ExpressionLoader
 		{
-			internal ws()
+			internal FormatNumberLoader()
 			{
 			}
 
@@ -876,7 +876,7 @@ namespace net.sf.saxon.trans
 				return inst;
 			}
 
-			private static ws inst = new ws();
+			private static FormatNumberLoader inst = new FormatNumberLoader();
 
 			[HideFromJava]
 			public Expression loadFrom(PackageLoaderHE packageLoaderHE, NodeInfo nodeInfo)
@@ -885,9 +885,9 @@ namespace net.sf.saxon.trans
 			}
 		}
 
-		private sealed class wt : ExpressionLoader
+		private sealed class FormatTimeLoader : ExpressionLoader
 		{
-			internal wt()
+			internal FormatTimeLoader()
 			{
 			}
 
@@ -896,7 +896,7 @@ namespace net.sf.saxon.trans
 				return inst;
 			}
 
-			private static wt inst = new wt();
+			private static FormatTimeLoader inst = new FormatTimeLoader();
 
 			[HideFromJava]
 			public Expression loadFrom(PackageLoaderHE packageLoaderHE, NodeInfo nodeInfo)
@@ -905,9 +905,9 @@ namespace net.sf.saxon.trans
 			}
 		}
 
-		private sealed class wu : ExpressionLoader
+		private sealed class FunctionCallLoader : ExpressionLoader
 		{
-			internal wu()
+			internal FunctionCallLoader()
 			{
 			}
 
@@ -916,7 +916,7 @@ namespace net.sf.saxon.trans
 				return inst;
 			}
 
-			private static wu inst = new wu();
+			private static FunctionCallLoader inst = new FunctionCallLoader();
 
 			[HideFromJava]
 			public Expression loadFrom(PackageLoaderHE packageLoaderHE, NodeInfo nodeInfo)
@@ -925,9 +925,9 @@ namespace net.sf.saxon.trans
 			}
 		}
 
-		private sealed class wv : ExpressionLoader
+		private sealed class GeneralComparisonLoader : ExpressionLoader
 		{
-			internal wv()
+			internal GeneralComparisonLoader()
 			{
 			}
 
@@ -936,7 +936,7 @@ namespace net.sf.saxon.trans
 				return inst;
 			}
 
-			private static wv inst = new wv();
+			private static GeneralComparisonLoader inst = new GeneralComparisonLoader();
 
 			[HideFromJava]
 			public Expression loadFrom(PackageLoaderHE packageLoaderHE, NodeInfo nodeInfo)
@@ -947,9 +947,9 @@ namespace net.sf.saxon.trans
 			}
 		}
 
-		private sealed class ww : ExpressionLoader
+		private sealed class GeneralComparison20Loader : ExpressionLoader
 		{
-			internal ww()
+			internal GeneralComparison20Loader()
 			{
 			}
 
@@ -958,7 +958,7 @@ namespace net.sf.saxon.trans
 				return inst;
 			}
 
-			private static ww inst = new ww();
+			private static GeneralComparison20Loader inst = new GeneralComparison20Loader();
 
 			[HideFromJava]
 			public Expression loadFrom(PackageLoaderHE packageLoaderHE, NodeInfo nodeInfo)
@@ -969,9 +969,9 @@ namespace net.sf.saxon.trans
 			}
 		}
 
-		private sealed class wx : ExpressionLoader
+		private sealed class GeneratePrefixFunctionLoader : ExpressionLoader
 		{
-			internal wx()
+			internal GeneratePrefixFunctionLoader()
 			{
 			}
 
@@ -980,7 +980,7 @@ namespace net.sf.saxon.trans
 				return inst;
 			}
 
-			private static wx inst = new wx();
+			private static GeneratePrefixFunctionLoader inst = new GeneratePrefixFunctionLoader();
 
 			[HideFromJava]
 			public Expression loadFrom(PackageLoaderHE packageLoaderHE, NodeInfo nodeInfo)
@@ -989,9 +989,9 @@ namespace net.sf.saxon.trans
 			}
 		}
 
-		private sealed class wy : ExpressionLoader
+		private sealed class GlobalParametersLoader : ExpressionLoader
 		{
-			internal wy()
+			internal GlobalParametersLoader()
 			{
 			}
 
@@ -1000,7 +1000,7 @@ namespace net.sf.saxon.trans
 				return inst;
 			}
 
-			private static wy inst = new wy();
+			private static GlobalParametersLoader inst = new GlobalParametersLoader();
 
 			[HideFromJava]
 			public Expression loadFrom(PackageLoaderHE packageLoaderHE, NodeInfo nodeInfo)
@@ -1009,9 +1009,9 @@ namespace net.sf.saxon.trans
 			}
 		}
 
-		private sealed class wz : ExpressionLoader
+		private sealed class MapConstructorLoader : ExpressionLoader
 		{
-			internal wz()
+			internal MapConstructorLoader()
 			{
 			}
 
@@ -1020,7 +1020,7 @@ namespace net.sf.saxon.trans
 				return inst;
 			}
 
-			private static wz inst = new wz();
+			private static MapConstructorLoader inst = new MapConstructorLoader();
 
 			[HideFromJava]
 			public Expression loadFrom(PackageLoaderHE packageLoaderHE, NodeInfo nodeInfo)
@@ -1029,9 +1029,9 @@ namespace net.sf.saxon.trans
 			}
 		}
 
-		private sealed class xa : ExpressionLoader
+		private sealed class ImmutableArrayFunctionLoader : ExpressionLoader
 		{
-			internal xa()
+			internal ImmutableArrayFunctionLoader()
 			{
 			}
 
@@ -1040,7 +1040,7 @@ namespace net.sf.saxon.trans
 				return inst;
 			}
 
-			private static xa inst = new xa();
+			private static ImmutableArrayFunctionLoader inst = new ImmutableArrayFunctionLoader();
 
 			[HideFromJava]
 			public Expression loadFrom(PackageLoaderHE packageLoaderHE, NodeInfo nodeInfo)
@@ -1049,9 +1049,9 @@ namespace net.sf.saxon.trans
 			}
 		}
 
-		private sealed class xb : ExpressionLoader
+		private sealed class ImmutableMapFunctionLoader : ExpressionLoader
 		{
-			internal xb()
+			internal ImmutableMapFunctionLoader()
 			{
 			}
 
@@ -1060,7 +1060,7 @@ namespace net.sf.saxon.trans
 				return inst;
 			}
 
-			private static xb inst = new xb();
+			private static ImmutableMapFunctionLoader inst = new ImmutableMapFunctionLoader();
 
 			[HideFromJava]
 			public Expression loadFrom(PackageLoaderHE packageLoaderHE, NodeInfo nodeInfo)
@@ -1069,9 +1069,9 @@ namespace net.sf.saxon.trans
 			}
 		}
 
-		private sealed class xd : ExpressionLoader
+		private sealed class IntersectLoader : ExpressionLoader
 		{
-			internal xd()
+			internal IntersectLoader()
 			{
 			}
 
@@ -1080,7 +1080,7 @@ namespace net.sf.saxon.trans
 				return inst;
 			}
 
-			private static xd inst = new xd();
+			private static IntersectLoader inst = new IntersectLoader();
 
 			[HideFromJava]
 			public Expression loadFrom(PackageLoaderHE packageLoaderHE, NodeInfo nodeInfo)
