@@ -9,11 +9,6 @@ namespace net.sf.saxon.trans
 	{
 		private sealed partial class ComponentWrapperLoader : ExpressionLoader
 		{
-			/// <summary>
-			/// Returns the one shared loader rather than a new object. C# runs the static field
-			/// initializer below before any static member of the class is first used, so callers
-			/// never see a null loader here.
-			/// </summary>
 			internal static ExpressionLoader getInstance()
 			{
 				return inst;
@@ -32,9 +27,6 @@ namespace net.sf.saxon.trans
 			[HideFromJava]
 			public Expression loadFrom(PackageLoaderHE packageLoaderHE, NodeInfo nodeInfo)
 			{
-				// Passes the reader and the saved element through unchanged and returns whatever
-				// expression the routine builds. This method adds no checks of its own, so a null
-				// element or a failing load is handled only by the routine it calls.
 				return PackageLoaderHE.loadComponentWrapper(packageLoaderHE, nodeInfo);
 			}
 		}
@@ -46,10 +38,6 @@ namespace net.sf.saxon.trans
 		/// </summary>
 		private sealed class ArrayBlockLoader : ExpressionLoader
 		{
-			/// <summary>
-			/// Internal so that code outside the enclosing class cannot build extra copies. Inside
-			/// the class, getInstance is the only place the shown code hands one out.
-			/// </summary>
 			internal ArrayBlockLoader()
 			{
 			}
@@ -59,17 +47,11 @@ namespace net.sf.saxon.trans
 				return inst;
 			}
 
-			/// <summary>
-			/// The same single-instance pattern repeats for every loader below: a private static
-			/// field filled at type initialization and returned by getInstance.
-			/// </summary>
 			private static ArrayBlockLoader inst = new ArrayBlockLoader();
 
 			[HideFromJava]
 			public Expression loadFrom(PackageLoaderHE packageLoaderHE, NodeInfo nodeInfo)
 			{
-				// The reader instance is passed in as an argument because the loading routine is
-				// static. The same loader object can therefore serve any reader.
 				return PackageLoaderHE.loadArrayBlock(packageLoaderHE, nodeInfo);
 			}
 		}
@@ -172,8 +154,6 @@ namespace net.sf.saxon.trans
 			[HideFromJava]
 			public Expression loadFrom(PackageLoaderHE packageLoaderHE, NodeInfo nodeInfo)
 			{
-				// Delegates with no extra work, so any exception the routine raises while reading
-				// the element reaches the caller unchanged.
 				return PackageLoaderHE.loadCheckingSupplierInstr(packageLoaderHE, nodeInfo);
 			}
 		}
@@ -354,8 +334,6 @@ namespace net.sf.saxon.trans
 			[HideFromJava]
 			public Expression loadFrom(PackageLoaderHE packageLoaderHE, NodeInfo nodeInfo)
 			{
-				// The target routine's name starts with a lower-case letter. Keep the call spelled
-				// exactly as it is, since renaming here alone would break the build.
 				return PackageLoaderHE.loadconditionalInstruction(packageLoaderHE, nodeInfo);
 			}
 		}
@@ -1085,8 +1063,6 @@ namespace net.sf.saxon.trans
 			[HideFromJava]
 			public Expression loadFrom(PackageLoaderHE packageLoaderHE, NodeInfo nodeInfo)
 			{
-				// The routine name here is lower-case throughout. It must match the name of the
-				// static method exactly.
 				return PackageLoaderHE.loadintersect(packageLoaderHE, nodeInfo);
 			}
 		}
@@ -1106,10 +1082,6 @@ namespace net.sf.saxon.trans
 				return inst;
 			}
 
-			/// <summary>
-			/// Created when the type is first used, like the other loaders. getInstance returns
-			/// this same object on every call.
-			/// </summary>
 			private static xf inst = new xf();
 		}
 	}
