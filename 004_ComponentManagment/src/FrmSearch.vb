@@ -41,7 +41,7 @@ Public Class FrmSearch
         End Try
     End Sub
 
-    Private Sub Button1_Click(sender As Object, e As EventArgs) Handles ButSearsh.Click
+    Private Sub ButSearsh_Click(sender As Object, e As EventArgs) Handles ButSearsh.Click
         Selected_ok()
     End Sub
 
@@ -51,13 +51,13 @@ Public Class FrmSearch
     ''' </summary>
     Public Sub Cell_Probrty(ByVal i As Integer,
                      ByVal Cell_Header As String,
-                     ByVal Cell_Name As String,
-                     ByVal Cell_Data_P As String,
+                     ByVal Cell_Data_Property As String,
+                     ByVal Cell_Column_Name As String,
                      Optional ByVal visibl As Boolean = True,
                      Optional ByVal AutoSizeMode As DataGridViewAutoSizeColumnMode = DataGridViewAutoSizeColumnMode.Fill)
         Me.DGV_Serch.Columns(i).HeaderText = Convert.ToString(Cell_Header)
-        Me.DGV_Serch.Columns(i).DataPropertyName = Cell_Name
-        Me.DGV_Serch.Columns(i).Name = Cell_Data_P
+        Me.DGV_Serch.Columns(i).DataPropertyName = Cell_Data_Property
+        Me.DGV_Serch.Columns(i).Name = Cell_Column_Name
         Me.DGV_Serch.Columns(i).Visible = visibl
         Me.DGV_Serch.Columns(i).AutoSizeMode = AutoSizeMode
     End Sub
@@ -142,7 +142,7 @@ Public Class FrmSearch
         Selected_ok()
     End Sub
 
-    Private Sub Button2_Click(sender As Object, e As EventArgs) Handles ButCansel.Click
+    Private Sub ButCansel_Click(sender As Object, e As EventArgs) Handles ButCansel.Click
         ' "0" tells the caller that nothing was chosen.
         _Search_Cood = "0"
         Me.DialogResult = Windows.Forms.DialogResult.Cancel

@@ -45,41 +45,41 @@ Public Class FrmSearchReturn
         Return value.Replace("'", "''")
     End Function
 
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButSearsh.Click
+    Private Sub ButSearsh_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButSearsh.Click
         Selected_ok()
     End Sub
-    Public Sub Cell_Probrty(ByVal i As Integer, ByVal Cell_Header As String, ByVal Cell_Name As String, _
-                               ByVal Cell_Data_P As String, Optional ByVal visibl As Boolean = True, _
+    Public Sub Cell_Probrty(ByVal i As Integer, ByVal Cell_Header As String, ByVal Cell_Data_Property As String, _
+                               ByVal Cell_Column_Name As String, Optional ByVal visibl As Boolean = True, _
                                Optional ByVal AutoSizeMode As DataGridViewAutoSizeColumnMode = DataGridViewAutoSizeColumnMode.Fill)
 
         DGV_Serch.Columns(i).HeaderText = Convert.ToString(Cell_Header)
-        DGV_Serch.Columns(i).DataPropertyName = Cell_Name
-        DGV_Serch.Columns(i).Name = Cell_Data_P
+        DGV_Serch.Columns(i).DataPropertyName = Cell_Data_Property
+        DGV_Serch.Columns(i).Name = Cell_Column_Name
         DGV_Serch.Columns(i).Visible = visibl
         DGV_Serch.Columns(i).AutoSizeMode = AutoSizeMode
     End Sub
     Public Sub Selected_ok()
         Try
-            Dim sd As String = ""
+            Dim codes As String = ""
             For Each drw As DataGridViewRow In DGV_Serch.Rows
                 If Convert.ToInt32(drw.Cells(GWselected.Name).Value) = 1 Then
                     ' Column 0 is the tick column from the designer, so the code is read from
                     ' column index 1.
-                    sd = sd + "," + Convert.ToString(drw.Cells(1).Value)
+                    codes = codes + "," + Convert.ToString(drw.Cells(1).Value)
                 End If
             Next
-            If sd.Trim.Length > 0 Then
+            If codes.Trim.Length > 0 Then
                 ' The string starts with a comma; dropping one char turns ",5,9" into "5,9".
-                sd = sd.Substring(1)
+                codes = codes.Substring(1)
             Else
                 For Each drw1 As DataGridViewRow In DGV_Serch.Rows
-                    sd = sd + "," + Convert.ToString(drw1.Cells(1).Value)
+                    codes = codes + "," + Convert.ToString(drw1.Cells(1).Value)
                 Next
-                If sd.Trim.Length > 0 Then
-                    sd = sd.Substring(1)
+                If codes.Trim.Length > 0 Then
+                    codes = codes.Substring(1)
                 End If
             End If
-            _Search_Cood = sd
+            _Search_Cood = codes
             ' Clearing the text fires TextChanged and refilters, so the codes must be gathered
             ' before this line.
             Me.Txt_search.Text = String.Empty
@@ -103,7 +103,7 @@ Public Class FrmSearchReturn
         Txt_search.Focus()
     End Sub
 
-    Private Sub TextBox1_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Txt_search.TextChanged
+    Private Sub Txt_search_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Txt_search.TextChanged
         Try
             ' Exact mode matches the text against every column in Col_Search, e.g. {"Code","Name"}
             ' and ab give "Code='ab' OR Name='ab' ". If Col_Search is Nothing, the catch swallows
@@ -140,7 +140,7 @@ Public Class FrmSearchReturn
         Selected_ok()
     End Sub
 
-    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButCansel.Click
+    Private Sub ButCansel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButCansel.Click
         ' Cancel leaves "0" in Search_Cood, while OK on an empty grid leaves an empty string.
         _Search_Cood = "0"
         DialogResult = System.Windows.Forms.DialogResult.Cancel
