@@ -55,7 +55,7 @@ Public Class FrmSearch
                      ByVal Cell_Column_Name As String,
                      Optional ByVal visibl As Boolean = True,
                      Optional ByVal AutoSizeMode As DataGridViewAutoSizeColumnMode = DataGridViewAutoSizeColumnMode.Fill)
-        Me.DGV_Serch.Columns(i).HeaderText = Convert.ToString(Cell_Header)
+        Me.DGV_Serch.Columns(i).HeaderText = Cell_Header
         Me.DGV_Serch.Columns(i).DataPropertyName = Cell_Data_Property
         Me.DGV_Serch.Columns(i).Name = Cell_Column_Name
         Me.DGV_Serch.Columns(i).Visible = visibl
@@ -99,7 +99,6 @@ Public Class FrmSearch
                 bs.Filter = ""
                 Exit Sub
             End If
-            ' ===== Anonymous function بتحطّها هنا =====
             Dim Escape As Func(Of String, String) =
                 Function(txt As String) String.Concat(txt.Replace("'", "''").Select(Function(c) If(c = "["c OrElse c = "]"c, "[" & c & "]", CStr(c))))
 

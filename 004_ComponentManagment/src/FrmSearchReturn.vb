@@ -52,7 +52,7 @@ Public Class FrmSearchReturn
                                ByVal Cell_Column_Name As String, Optional ByVal visibl As Boolean = True, _
                                Optional ByVal AutoSizeMode As DataGridViewAutoSizeColumnMode = DataGridViewAutoSizeColumnMode.Fill)
 
-        DGV_Serch.Columns(i).HeaderText = Convert.ToString(Cell_Header)
+        DGV_Serch.Columns(i).HeaderText = Cell_Header
         DGV_Serch.Columns(i).DataPropertyName = Cell_Data_Property
         DGV_Serch.Columns(i).Name = Cell_Column_Name
         DGV_Serch.Columns(i).Visible = visibl
