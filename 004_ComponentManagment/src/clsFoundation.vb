@@ -82,7 +82,7 @@ Public Class FoundationDAL
 
     Public Function GetAllFoundations() As List(Of Foundation)
         ' An empty table gives an empty list, never Nothing.
-        Dim employeesList As New List(Of Foundation)()
+        Dim foundationsList As New List(Of Foundation)()
 
         ' If an error occurs partway through the read, the rows already mapped stay in the list
         ' and are returned.
@@ -92,7 +92,7 @@ Public Class FoundationDAL
                     conn.Open()
                     Using reader As SqlDataReader = cmd.ExecuteReader()
                         While reader.Read()
-                            employeesList.Add(MapReaderToFoundation(reader))
+                            foundationsList.Add(MapReaderToFoundation(reader))
                         End While
                     End Using
                 End Using
@@ -102,7 +102,7 @@ Public Class FoundationDAL
             MainClass.WriteLog("GetAllFoundations", ex)
         End Try
 
-        Return employeesList
+        Return foundationsList
     End Function
 
     ''' <summary>
