@@ -70,11 +70,7 @@ Public Class Conction_DB
             Connction_String = "server=" & PC_Name_Local & "\" & Server_Name & " ;database=" & DB_Name & "  ;trusted_connection=False ; User ID = " & User_Name + "  ;Password= " & Passowrd + " "
 
         Else
-            Dim con As String
-            con = "Data Source=(LocalDB)\MSSQLLocalDB;AttachDbFilename=" + Application.StartupPath + "\" + localdb + ";Integrated Security=True;Connect Timeout=30"
-
-
-            Connction_String = con
+            Connction_String = "Data Source=(LocalDB)\MSSQLLocalDB;AttachDbFilename=" + Application.StartupPath + "\" + localdb + ";Integrated Security=True;Connect Timeout=30"
 
 
         End If
@@ -116,12 +112,10 @@ Public Class Conction_DB
         Return DataTable1
     End Function
     Public Function Fill_DataTable(ByVal Sql_Query As String, ByVal P_ConnectionString As String) As DataTable
-        Dim con As String
-        con = P_ConnectionString
         Dim dt As New DataTable()
 
 
-        Using c As New SqlConnection(con)
+        Using c As New SqlConnection(P_ConnectionString)
             Using cmd As New SqlCommand(Sql_Query, c)
 
                 Try
