@@ -281,8 +281,7 @@ Public Class ClsFunctions
     Public Shared ReadOnly Property Safe_Emp() As String
         Get
             Try
-                Dim P_return As String = Convert.ToString(Conction_DB.Get_Colum_One_Val("safe_id", "Safe_Emps", "emp_id=(select u.emp from Users u where id=" & MainClass.UserID & ")"))
-                Return P_return
+                Return Conction_DB.Get_Colum_One_Val("safe_id", "Safe_Emps", "emp_id=(select u.emp from Users u where id=" & MainClass.UserID & ")")
             Catch ex As Exception
                 Return ""
             End Try
@@ -292,8 +291,7 @@ Public Class ClsFunctions
     Public Shared ReadOnly Property Stock_Emp() As String
         Get
             Try
-                Dim P_return As String = Convert.ToString(Conction_DB.Get_Colum_One_Val("stock_id", "Stock_Emps", "emp_id=(select u.emp from Users u,Employees e where u.emp=e.id and e.branch_no=" & MainClass.BranchNo & " and e.id=" & MainClass.UserID & ")"))
-                Return P_return
+                Return Conction_DB.Get_Colum_One_Val("stock_id", "Stock_Emps", "emp_id=(select u.emp from Users u,Employees e where u.emp=e.id and e.branch_no=" & MainClass.BranchNo & " and e.id=" & MainClass.UserID & ")")
             Catch ex As Exception
                 Return ""
             End Try
@@ -322,8 +320,7 @@ Public Class ClsFunctions
     Public Shared ReadOnly Property Bank_Emp() As String
         Get
             Try
-                Dim P_return As String = Convert.ToString(Conction_DB.Get_Colum_One_Val("s.sub_no", "Bank_User se ,Banks s", " s.id=se.Bank_no and User_no=(select u.emp from Users u,Employees e where u.emp=e.id and e.branch_no=" & MainClass.BranchNo & " and e.id=" & MainClass.UserID & ") "))
-                Return P_return
+                Return Conction_DB.Get_Colum_One_Val("s.sub_no", "Bank_User se ,Banks s", " s.id=se.Bank_no and User_no=(select u.emp from Users u,Employees e where u.emp=e.id and e.branch_no=" & MainClass.BranchNo & " and e.id=" & MainClass.UserID & ") ")
             Catch ex As Exception
                 Return ""
             End Try
