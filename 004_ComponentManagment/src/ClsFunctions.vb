@@ -55,7 +55,6 @@ Public Class ClsFunctions
     ''' filtered at all. The first matching row wins, and any error returns Nothing.
     ''' </summary>
     Public Shared Function Get_Currencies_By_Barcode(barcod As String, Optional Unit_no As String = "", Optional is_serveces As Boolean = True) As DataRow
-        Dim Str As String = String.Empty
 
         Try
             Try
@@ -113,7 +112,6 @@ Public Class ClsFunctions
     End Function
 
     Public Shared Function Get_Currencies_By_item_id(item_id As String, Optional Unit_no As String = "") As DataRow
-        Dim Str As String = String.Empty
         Try
             If dt_Currencies_All Is Nothing OrElse dt_Currencies_All.Rows.Count <= 0 Then
                 Get_Currencies_All()
@@ -303,7 +301,7 @@ Public Class ClsFunctions
             Try
                 Dim P_return As String
 
-                P_return = Convert.ToString(Conction_DB.Get_Colum_One_Val("s.sub_no", "Stock_Emps se ,Stocks s", " s.id=se.stock_id and emp_id=(select u.emp from Users u,Employees e where u.emp=e.id and e.branch_no=" & MainClass.BranchNo & " and e.id=" & MainClass.UserID & ")"))
+                P_return = Conction_DB.Get_Colum_One_Val("s.sub_no", "Stock_Emps se ,Stocks s", " s.id=se.stock_id and emp_id=(select u.emp from Users u,Employees e where u.emp=e.id and e.branch_no=" & MainClass.BranchNo & " and e.id=" & MainClass.UserID & ")")
                 ' Unlike the other lookups, an empty result here also shows a message before
                 ' returning "".
                 If Not Functions.Is_ValueHave(P_return) Then
