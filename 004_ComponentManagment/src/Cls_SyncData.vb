@@ -777,8 +777,6 @@ Public Class Cls_SyncData
         Dim S_Inv_Rest_id As Decimal = 0
         Dim Inv_Rest_id As Decimal = 0
         Dim DT As New DataTable
-        Dim Sql_Stmt As String = String.Empty
-        Dim DTUnitCurr As DataTable
         Dim Max_proc_id As String
         ' This local hides the Shared NotifyIcon1 of the same name. BackUp_DB uses the field, not
         ' this icon.
@@ -813,7 +811,6 @@ Public Class Cls_SyncData
                     ' A single transaction on Bkcon holds every write of this pass, including the
                     ' deletes for 'u' and 'd' rows.
                     tr = Bkcon.BeginTransaction
-                    DTUnitCurr = New DataTable
                     ' Rows that the network or branch check below skips stay in Inv_Temp.
                     Dim Rows_Skipped As New List(Of DataRow)
                     For Each Ro As DataRow In DT.Rows
@@ -838,7 +835,6 @@ Public Class Cls_SyncData
                             ' Reached only when the network check passes and the local Branches
                             ' table lists MainClass.BranchNo with IsMain=0. On a main branch no
                             ' queued row is pushed.
-                            Sql_Stmt = Convert.ToString(Ro("proc_id"))
                             Try
                                 Sql_Select_DataBase = "Select * FROM Inv where proc_id=" & Ro("proc_id")
                                 DT_DataBase = New DataTable
@@ -1230,8 +1226,6 @@ Public Class Cls_SyncData
         Dim S_Inv_Rest_id As Decimal = 0
         Dim Inv_Rest_id As Decimal = 0
         Dim DT As DataTable
-        Dim DTUnitCurr As DataTable
-        Dim Sql_Stmt As String = String.Empty
         Dim DT_Branches As New DataTable
         Dim Max_proc_id As String
         While 1
@@ -1272,7 +1266,6 @@ Public Class Cls_SyncData
                             ' This method sends its commands on Bkcon1. A failure rolls back this
                             ' branch only; branches handled earlier in the pass stay committed.
                             tr = Bkcon1.BeginTransaction
-                            DTUnitCurr = New DataTable
                             Dim Rows_Skipped As New List(Of DataRow)
                             For Each Ro As DataRow In DT.Rows
                                 If Not Ro("UpdateProcess") = "i" Then
