@@ -268,9 +268,7 @@ Public Class Conction_DB
         Else
             If con1.State = ConnectionState.Open Then con1.Close()
             con1.Open()
-            Dim SQL As String
-            SQL = "select max( " & Cull & " ) " & Cull & " from " & Table_Name & " where 1=1 " & Cond
-            cmd1 = New SqlCommand(SQL, con1)
+            cmd1 = New SqlCommand("select max( " & Cull & " ) " & Cull & " from " & Table_Name & " where 1=1 " & Cond, con1)
             dr1 = cmd1.ExecuteReader
             If dr1.Read Then
                 If Not IsDBNull(dr1(Cull)) Then
